@@ -1,0 +1,51 @@
+Partial Class ProfileEditorDialog
+    Inherits VelmeNex.ZennoRia.UI.Windows.Forms.StandardForm
+
+    Friend WithEvents grdHeader As VelmeNex.ZennoRia.UI.Windows.Forms.GradientFormHeader
+    Friend WithEvents tscMain As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents tsProfile As VelmeNex.ZennoRia.UI.Windows.Forms.ThemedToolStrip
+    Friend WithEvents splitProfile As VelmeNex.ZennoRia.UI.Windows.Forms.ThemedSplitContainer
+    Friend WithEvents tvProfile As System.Windows.Forms.TreeView
+    Friend WithEvents lstDetail As VelmeNex.ZennoRia.UI.Windows.Forms.ListView
+    Friend WithEvents DBEProfile As VelmeNex.ZennoRia.Business.DBEProfileBO
+    Friend WithEvents DBEDatabases As VelmeNex.ZennoRia.Business.DBEDatabasesBO
+    Friend WithEvents DBEFields As VelmeNex.ZennoRia.Business.DBEFieldsBO
+    Friend WithEvents DBETables As VelmeNex.ZennoRia.Business.DBETablesBO
+    Friend WithEvents imgIcons As System.Windows.Forms.ImageList
+    Friend WithEvents colIcon As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colTableName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colDesc As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cboHistoryObjectType As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents cboHistoryFilterStatus As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents DBEHistory As VelmeNex.ZennoRia.Business.DBEHistoryBO
+    Friend WithEvents HistorySep As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdProfileSettings As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdAddDatabase As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdDeleteDatabase As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmsProfile As VelmeNex.ZennoRia.UI.Windows.Forms.ThemedContextMenuStrip
+    Friend WithEvents cmi_Profile_AddDatabase As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdEditDatabase As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmi_Profile_EditDatabase As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmi_Profile_DeleteDatabase As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepTable As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdAddTable As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdDeleteTable As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmi_Profile_AddTable As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmi_Profile_EditTable As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmi_Profile_DeleteTable As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblFilterText As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents DBEFileGroups As VelmeNex.ZennoRia.Business.DBEFileGroupsBO
+    Friend WithEvents cmdModifyTable As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmi_Profile_ModifyStructure As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdAddIndex As System.Windows.Forms.ToolStripButton
+    Friend WithEvents sepFileGroup As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmsListDetail As VelmeNex.ZennoRia.UI.Windows.Forms.ThemedContextMenuStrip
+    Friend WithEvents cmi_Detail_EditIndex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmi_Detail_DeleteIndex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DBEIndexes As VelmeNex.ZennoRia.Business.DBEIndexesBO
+    Friend WithEvents cmdDeleteIndex As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmi_Detail_ModifyTable As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+End Class
