@@ -1,0 +1,364 @@
+Imports System.ComponentModel
+Imports System.Runtime.Serialization
+Imports System.Windows.Forms
+
+Namespace Business
+
+    ''' <summary>
+    ''' The in-memory side of a business object: a DataTable built from CreateTableSchema, a
+    ''' current row with navigation, the Sort and Filter of its view, dirty tracking and copying
+    ''' rows from another table or business object. BusinessLayer adds the database side.
+    ''' </summary>
+    <Serializable()> _
+    Public MustInherit Class BusinessLayerBase
+        Inherits Component
+        Implements ISerializable
+
+#Region " Private Fields "
+
+        Private _DataTable As DataTable
+        Private _CurrentRow As DataRow
+        ''' <summary>
+        ''' Where the current row was last found in the view; checked before use, because
+        ''' sorting, filtering and edits move rows.
+        ''' </summary>
+        Private _CurrentIndex As Integer = -1
+        Private _SavedRowIndexes As New Stack(Of Integer)
+        Private _ParentContainer As ContainerControl
+        Private _SynchronizingObject As ISynchronizeInvoke
+
+#End Region
+
+#Region " Events "
+
+        ''' <summary>
+        ''' Raised after the current row changed.
+        ''' </summary>
+        Public Event Navigated(ByVal e As NavigatedEventArgs)
+
+#End Region
+
+#Region " Constructors "
+
+        Public Sub New()
+            MyBase.New()
+            Me._DataTable = New DataTable(Me.TableName)
+            Me._DataTable.Columns.AddRange(Me.CreateTableSchema())
+        End Sub
+
+        ''' <summary>
+        ''' Restores the rows written by GetObjectData.
+        ''' </summary>
+        Protected Sub New(ByVal info As SerializationInfo, ByVal context As StreamingContext)
+            MyBase.New()
+            Me._DataTable = DirectCast(info.GetValue("DataTable", GetType(DataTable)), DataTable)
+            Me.MoveFirst()
+        End Sub
+
+        Public Overridable Sub GetObjectData(ByVal info As SerializationInfo, ByVal context As StreamingContext) Implements ISerializable.GetObjectData
+            info.AddValue("DataTable", Me._DataTable)
+        End Sub
+
+        Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+            If disposing Then
+                Me._DataTable.Dispose()
+            End If
+            MyBase.Dispose(disposing)
+        End Sub
+
+#End Region
+
+#Region " MustOverride Members "
+
+        ''' <summary>
+        ''' The columns of the business object's table.
+        ''' </summary>
+        Protected MustOverride Function CreateTableSchema() As DataColumn()
+
+        ''' <summary>
+        ''' The name of the table or view the business object stands for.
+        ''' </summary>
+        Public MustOverride ReadOnly Property TableName() As String
+
+#End Region
+
+#Region " Properties "
+
+        ''' <summary>
+        ''' The form or container the business object belongs to.
+        ''' </summary>
+        Public Property ParentContainer() As ContainerControl
+            Get
+                Return Me._ParentContainer
+            End Get
+            Set(ByVal value As ContainerControl)
+                Me._ParentContainer = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The object whose thread events are raised on, usually the form.
+        ''' </summary>
+        <Browsable(False)> _
+        Public Property SynchronizingObject() As ISynchronizeInvoke
+            Get
+                Return Me._SynchronizingObject
+            End Get
+            Set(ByVal value As ISynchronizeInvoke)
+                Me._SynchronizingObject = value
+            End Set
+        End Property
+
+        <Browsable(False)> _
+        Public ReadOnly Property CurrentDataTable() As DataTable
+            Get
+                Return Me._DataTable
+            End Get
+        End Property
+
+        <Browsable(False)> _
+        Public ReadOnly Property CurrentRow() As DataRow
+            Get
+                If Me._CurrentRow Is Nothing Then
+                    Throw New BusinessLayerException("The business object " & Me.GetType().Name & " has no current row.")
+                End If
+                Return Me._CurrentRow
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The current row, or Nothing when there is none.
+        ''' </summary>
+        Protected ReadOnly Property CurrentRowOrNothing() As DataRow
+            Get
+                Return Me._CurrentRow
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The position of the current row in the view (Sort and Filter applied), -1 when there
+        ''' is no current row or the view does not show it. Setting it navigates.
+        ''' </summary>
+        <Browsable(False)> _
+        Public Property CurrentRowIndex() As Integer
+            Get
+                Dim view As DataView = Me._DataTable.DefaultView
+                If Me._CurrentRow Is Nothing Then
+                    Return -1
+                End If
+                If Me._CurrentIndex >= 0 AndAlso Me._CurrentIndex < view.Count AndAlso view(Me._CurrentIndex).Row Is Me._CurrentRow Then
+                    Return Me._CurrentIndex
+                End If
+                For index As Integer = 0 To view.Count - 1
+                    If view(index).Row Is Me._CurrentRow Then
+                        Me._CurrentIndex = index
+                        Return index
+                    End If
+                Next
+                Return -1
+            End Get
+            Set(ByVal value As Integer)
+                Me.NavigateToIndex(value, True)
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The number of rows the view shows.
+        ''' </summary>
+        <Browsable(False)> _
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me._DataTable.DefaultView.Count
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The sort of the view, as DataView.Sort takes it. Setting it moves to the first row.
+        ''' </summary>
+        <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+        Public Property Sort() As String
+            Get
+                Return Me._DataTable.DefaultView.Sort
+            End Get
+            Set(ByVal value As String)
+                Me._DataTable.DefaultView.Sort = value
+                Me.MoveFirst()
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The row filter of the view, as DataView.RowFilter takes it. Setting it moves to the
+        ''' first row.
+        ''' </summary>
+        <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+        Public Property Filter() As String
+            Get
+                Return Me._DataTable.DefaultView.RowFilter
+            End Get
+            Set(ByVal value As String)
+                Me._DataTable.DefaultView.RowFilter = value
+                Me.MoveFirst()
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' True when a row was added, changed or deleted since the last fill or save.
+        ''' </summary>
+        <Browsable(False)> _
+        Public ReadOnly Property IsDirty() As Boolean
+            Get
+                For Each row As DataRow In Me._DataTable.Rows
+                    If row.RowState <> DataRowState.Unchanged Then
+                        Return True
+                    End If
+                Next
+                Return False
+            End Get
+        End Property
+
+#End Region
+
+#Region " Navigation "
+
+        Public Function MoveFirst() As Boolean
+            Return Me.NavigateToIndex(0, True)
+        End Function
+
+        Public Function MoveNext() As Boolean
+            Return Me.NavigateToIndex(Me.CurrentRowIndex + 1, True)
+        End Function
+
+        ''' <summary>
+        ''' Makes the row at the given position of the view current. Returns False, and leaves the
+        ''' current row as it was, when there is no such row.
+        ''' </summary>
+        Protected Function NavigateToIndex(ByVal Index As Integer, ByVal RaiseNavigatedEvent As Boolean) As Boolean
+            Dim view As DataView = Me._DataTable.DefaultView
+            If Index < 0 OrElse Index >= view.Count Then
+                Return False
+            End If
+            Me._CurrentRow = view(Index).Row
+            Me._CurrentIndex = Index
+            If RaiseNavigatedEvent Then
+                Me.OnNavigated()
+            End If
+            Return True
+        End Function
+
+        ''' <summary>
+        ''' Makes the given row (or none) current, whether the view shows it or not.
+        ''' </summary>
+        Protected Sub NavigateToRow(ByVal Row As DataRow, ByVal RaiseNavigatedEvent As Boolean)
+            Me._CurrentRow = Row
+            Me._CurrentIndex = -1
+            If RaiseNavigatedEvent Then
+                Me.OnNavigated()
+            End If
+        End Sub
+
+        Protected Sub OnNavigated()
+            RaiseEvent Navigated(New NavigatedEventArgs())
+        End Sub
+
+        ''' <summary>
+        ''' Remembers the position of the current row, for RestoreCurrentRowIndex. Calls nest.
+        ''' </summary>
+        Public Sub SaveCurrentRowIndex()
+            Me._SavedRowIndexes.Push(Me.CurrentRowIndex)
+        End Sub
+
+        ''' <summary>
+        ''' Goes back to the position the last SaveCurrentRowIndex remembered.
+        ''' </summary>
+        Public Sub RestoreCurrentRowIndex(ByVal RaiseNavigatedEvent As Boolean)
+            If Me._SavedRowIndexes.Count > 0 Then
+                Me.NavigateToIndex(Me._SavedRowIndexes.Pop(), RaiseNavigatedEvent)
+            End If
+        End Sub
+
+#End Region
+
+#Region " Data Methods "
+
+        ''' <summary>
+        ''' Marks the current row deleted (a row not yet saved is dropped) and moves to the row
+        ''' that takes its place in the view. The deletion reaches the database on Save.
+        ''' </summary>
+        Public Sub DeleteCurrentRow()
+            Dim index As Integer = Me.CurrentRowIndex
+            Me.CurrentRow.Delete()
+            If Not Me.NavigateToIndex(Math.Min(index, Me.Count - 1), True) Then
+                Me.NavigateToRow(Nothing, True)
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Replaces the rows with those of the reader, adding a column for any field the table
+        ''' lacks, and moves to the first row.
+        ''' </summary>
+        Protected Sub LoadRows(ByVal Reader As IDataReader)
+            Dim columnIndexes(Reader.FieldCount - 1) As Integer
+            Dim row As DataRow
+
+            Me._DataTable.Clear()
+            For field As Integer = 0 To Reader.FieldCount - 1
+                If Not Me._DataTable.Columns.Contains(Reader.GetName(field)) Then
+                    Me._DataTable.Columns.Add(Reader.GetName(field), Reader.GetFieldType(field))
+                End If
+                columnIndexes(field) = Me._DataTable.Columns.IndexOf(Reader.GetName(field))
+            Next
+
+            Me._DataTable.BeginLoadData()
+            Do While Reader.Read()
+                row = Me._DataTable.NewRow()
+                For field As Integer = 0 To Reader.FieldCount - 1
+                    row(columnIndexes(field)) = Reader.GetValue(field)
+                Next
+                Me._DataTable.Rows.Add(row)
+            Loop
+            Me._DataTable.EndLoadData()
+            Me._DataTable.AcceptChanges()
+
+            Me.NavigateToRow(Nothing, False)
+            Me.MoveFirst()
+        End Sub
+
+        ''' <summary>
+        ''' Replaces the rows with those of another business object.
+        ''' </summary>
+        Public Sub CopyDataFrom(ByVal Source As BusinessLayerBase, ByVal CloneType As BusinessCloneDataType)
+            Me.CopyDataFrom(Source.CurrentDataTable, CloneType)
+        End Sub
+
+        ''' <summary>
+        ''' Replaces the rows with those of a table, keeping their row states; see
+        ''' BusinessCloneDataType for which rows. Moves to the first row.
+        ''' </summary>
+        Public Sub CopyDataFrom(ByVal SourceTable As DataTable, ByVal CloneType As BusinessCloneDataType)
+            Me._DataTable.Clear()
+            Me._DataTable.BeginLoadData()
+            If CloneType = BusinessCloneDataType.ClearAndFillFromDefaultView Then
+                For Each rowView As DataRowView In SourceTable.DefaultView
+                    Me._DataTable.ImportRow(rowView.Row)
+                Next
+            Else
+                For Each row As DataRow In SourceTable.Rows
+                    Me._DataTable.ImportRow(row)
+                Next
+            End If
+            Me._DataTable.EndLoadData()
+
+            If CloneType = BusinessCloneDataType.All Then
+                Me._DataTable.DefaultView.Sort = SourceTable.DefaultView.Sort
+                Me._DataTable.DefaultView.RowFilter = SourceTable.DefaultView.RowFilter
+            End If
+
+            Me.NavigateToRow(Nothing, False)
+            Me.MoveFirst()
+        End Sub
+
+#End Region
+
+    End Class
+
+End Namespace

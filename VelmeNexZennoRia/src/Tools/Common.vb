@@ -1,0 +1,45 @@
+Namespace Tools
+
+    ''' <summary>
+    ''' General helpers.
+    ''' </summary>
+    Public NotInheritable Class Common
+
+        Private Sub New()
+        End Sub
+
+        ''' <summary>
+        ''' The application folder, ending in a path separator.
+        ''' </summary>
+        Public Shared Function AppPath() As String
+            Dim path As String = AppDomain.CurrentDomain.BaseDirectory
+            If Not path.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()) Then
+                path &= System.IO.Path.DirectorySeparatorChar
+            End If
+            Return path
+        End Function
+
+    End Class
+
+    ''' <summary>
+    ''' The text to show for an enum value in place of its name.
+    ''' </summary>
+    <AttributeUsage(AttributeTargets.Field)> _
+    Public NotInheritable Class EnumDisplayValueAttribute
+        Inherits Attribute
+
+        Private _DisplayValue As String
+
+        Public Sub New(ByVal DisplayValue As String)
+            Me._DisplayValue = DisplayValue
+        End Sub
+
+        Public ReadOnly Property DisplayValue() As String
+            Get
+                Return Me._DisplayValue
+            End Get
+        End Property
+
+    End Class
+
+End Namespace
