@@ -11,6 +11,25 @@ if ! dotnet build VelmeNexZennoRia.sln -c Release -nologo -v q; then
     exit 1
 fi
 
+# The SQL Server stand-in serves the tests that need a database: port 14330 (SQL_STANDIN_PORT for
+# the tests), a fresh temporary data folder, stopped when the tests are done.
+export SQL_STANDIN_PORT=14330
+standin=$(mktemp -d)
+mono stubs/SqlServerStandIn/bin/Release/net48/SqlServerStandIn.exe -p "$SQL_STANDIN_PORT" -d "$standin/data" > "$standin/log" 2>&1 &
+standin_pid=$!
+trap 'kill "$standin_pid" 2>/dev/null; wait "$standin_pid" 2>/dev/null; rm -rf "$standin"' EXIT
+for _ in $(seq 100); do
+    if grep -q listening "$standin/log" || ! kill -0 "$standin_pid" 2>/dev/null; then
+        break
+    fi
+    sleep 0.2
+done
+if ! grep -q listening "$standin/log"; then
+    cat "$standin/log"
+    echo "0 passed, 1 failed"
+    exit 1
+fi
+
 packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
 runner="$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 
