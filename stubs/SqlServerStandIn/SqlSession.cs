@@ -794,7 +794,7 @@ namespace SqlServerStandIn
         {
             var vars = new HashSet<string>();
             string sql = TSql.ToSqlite(t, 0, t.Count, f, vars);
-            this.RunSql(sql, vars, f, sink, command, command == Select ? SelectList(t) : null);
+            this.RunSql(sql, vars, f, sink, command, command == Select ? SelectList(t, f) : null);
         }
 
         private void RunSql(string sql, ISet<string> vars, Frame f, IResultSink sink, byte command, List<SelectItem> items)
@@ -922,9 +922,10 @@ namespace SqlServerStandIn
 
         /// <summary>
         /// Reads the select list of a SELECT: which columns are expressions without an alias,
-        /// and the types of SCOPE_IDENTITY(), GETDATE() and COUNT(...). Null when it holds a *.
+        /// and the types of a variable, SCOPE_IDENTITY(), GETDATE() and COUNT(...). Null when it
+        /// holds a *.
         /// </summary>
-        private static List<SelectItem> SelectList(List<Token> t)
+        private static List<SelectItem> SelectList(List<Token> t, Frame f)
         {
             int start = ListStart(t);
             var list = new List<SelectItem>();
@@ -944,7 +945,12 @@ namespace SqlServerStandIn
                 int end = aliased ? (before.Is("AS") ? b - 2 : b - 1) : b;
                 var entry = new SelectItem { Unnamed = !aliased && !column };
                 string call = end - a == 3 && t[a + 1].IsSymbol("(") && t[a + 2].IsSymbol(")") ? t[a].Text.ToUpperInvariant() : "";
-                if (call == "SCOPE_IDENTITY" || (end - a == 1 && t[a].Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase)))
+                Variable v;
+                if (end - a == 1 && t[a].Kind == TokenKind.Variable && f.Vars.TryGetValue(t[a].Text, out v))
+                {
+                    entry.Type = v.Type;
+                }
+                else if (call == "SCOPE_IDENTITY" || (end - a == 1 && t[a].Text.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase)))
                 {
                     entry.Type = new SqlType(TypeKind.Decimal, 17, 38, 0);
                 }

@@ -570,7 +570,7 @@ namespace SqlServerStandIn
 
         private static string Now(bool utc)
         {
-            return "strftime('%Y-%m-%d %H:%M:%f', 'now'" + (utc ? ")" : ", 'localtime')");
+            return "(strftime('%Y-%m-%d %H:%M:%f', 'now'" + (utc ? "))" : ", 'localtime'))");
         }
 
         private static string Variable(string name, ISet<string> vars)
