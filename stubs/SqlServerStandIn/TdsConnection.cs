@@ -276,7 +276,8 @@ namespace SqlServerStandIn
                 while (reader.BaseStream.Position < message.Length)
                 {
                     ushort length = reader.ReadUInt16();
-                    string name = length == 0xFFFF ? (reader.ReadUInt16() == 10 ? "sp_executesql" : "system procedure") : Encoding.Unicode.GetString(reader.ReadBytes(length * 2));
+                    ushort id = length == 0xFFFF ? reader.ReadUInt16() : (ushort)0;
+                    string name = length != 0xFFFF ? Encoding.Unicode.GetString(reader.ReadBytes(length * 2)) : id == 10 ? "sp_executesql" : "procedure_id_" + id;
                     int i = 0;
                     names.Add(TSql.ReadName(TSql.Tokenize(name), ref i));
                     reader.ReadUInt16();
