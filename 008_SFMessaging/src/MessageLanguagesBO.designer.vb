@@ -645,6 +645,7 @@ Partial Public Class MessageLanguagesBO
                 End If
             Loop While Me.MoveNext()
         End If
+        Me.CurrentRowIndex = CurRow
 
     End Sub
 
