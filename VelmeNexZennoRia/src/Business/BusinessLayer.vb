@@ -217,7 +217,7 @@ Namespace Business
         End Sub
 
         ''' <summary>
-        ''' Adds a broken rule whose message is given by its message key.
+        ''' Adds a broken rule named by a message key, which stands as its description.
         ''' </summary>
         Protected Sub AddBrokenRuleByKey(ByVal FieldName As String, ByVal ErrorMessageKey As String)
             Me.AddBrokenRule(FieldName, ErrorMessageKey)
