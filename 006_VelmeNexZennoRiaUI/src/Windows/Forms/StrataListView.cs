@@ -5,8 +5,6 @@ using System.Drawing;
 using VelmeNex.ZennoRia.UI.Collections;
 using VelmeNex.ZennoRia.UI.Rendering;
 using VelmeNex.ZennoRia.UI.Rendering.Enums;
-using VelmeNex.ZennoRia.UI.Rendering.TextRendering;
-using VelmeNex.ZennoRia.Business;
 using System.Windows.Forms;
 using System.Drawing.Drawing2D;
 using VelmeNex.ZennoRia.UI.Windows.Forms.EventArgs;
@@ -33,7 +31,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 				bool _GridLineHorizontal = false;
 				int _FooterXOffset = 0;
 				bool _ForceFocusOnMouseEnter = false;
-				StrataSortDirection _GroupAutoSortDirection;
+				StrataSortDirection _GroupAutoSortDirection = StrataSortDirection.Ascending;
 				bool _GroupCollapseButtonHideBackOnNormalStates = false;
 				StrataListGroupRenderStyle _GroupRenderStyle;
 				bool _IsInUpdateBounds = false;
@@ -2126,7 +2124,8 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 									{}
 								this._ColumnFont.Dispose();
 								this._TextFont.Dispose();
-								this._ColumnFont.Dispose();
+								this._FooterFont.Dispose();
+								this._GroupFont.Dispose();
 								this._HeaderFont.Dispose();
 								this._CustomFonts.Clear();
 								this._CustomFonts = null;
@@ -2573,14 +2572,14 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 							{
 								if (columnIndex == 0)
 									{
-										if (item.CheckedState != StrataCheckBoxState.UnChecked)
+										if (item.CheckedState != StrataCheckedState.Unchecked)
 											{
 												_Items.Add(item);
 											}
 									}
 								else
 									{
-										if (item.SubItems[columnIndex - 1].CheckedState != StrataCheckBoxState.UnChecked)
+										if (item.SubItems[columnIndex - 1].CheckedState != StrataCheckedState.Unchecked)
 											{
 												_Items.Add(item);
 											}
