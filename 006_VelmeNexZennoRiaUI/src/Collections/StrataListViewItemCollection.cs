@@ -78,6 +78,31 @@ namespace VelmeNex.ZennoRia.UI.Collections
 			return top + height;
 		}
 
+		/// <summary>
+		/// Puts the rows in the order they are drawn: group by group, each group's rows in their
+		/// present order. A new list takes the place of the old one, so a loop over the old one
+		/// is not broken.
+		/// </summary>
+		private void OrderByGroup(StrataListViewGroupCollection groups)
+		{
+			List<StrataListViewItem> ordered = new List<StrataListViewItem>(this._Items.Count);
+			foreach (StrataListViewGroup group in groups)
+				ordered.AddRange(this._Items.FindAll(delegate(StrataListViewItem item) { return item.Group == group; }));
+			foreach (StrataListViewItem item in this._Items)
+			{
+				if (groups.IndexOf(item.Group) < 0)
+					ordered.Add(item);
+			}
+			for (int index = 0; index < ordered.Count; index++)
+			{
+				if (ordered[index] != this._Items[index])
+				{
+					this._Items = ordered;
+					return;
+				}
+			}
+		}
+
 		#endregion
 
 		#region Public Interface
@@ -133,9 +158,12 @@ namespace VelmeNex.ZennoRia.UI.Collections
 			return this._Items.IndexOf(item);
 		}
 
+		/// <summary>
+		/// True while the group has a row that a search does not hide.
+		/// </summary>
 		public bool IsGroupInUse(StrataListViewGroup group)
 		{
-			return this._Items.Exists(delegate(StrataListViewItem item) { return item.Group == group; });
+			return this._Items.Exists(delegate(StrataListViewItem item) { return item.Group == group && item.IsVisibile; });
 		}
 
 		/// <summary>
@@ -194,7 +222,9 @@ namespace VelmeNex.ZennoRia.UI.Collections
 		/// are shown; otherwise all rows follow each other. A row is itemHeight plus its extra
 		/// height, plus itemHeaderHeight when it has header text, plus its footer height when it
 		/// has footer text; hidden rows and rows of collapsed groups take no height. Rows without
-		/// a group go to the default group while the list is grouped.
+		/// a group go to the default group while the list is grouped. While groups are shown, the
+		/// rows are kept in the order they are drawn, so that indexes, Shift ranges and the arrow
+		/// keys follow the screen.
 		/// </summary>
 		public void UpdateAllItemBounds(int top, int itemHeight, int width, int itemHeaderHeight, Font footerFont, int footerAreaWidth, bool autoSizeFooterText, int itemFooterHeight, int groupHeight, StrataListViewGroupCollection groups, bool showGroups)
 		{
@@ -206,6 +236,8 @@ namespace VelmeNex.ZennoRia.UI.Collections
 					if (item.Group == null)
 						item.SetGroupRaw(groups.DefaultGroup);
 				}
+				if (showGroups)
+					this.OrderByGroup(groups);
 			}
 			using (Bitmap surface = new Bitmap(1, 1))
 			using (Graphics measure = Graphics.FromImage(surface))

@@ -2176,14 +2176,16 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 							this._Groups.IsLoaded = true;
 					}
 				/// <summary>
-				/// Tracks the modifier keys for the selection rules. The flags are updated only by
-				/// key events, so they reflect the keyboard only while this control has focus.
+				/// Tracks the modifier keys for the selection rules, and moves the selection with the
+				/// arrow keys. The flags are updated only by key events, so they reflect the keyboard
+				/// only while this control has focus.
 				/// </summary>
 				protected override void OnKeyDown(KeyEventArgs e)
 					{
 						base.OnKeyDown(e);
 						this._IsCtrlDown = e.Control;
 						this._IsShiftDown = e.Shift;
+						this.ManageKeystroke(e);
 					}
 				/// <summary>
 				/// Releasing any key clears both flags, even if the other modifier is still held.
@@ -2511,9 +2513,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 						int _ComputedScrollValue = 0;
 						if (!this.RenderArea.Contains(_ItemBounds))
 							{
-								_ComputedScrollValue = item.Bounds.Top - (this._ItemHeight * 2);
-								if (_ComputedScrollValue < 0)
-									_ComputedScrollValue *= -1;
+								_ComputedScrollValue = this._VScroll.Value + item.Bounds.Top - this.RenderArea.Top - (this._ItemHeight * 2);
 								if (_ComputedScrollValue > this._VScroll.Maximum - RenderArea.Height)
 									_ComputedScrollValue = this._VScroll.Maximum - RenderArea.Height;
 								if (_ComputedScrollValue < _VScroll.Minimum)

@@ -27,6 +27,17 @@ Namespace UI.Windows.Forms
         End Sub
 
         ''' <summary>
+        ''' The Up and Down keys reach the control's key events instead of moving the focus.
+        ''' </summary>
+        Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+            Select Case keyData And Keys.KeyCode
+                Case Keys.Up, Keys.Down
+                    Return True
+            End Select
+            Return MyBase.IsInputKey(keyData)
+        End Function
+
+        ''' <summary>
         ''' Draws the control through OnStrataPaint, then raises the Paint event.
         ''' </summary>
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
