@@ -247,13 +247,13 @@ namespace VelmeNex.ZennoRia.UI.Collections
 				{
 					bool isShown = isGrouped && showGroups && this.IsGroupInUse(group);
 					group.Bounds = new Rectangle(0, top, width, isShown ? groupHeight : 0);
-					if (!isShown)
+					if (!isGrouped || !showGroups)
 						continue;
-					top += groupHeight;
+					top += group.Bounds.Height;
 					foreach (StrataListViewItem item in this._Items)
 					{
 						if (item.Group == group)
-							top = this.UpdateItemBounds(item, top, group.IsCollapsed, itemHeight, width, itemHeaderHeight, measure, footerFont, footerAreaWidth, autoSizeFooterText, itemFooterHeight);
+							top = this.UpdateItemBounds(item, top, group.IsCollapsed || !isShown, itemHeight, width, itemHeaderHeight, measure, footerFont, footerAreaWidth, autoSizeFooterText, itemFooterHeight);
 					}
 				}
 				if (!isGrouped || !showGroups)
