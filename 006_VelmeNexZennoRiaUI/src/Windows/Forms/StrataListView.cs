@@ -5,8 +5,6 @@ using System.Drawing;
 using VelmeNex.ZennoRia.UI.Collections;
 using VelmeNex.ZennoRia.UI.Rendering;
 using VelmeNex.ZennoRia.UI.Rendering.Enums;
-using VelmeNex.ZennoRia.UI.Rendering.TextRendering;
-using VelmeNex.ZennoRia.Business;
 using System.Windows.Forms;
 using System.Drawing.Drawing2D;
 using VelmeNex.ZennoRia.UI.Windows.Forms.EventArgs;
@@ -33,7 +31,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 				bool _GridLineHorizontal = false;
 				int _FooterXOffset = 0;
 				bool _ForceFocusOnMouseEnter = false;
-				StrataSortDirection _GroupAutoSortDirection;
+				StrataSortDirection _GroupAutoSortDirection = StrataSortDirection.Ascending;
 				bool _GroupCollapseButtonHideBackOnNormalStates = false;
 				StrataListGroupRenderStyle _GroupRenderStyle;
 				bool _IsInUpdateBounds = false;
@@ -2126,7 +2124,8 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 									{}
 								this._ColumnFont.Dispose();
 								this._TextFont.Dispose();
-								this._ColumnFont.Dispose();
+								this._FooterFont.Dispose();
+								this._GroupFont.Dispose();
 								this._HeaderFont.Dispose();
 								this._CustomFonts.Clear();
 								this._CustomFonts = null;
@@ -2177,14 +2176,16 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 							this._Groups.IsLoaded = true;
 					}
 				/// <summary>
-				/// Tracks the modifier keys for the selection rules. The flags are updated only by
-				/// key events, so they reflect the keyboard only while this control has focus.
+				/// Tracks the modifier keys for the selection rules, and moves the selection with the
+				/// arrow keys. The flags are updated only by key events, so they reflect the keyboard
+				/// only while this control has focus.
 				/// </summary>
 				protected override void OnKeyDown(KeyEventArgs e)
 					{
 						base.OnKeyDown(e);
 						this._IsCtrlDown = e.Control;
 						this._IsShiftDown = e.Shift;
+						this.ManageKeystroke(e);
 					}
 				/// <summary>
 				/// Releasing any key clears both flags, even if the other modifier is still held.
@@ -2512,9 +2513,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 						int _ComputedScrollValue = 0;
 						if (!this.RenderArea.Contains(_ItemBounds))
 							{
-								_ComputedScrollValue = item.Bounds.Top - (this._ItemHeight * 2);
-								if (_ComputedScrollValue < 0)
-									_ComputedScrollValue *= -1;
+								_ComputedScrollValue = this._VScroll.Value + item.Bounds.Top - this.RenderArea.Top - (this._ItemHeight * 2);
 								if (_ComputedScrollValue > this._VScroll.Maximum - RenderArea.Height)
 									_ComputedScrollValue = this._VScroll.Maximum - RenderArea.Height;
 								if (_ComputedScrollValue < _VScroll.Minimum)
@@ -2573,14 +2572,14 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 							{
 								if (columnIndex == 0)
 									{
-										if (item.CheckedState != StrataCheckBoxState.UnChecked)
+										if (item.CheckedState != StrataCheckedState.Unchecked)
 											{
 												_Items.Add(item);
 											}
 									}
 								else
 									{
-										if (item.SubItems[columnIndex - 1].CheckedState != StrataCheckBoxState.UnChecked)
+										if (item.SubItems[columnIndex - 1].CheckedState != StrataCheckedState.Unchecked)
 											{
 												_Items.Add(item);
 											}
