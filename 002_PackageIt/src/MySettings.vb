@@ -11,15 +11,15 @@ Partial Friend NotInheritable Class MySettings
             ' Once the instance exists, reads skip the lock entirely.
             If m_Value Is Nothing Then
                 Global.System.Threading.Monitor.Enter(m_SyncObject)
-                ' Checked again after taking the lock, so two threads racing past the first
-                ' check still create only one MySettings.
-                If m_Value Is Nothing Then
-                    Try
+                Try
+                    ' Checked again after taking the lock, so two threads racing past the first
+                    ' check still create only one MySettings.
+                    If m_Value Is Nothing Then
                         m_Value = New MySettings
-                    Finally
-                        Global.System.Threading.Monitor.Exit(m_SyncObject)
-                    End Try
-                End If
+                    End If
+                Finally
+                    Global.System.Threading.Monitor.Exit(m_SyncObject)
+                End Try
             End If
             Return m_Value
         End Get

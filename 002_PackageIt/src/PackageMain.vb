@@ -205,9 +205,6 @@ Public Class PackageMain
         ' Stays True unless password verification is cancelled. True means loading continues.
         Dim CancelOpen As Boolean = True
 
-        'Disable autoinvert sort order
-        _ListViewSorter.ListAutoInvertSortOrder = False
-
         'If no file provided then prompt for it
         '--------------------------------------
         If FileToOpen.Length = 0 Then
@@ -222,18 +219,17 @@ Public Class PackageMain
 
         End If
 
-        'Close currently open file
-        '-------------------------
-        If _PackageFile.IsFileOpen Then _PackageFile.Close()
-
         'Check to see if valid package file
         '----------------------------------
         If Not _PackageFile.IsPackageFile(FileToOpen) Then
-            ' The previously open package was already closed above, so after this return no
-            ' package is open.
+            ' The package open so far stays open and shown.
             MessageForm.ShowMessage("Corrupt Package File", "The specified package file is invalid.  Either the package has been corrupted or is not a actual package file.", "1005", MessageFunction.OKOnly, MessagingIcon.InvalidFile, MessagingSounds.Error_Alert)
             Return
         End If
+
+        'Close currently open file
+        '-------------------------
+        If _PackageFile.IsFileOpen Then _PackageFile.Close()
 
         'Open the new file
         '-----------------
@@ -246,6 +242,10 @@ Public Class PackageMain
             ' Only Cancel aborts the open. Any other result goes on to load the entries.
             If frmVerify.ShowDialog = DialogResult.Cancel Then
                 _PackageFile.Close()
+                Me.lvDetails.Items.Clear()
+                Me.Text = _FormTitle
+                Me.SetToolbarItems()
+                Me.SetStatusBarText("")
                 MessageForm.ShowMessage("Invalid Password", "The specified password was invalid.  The package file is encrypted and may not be viewed without proper authorization.", "1000", MessageFunction.OKOnly, MessagingIcon.Key, MessagingSounds.Error_Alert)
                 CancelOpen = False
             End If
@@ -255,6 +255,9 @@ Public Class PackageMain
 
         'Stop from loading package details
         If Not CancelOpen Then Return
+
+        'Disable autoinvert sort order
+        _ListViewSorter.ListAutoInvertSortOrder = False
 
         LoadPackageFiles()
 
@@ -315,8 +318,8 @@ Public Class PackageMain
             lvi.SubItems.Add(ufi.FileType)
             lvi.SubItems.Add(pfh.FileSize.ToString("n0"))
 
-            ' An empty file stored as zero bytes shows 0% rather than dividing zero by zero.
-            If pfh.FileCompressedSize = 0 AndAlso pfh.FileSize = 0 Then
+            ' An empty file shows 0% rather than dividing by zero.
+            If pfh.FileSize = 0 Then
                 Ratio = 0
             Else
                 ' Ratio is the share of the original size saved by compression. For example,
@@ -655,7 +658,9 @@ Public Class PackageMain
             ' The list is reloaded after adding so the new entries get package indexes in their
             ' Tags.
             _PackageFile.AddFiles(Me.SelectFilesDialog.FileNames)
+            _ListViewSorter.ListAutoInvertSortOrder = False
             Me.LoadPackageFiles()
+            _ListViewSorter.ListAutoInvertSortOrder = True
         End If
 
     End Sub
@@ -707,6 +712,16 @@ Public Class PackageMain
             Me.OpenPackage(My.Application.CommandLineArgs(0))
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Mono's tool strip panel lays out its rows only once the form is visible and then sizes
+    ''' itself for a single row, hiding the toolbar under the menu. Laying it out again here with
+    ''' AutoSize off keeps both rows; on .NET this keeps the height it already has.
+    ''' </summary>
+    Private Sub PackageMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+        Me.tsContainer.TopToolStripPanel.AutoSize = False
+        Me.tsContainer.TopToolStripPanel.PerformLayout()
     End Sub
 
 #End Region

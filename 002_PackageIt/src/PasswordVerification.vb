@@ -22,7 +22,7 @@ Public Class PasswordVerification
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ' The dialog returns OK only after the package accepts the password. A wrong one leaves it
         ' open for another try, and Cancel closes it.
-        If Not _PackageFile.UnlockPackage(txtPassword.Text) Then
+        If Not _PackageFile.UnlockPackage(txtPassword.Text.Trim) Then
             InfoBox.ErrorBox("Invalid Password", "The specified password is invalid.  Please try again.")
             Return
         End If
