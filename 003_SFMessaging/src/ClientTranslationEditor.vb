@@ -36,8 +36,10 @@ Public Class ClientTranslationEditor
 
     Private Sub ClientTranslationEditor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
+        ' The sort keeps entries of the same msg_type together for the grouped list.
+        MessageItemsForTranslations.Sort = "msg_type, msg_pk"
         ' A missing file is ignored, and the form opens with no package.
-        If OpenFileOnLoad.Length > 0 AndAlso IO.File.Exists(OpenFileOnLoad) Then
+        If OpenFileOnLoad.Length > 0 AndAlso System.IO.File.Exists(OpenFileOnLoad) Then
             Me.MessageItemsForTranslations.PackageFile = OpenFileOnLoad
         End If
 
@@ -93,8 +95,6 @@ Public Class ClientTranslationEditor
     Private Sub cmdOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpen.Click
         If Me.OpenPackage.ShowDialog = Windows.Forms.DialogResult.OK Then
             Me.MessageItemsForTranslations.PackageFile = Me.OpenPackage.FileName
-            ' The sort keeps entries of the same msg_type together for the grouped list.
-            MessageItemsForTranslations.Sort = "msg_type, msg_pk"
         End If
     End Sub
 

@@ -22,7 +22,7 @@ namespace StrataExample
 		private StrataListView _List = new StrataListView();
 		private TextBox _SearchText = new TextBox();
 		private ComboBox _SearchColumn = new ComboBox();
-		private Label _Status = new Label();
+		private System.Windows.Forms.Label _Status = new System.Windows.Forms.Label();
 		private ImageList _Images = new ImageList();
 
 		#endregion

@@ -26,6 +26,12 @@ Namespace Business
         Private _SavedRowIndexes As New Stack(Of Integer)
         Private _ParentContainer As ContainerControl
         Private _SynchronizingObject As ISynchronizeInvoke
+        Private _BoundControls As New List(Of IBusinessBindable)
+        ''' <summary>
+        ''' Set while the bound controls are shown the current row, so that their Changed events
+        ''' write nothing back.
+        ''' </summary>
+        Private _UpdatingBoundControls As Boolean = False
 
 #End Region
 
@@ -256,7 +262,20 @@ Namespace Business
             End If
         End Sub
 
+        ''' <summary>
+        ''' Shows the current row in the bound controls, then raises Navigated.
+        ''' </summary>
         Protected Sub OnNavigated()
+            Me._UpdatingBoundControls = True
+            Try
+                For Each control As IBusinessBindable In Me._BoundControls
+                    If Me._CurrentRow IsNot Nothing AndAlso control.BindingField.Length > 0 Then
+                        TypeDescriptor.GetProperties(control)(control.BindingProperty).SetValue(control, TypeDescriptor.GetProperties(Me)(control.BindingField).GetValue(Me))
+                    End If
+                Next
+            Finally
+                Me._UpdatingBoundControls = False
+            End Try
             RaiseEvent Navigated(New NavigatedEventArgs())
         End Sub
 
@@ -274,6 +293,28 @@ Namespace Business
             If Me._SavedRowIndexes.Count > 0 Then
                 Me.NavigateToIndex(Me._SavedRowIndexes.Pop(), RaiseNavigatedEvent)
             End If
+        End Sub
+
+#End Region
+
+#Region " Bound Controls "
+
+        ''' <summary>
+        ''' Binds a control to the business object: from now on each move shows the current row's
+        ''' BindingField in the control's BindingProperty, and each change of that property (its
+        ''' Changed event) is written to the current row.
+        ''' </summary>
+        Public Sub AddToListOfBoundControls(ByVal Control As IBusinessBindable)
+            Me._BoundControls.Add(Control)
+            Control.GetType().GetEvent(Control.BindingProperty & "Changed").AddEventHandler(Control, New EventHandler(AddressOf Me.BoundControl_Changed))
+        End Sub
+
+        Private Sub BoundControl_Changed(ByVal sender As Object, ByVal e As EventArgs)
+            Dim control As IBusinessBindable = CType(sender, IBusinessBindable)
+            If Me._UpdatingBoundControls OrElse Me._CurrentRow Is Nothing OrElse control.BindingField.Length = 0 Then
+                Return
+            End If
+            TypeDescriptor.GetProperties(Me)(control.BindingField).SetValue(Me, TypeDescriptor.GetProperties(control)(control.BindingProperty).GetValue(control))
         End Sub
 
 #End Region

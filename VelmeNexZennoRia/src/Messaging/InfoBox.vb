@@ -4,17 +4,18 @@ Imports System.Windows.Forms
 Namespace Messaging
 
     ''' <summary>
-    ''' A small alert window that floats above the others at the bottom right of the screen without
-    ''' stopping the program; it stays until its OK button or CloseAllAlerts closes it. Alerts open
-    ''' at the same time stack upwards.
+    ''' A small alert window that floats above the others without stopping the program; it stays
+    ''' until its OK button or CloseAllAlerts closes it. By default it opens at the bottom right of
+    ''' the screen, alerts open at the same time stacking upwards; see MessagingCardinalPosition.
     ''' </summary>
     Public Class InfoBox
         Inherits MessageForm
 
         Private Shared _Alerts As New List(Of InfoBox)
+        Private Shared _AlertBoxSettings As New InfoBoxSettings()
 
-        Private Sub New(ByVal Title As String, ByVal Message As String, ByVal Icon As MessagingIcon)
-            MyBase.New(Title, Message, "", MessageFunction.OKOnly, Icon, MessagingSounds.Error_Alert)
+        Private Sub New(ByVal Title As String, ByVal Message As String, ByVal Icon As MessagingIcon, ByVal Sound As MessagingSounds)
+            MyBase.New(Title, Message, "", MessageFunction.OKOnly, Icon, Sound)
             Me.FormBorderStyle = FormBorderStyle.FixedToolWindow
             Me.StartPosition = FormStartPosition.Manual
             Me.TopMost = True
@@ -23,10 +24,36 @@ Namespace Messaging
 #Region " Public Methods "
 
         ''' <summary>
+        ''' The settings the callers of AlertBox pass on.
+        ''' </summary>
+        Public Shared ReadOnly Property AlertBoxSettings() As InfoBoxSettings
+            Get
+                Return _AlertBoxSettings
+            End Get
+        End Property
+
+        ''' <summary>
         ''' Shows an error alert.
         ''' </summary>
         Public Shared Sub ErrorBox(ByVal Title As String, ByVal Message As String)
-            ShowAlert(New InfoBox(Title, Message, MessagingIcon.Error))
+            ShowAlert(New InfoBox(Title, Message, MessagingIcon.Error, MessagingSounds.Error_Alert), Nothing, MessagingCardinalPosition.BottomRight)
+        End Sub
+
+        ''' <summary>
+        ''' Shows an error alert at a position relative to the owner's form, with an image in
+        ''' place of the icon's when one is given.
+        ''' </summary>
+        Public Shared Sub ErrorBox(ByVal Title As String, ByVal Message As String, ByVal Owner As Control, ByVal CustomImage As Image, _
+                                   ByVal Position As MessagingCardinalPosition, ByVal Icon As MessagingIcon)
+            ShowAlert(New InfoBox(Title, Message, Icon, MessagingSounds.Error_Alert), Owner, Position, CustomImage)
+        End Sub
+
+        ''' <summary>
+        ''' Shows an alert that reports success, placed as ErrorBox places it.
+        ''' </summary>
+        Public Shared Sub AlertBox(ByVal Title As String, ByVal Message As String, ByVal Owner As Control, ByVal CustomImage As Image, _
+                                   ByVal Position As MessagingCardinalPosition, ByVal Icon As MessagingIcon)
+            ShowAlert(New InfoBox(Title, Message, Icon, MessagingSounds.Success), Owner, Position, CustomImage)
         End Sub
 
         ''' <summary>
@@ -42,16 +69,31 @@ Namespace Messaging
 
 #Region " Private Members "
 
-        Private Shared Sub ShowAlert(ByVal Box As InfoBox)
+        Private Shared Sub ShowAlert(ByVal Box As InfoBox, ByVal Owner As Control, ByVal Position As MessagingCardinalPosition, Optional ByVal CustomImage As Image = Nothing)
             Dim area As Rectangle = Screen.PrimaryScreen.WorkingArea
             Dim top As Integer = area.Bottom
-            For Each open As InfoBox In _Alerts
-                top = Math.Min(top, open.Top)
-            Next
-            Box.Location = New Point(area.Right - Box.Width - 8, top - Box.Height - 8)
+            If CustomImage IsNot Nothing Then
+                Box.Controls.OfType(Of PictureBox)().First().Image = CustomImage
+            End If
+            If Position = MessagingCardinalPosition.InsideFormTop AndAlso Owner IsNot Nothing Then
+                Box.Location = InsideFormTop(Owner.FindForm(), Box.Size)
+            Else
+                For Each open As InfoBox In _Alerts
+                    top = Math.Min(top, open.Top)
+                Next
+                Box.Location = New Point(area.Right - Box.Width - 8, top - Box.Height - 8)
+            End If
             _Alerts.Add(Box)
             Box.Show()
         End Sub
+
+        ''' <summary>
+        ''' Where a window of the size goes to stand centred inside the top of the form, below
+        ''' its title bar.
+        ''' </summary>
+        Friend Shared Function InsideFormTop(ByVal Owner As Form, ByVal Size As Size) As Point
+            Return New Point(Owner.Left + (Owner.Width - Size.Width) \ 2, Owner.PointToScreen(Point.Empty).Y + 8)
+        End Function
 
         Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
             _Alerts.Remove(Me)
@@ -59,6 +101,24 @@ Namespace Messaging
         End Sub
 
 #End Region
+
+    End Class
+
+    ''' <summary>
+    ''' How a kind of alert is shown.
+    ''' </summary>
+    Public Class InfoBoxSettings
+
+        Private _CardinalPosition As MessagingCardinalPosition = MessagingCardinalPosition.BottomRight
+
+        Public Property CardinalPosition() As MessagingCardinalPosition
+            Get
+                Return Me._CardinalPosition
+            End Get
+            Set(ByVal value As MessagingCardinalPosition)
+                Me._CardinalPosition = value
+            End Set
+        End Property
 
     End Class
 

@@ -7,7 +7,8 @@ Namespace Messaging
     ''' <summary>
     ''' A message window: an icon, the message, its code and the buttons of a MessageFunction.
     ''' ShowMessage shows it modally and returns the button pressed; closing the window counts as
-    ''' the last button (No for YesNo).
+    ''' the last button (No for YesNo, Cancel for OKCancel). ShowMessageByKey takes the message
+    ''' from the message data.
     ''' </summary>
     Public Class MessageForm
         Inherits Form
@@ -51,6 +52,9 @@ Namespace Messaging
                 Case MessageFunction.YesNo
                     Me.AddButton("&No", MessageFunctionType.No)
                     Me.AddButton("&Yes", MessageFunctionType.Yes)
+                Case MessageFunction.OKCancel
+                    Me.AddButton("Cancel", MessageFunctionType.Cancel)
+                    Me.AddButton("OK", MessageFunctionType.OK)
                 Case Else
                     Me.AddButton("OK", MessageFunctionType.OK)
             End Select
@@ -86,6 +90,22 @@ Namespace Messaging
                 frm.ShowDialog()
                 Return frm._Result
             End Using
+        End Function
+
+        ''' <summary>
+        ''' Shows the message of a key, its title and text formatted with the arguments ({0} is
+        ''' the first), and returns the button pressed. The message comes from the message data
+        ''' file Messages.xml in Localization.MessageXmlPath, in the language
+        ''' Localization.MessageLocaleID, or in the first language the file has for the key.
+        ''' </summary>
+        Public Shared Function ShowMessageByKey(ByVal Key As String, ByVal ParamArray Args() As Object) As MessageFunctionType
+            Dim messages As List(Of XElement) = XDocument.Load(UI.Localization.MessageXmlPath & "Messages.xml").Root.Elements("Message").Where(Function(m) CStr(m.Attribute("key")) = Key).ToList()
+            Dim message As XElement = If(messages.FirstOrDefault(Function(m) CInt(m.Attribute("language")) = UI.Localization.MessageLocaleID), messages.First())
+
+            Return ShowMessage(String.Format(CStr(message.Attribute("title")), Args), String.Format(message.Value.Trim(), Args), CStr(message.Attribute("event")), _
+                               CType([Enum].Parse(GetType(MessageFunction), CStr(message.Attribute("function"))), MessageFunction), _
+                               CType([Enum].Parse(GetType(MessagingIcon), CStr(message.Attribute("icon"))), MessagingIcon), _
+                               CType([Enum].Parse(GetType(MessagingSounds), CStr(message.Attribute("sound"))), MessagingSounds))
         End Function
 
 #End Region

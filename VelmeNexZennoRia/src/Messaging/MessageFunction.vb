@@ -7,6 +7,7 @@ Namespace Messaging
         OKOnly = 1
         AcknowledgeOK = 2
         YesNo = 3
+        OKCancel = 4
     End Enum
 
 End Namespace

@@ -19,6 +19,14 @@ Namespace Tools
             Return path
         End Function
 
+        ''' <summary>
+        ''' Puts a space between a lower-case letter and the capital after it: "TextValue" gives
+        ''' "Text Value".
+        ''' </summary>
+        Public Shared Function SplitAtCaps(ByVal Text As String) As String
+            Return System.Text.RegularExpressions.Regex.Replace(Text, "(\p{Ll})(\p{Lu})", "$1 $2")
+        End Function
+
     End Class
 
     ''' <summary>
