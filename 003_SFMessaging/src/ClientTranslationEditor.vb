@@ -36,10 +36,9 @@ Public Class ClientTranslationEditor
 
     Private Sub ClientTranslationEditor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        ' The sort keeps entries of the same msg_type together for the grouped list.
-        MessageItemsForTranslations.Sort = "msg_type, msg_pk"
         ' A missing file is ignored, and the form opens with no package.
         If OpenFileOnLoad.Length > 0 AndAlso System.IO.File.Exists(OpenFileOnLoad) Then
+            MessageItemsForTranslations.Sort = "msg_type, msg_pk"
             Me.MessageItemsForTranslations.PackageFile = OpenFileOnLoad
         End If
 
@@ -94,6 +93,8 @@ Public Class ClientTranslationEditor
 
     Private Sub cmdOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOpen.Click
         If Me.OpenPackage.ShowDialog = Windows.Forms.DialogResult.OK Then
+            ' The sort keeps entries of the same msg_type together for the grouped list.
+            MessageItemsForTranslations.Sort = "msg_type, msg_pk"
             Me.MessageItemsForTranslations.PackageFile = Me.OpenPackage.FileName
         End If
     End Sub

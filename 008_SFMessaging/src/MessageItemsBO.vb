@@ -1244,6 +1244,7 @@ Public Sub FillAll(ByVal MessageProjectPK As Integer, ByVal ItemType As MessageI
 		' An empty array returns an empty dictionary without querying the database.
 		If MessagePrimaryKeys.Length > 0 Then
 			whereClause.CommandText = "SELECT msg_pk, msg_key, msg_type, msg_title, msg_text FROM messageitems WHERE "
+			MessagePrimaryKeys = MessagePrimaryKeys.Distinct().ToArray()
 			For Each itm In MessagePrimaryKeys
 				' Each key gets its own parameter, named after its value. Keys {3, 7} produce
 				' "(msg_pk = @msg_pk3) OR (msg_pk = @msg_pk7)".
@@ -1251,7 +1252,7 @@ Public Sub FillAll(ByVal MessageProjectPK As Integer, ByVal ItemType As MessageI
 				whereClause.Parameters.Add("@msg_pk" & itm.ToString, SqlDbType.Int)
 				whereClause.Parameters("@msg_pk" & itm.ToString).Value = itm
 				' The separator is omitted by comparing the key's value with the last array
-				' element, not by position. Keys are therefore expected to appear only once.
+				' element; the keys were made distinct above, so only the last key matches.
 				If itm <> MessagePrimaryKeys(MessagePrimaryKeys.Length - 1) Then
 					whereClause.CommandText += " OR "
 				End If

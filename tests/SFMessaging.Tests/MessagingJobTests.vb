@@ -199,6 +199,7 @@ Public Class MessagingJobTests
             Assert.Equal("Hello world", messages(keys(0)).Text.Trim())
             Assert.Equal("Greeting", messages(keys(0)).Title)
             Assert.Equal("Size", messages(keys(2)).Text)
+            Assert.Equal(2, items.GetAllMessagesAndTitles({keys(2), keys(0), keys(2)}).Count)
 
             Dim totals As DataTable = MessageItemsBO.GetItemTotalsByProject(projectPK)
             Assert.Equal(2, totals.Rows.Count)

@@ -7,8 +7,8 @@ Namespace Messaging
     ''' <summary>
     ''' A small "please wait" window without borders, shown while the program works: a title and a
     ''' message, placed by WaitWindowLocation on the form of SynchronizingObject (or on the screen
-    ''' with ShowInScreen). ShowWaitWindow paints it at once, so it shows during work that keeps
-    ''' the program's thread busy.
+    ''' with ShowInScreen). ShowWaitWindow lets it paint at once, so it shows during work that
+    ''' keeps the program's thread busy.
     ''' </summary>
     Public Class WaitWindow
         Inherits Component
@@ -94,7 +94,8 @@ Namespace Messaging
                     Me._Window.Location = New Point(owner.Right - Me._Window.Width - 8, owner.Bottom - Me._Window.Height - 8)
                 End If
             End If
-            Me._Window.Refresh()
+            ' The window is mapped and painted before the caller's work holds the thread.
+            System.Windows.Forms.Application.DoEvents()
         End Sub
 
         Public Sub HideWaitWindow()

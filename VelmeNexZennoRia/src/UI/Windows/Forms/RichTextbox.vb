@@ -77,6 +77,11 @@ Namespace UI.Windows.Forms
                 Return MyBase.Rtf
             End Get
             Set(ByVal value As String)
+                ' Mono drops the formatting of a box whose window is made after its RTF was set
+                ' (a box on a hidden panel), so the window is made first.
+                If Not Me.IsHandleCreated Then
+                    Me.CreateHandle()
+                End If
                 If value.StartsWith("{\rtf") Then
                     MyBase.Rtf = value
                     ' Mono raises no TextChanged when the RTF is set.
