@@ -159,7 +159,8 @@ namespace SqlServerStandIn
         {
             var connection = new SqliteConnection("Data Source=" + path);
             connection.Open();
-            using (var command = new SqliteCommand("PRAGMA foreign_keys = ON; PRAGMA busy_timeout = 10000; CREATE TABLE IF NOT EXISTS __procedures (name TEXT PRIMARY KEY COLLATE NOCASE, definition TEXT)", connection))
+            using (var command = new SqliteCommand("PRAGMA foreign_keys = ON; PRAGMA busy_timeout = 10000; CREATE TABLE IF NOT EXISTS __procedures (name TEXT PRIMARY KEY COLLATE NOCASE, definition TEXT); "
+                + "CREATE TABLE IF NOT EXISTS __definitions (type TEXT, name TEXT COLLATE NOCASE, definition TEXT, PRIMARY KEY (type, name))", connection))
             {
                 command.ExecuteNonQuery();
             }
@@ -426,6 +427,10 @@ namespace SqlServerStandIn
 
         private void Execute(Statement s, Frame f, IResultSink sink)
         {
+            if (s.Tokens != null)
+            {
+                Catalog.Prepare(s.Tokens, () => this.Connection, _DataFolder, _Database);
+            }
             if (s.Kind == StatementKind.Block)
             {
                 this.Run(s.Body, f, sink);
@@ -540,8 +545,10 @@ namespace SqlServerStandIn
         }
 
         /// <summary>
-        /// CREATE/ALTER DATABASE, TABLE and PROCEDURE; ALTER TABLE ADD of a column. Constraints
-        /// added or checked by ALTER TABLE are not kept (SQLite keeps them in CREATE TABLE only).
+        /// CREATE/ALTER DATABASE, TABLE, PROCEDURE and FUNCTION, CREATE VIEW and INDEX; ALTER TABLE
+        /// ADD of a column. Constraints added or checked by ALTER TABLE are not kept (SQLite keeps
+        /// them in CREATE TABLE only). The T-SQL of tables, indexes, views and functions is kept
+        /// in __definitions for the catalog views (Catalog.cs); functions are kept, not run.
         /// </summary>
         private void CreateOrAlter(Statement s, Frame f, IResultSink sink)
         {
@@ -575,6 +582,20 @@ namespace SqlServerStandIn
                     CreateDatabase(_DataFolder, name);
                 }
             }
+            else if (what.Is("FUNCTION"))
+            {
+                string name = TSql.ReadName(t, ref i);
+                bool exists = this.Scalar("SELECT COUNT(*) FROM __definitions WHERE type = 'FN' AND name = @p0", name).Equals(1L);
+                if (exists && create && !orAlter)
+                {
+                    throw new SqlError("There is already an object named '" + name + "' in the database.", 2714);
+                }
+                if (!exists && !create)
+                {
+                    throw new SqlError("Cannot find the object '" + name + "'.", 3701);
+                }
+                this.Keep("FN", name, s.Source.Substring(t[0].Pos));
+            }
             else if (what.Is("TABLE") && create)
             {
                 List<string> sql = TSql.CreateTable(t, f);
@@ -583,6 +604,13 @@ namespace SqlServerStandIn
                 {
                     this.NonQuery(sql[n]);
                 }
+                this.Keep("U", TSql.ReadName(t, ref i), Text(s));
+            }
+            else if (create && (what.Is("VIEW") || what.Is("INDEX") || what.Is("UNIQUE") || what.Is("CLUSTERED") || what.Is("NONCLUSTERED")))
+            {
+                this.Query(t, f, sink, 0);
+                i = t.FindIndex(k => k.Is("VIEW") || k.Is("INDEX")) + 1;
+                this.Keep(what.Is("VIEW") ? "V" : "IX", TSql.ReadName(t, ref i), what.Is("VIEW") ? s.Source.Substring(t[0].Pos) : Text(s));
             }
             else if (what.Is("TABLE"))
             {
@@ -634,6 +662,14 @@ namespace SqlServerStandIn
                 }
                 while (i < t.Count && t[i++].IsSymbol(","));
             }
+            else if (what.Is("FUNCTION"))
+            {
+                string name = TSql.ReadName(t, ref i);
+                if (this.NonQuery("DELETE FROM __definitions WHERE type = 'FN' AND name = @p0", name) == 0 && !ifExists)
+                {
+                    throw new SqlError("Cannot drop the function '" + name + "', because it does not exist or you do not have permission.", 3701);
+                }
+            }
             else if (what.Is("INDEX"))
             {
                 // DROP INDEX table.index and DROP INDEX index ON table: SQLite names the index alone.
@@ -644,6 +680,25 @@ namespace SqlServerStandIn
             {
                 this.Query(t, f, sink, 0);
             }
+        }
+
+        /// <summary>
+        /// Keeps the T-SQL definition of a table, index, view or function.
+        /// </summary>
+        private void Keep(string type, string name, string definition)
+        {
+            this.NonQuery("INSERT OR REPLACE INTO __definitions (type, name, definition) VALUES (@p0, @p1, @p2)", type, name, definition);
+        }
+
+        /// <summary>
+        /// The source text of a statement, from its first token to the end of its last.
+        /// </summary>
+        private static string Text(Statement s)
+        {
+            Token last = s.Tokens[s.Tokens.Count - 1];
+            List<Token> rest = TSql.Tokenize(s.Source.Substring(last.Pos));
+            int end = rest.Count > 1 ? last.Pos + rest[1].Pos : s.Source.Length;
+            return s.Source.Substring(s.Tokens[0].Pos, end - s.Tokens[0].Pos).Trim();
         }
 
         /// <summary>
