@@ -13,7 +13,9 @@ fi
 
 # The SQL Server stand-in serves the tests that need a database: port 14330 (SQL_STANDIN_PORT for
 # the tests), a fresh temporary data folder, the ZennoRia schema run first, stopped when the tests are done.
+# It is also the one server that the SMO stand-in lists (SMO_SQL_SERVERS).
 export SQL_STANDIN_PORT=${SQL_STANDIN_PORT:-14330}
+export SMO_SQL_SERVERS=127.0.0.1,$SQL_STANDIN_PORT
 standin=$(mktemp -d)
 mono stubs/SqlServerStandIn/bin/Release/net48/SqlServerStandIn.exe -p "$SQL_STANDIN_PORT" -d "$standin/data" -i VelmeNexZennoRia/src/Data/ZennoRia.sql > "$standin/log" 2>&1 &
 standin_pid=$!
