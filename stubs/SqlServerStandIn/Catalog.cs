@@ -420,6 +420,7 @@ namespace SqlServerStandIn
             var master = this.Query("SELECT type, name, tbl_name, sql FROM sqlite_master WHERE name NOT LIKE 'sqlite%' AND name NOT LIKE '\\_\\_%' ESCAPE '\\'");
             var tables = new Dictionary<string, TableDef>(StringComparer.OrdinalIgnoreCase);
             var columns = new Dictionary<string, List<object[]>>(StringComparer.OrdinalIgnoreCase);
+            var views = new HashSet<string>(StringComparer.OrdinalIgnoreCase);
             foreach (object[] row in master.Where(r => r[0].Equals("table") || r[0].Equals("view")))
             {
                 string name = (string)row[1];
@@ -429,6 +430,7 @@ namespace SqlServerStandIn
                 this.Add("objects", Id(name), name, 1, 0, table ? "U" : "V", false);
                 if (!table)
                 {
+                    views.Add(name);
                     this.Add("sql_modules", Id(name), definition ?? (string)row[3], true, true);
                 }
                 TableDef def = table && definition != null ? ParseTable(definition) : new TableDef();
@@ -445,7 +447,7 @@ namespace SqlServerStandIn
                     def.Keys.Add(ParseIndex(definition));
                 }
             }
-            foreach (KeyValuePair<string, TableDef> table in tables)
+            foreach (KeyValuePair<string, TableDef> table in tables.Where(d => !views.Contains(d.Key)))
             {
                 this.Keys(table.Key, table.Value, columns[table.Key]);
                 int n = 0;
