@@ -1,7 +1,7 @@
 Public Class BrowseSQLServers
 
     Private _SelectedSQLServer As String = ""
-    Private _Servers As List(Of String)
+    Private _Servers As List(Of DBEngine.SQL.SQLServerInfo)
 
     Public ReadOnly Property SelectedSQLServer() As String
         Get
@@ -13,8 +13,8 @@ Public Class BrowseSQLServers
         ' Clearing also removes the "Loading servers..." placeholder added on load.
         Me.cboSQLServers.Items.Clear()
 
-        For Each strServer As String In _Servers
-            Me.cboSQLServers.Items.Add(strServer)
+        For Each Server As DBEngine.SQL.SQLServerInfo In _Servers
+            Me.cboSQLServers.Items.Add(Server.Name)
         Next
 
         If cboSQLServers.Items.Count > 0 Then

@@ -117,7 +117,7 @@ Partial Public Class ImportDatabaseWizard
     ''' then must check for Nothing.
     ''' </summary>
     Private _SQLServers As List(Of SQLServerInfo)
-    Private _SQLSchema As New InternalServerSchema
+    Private _SQLSchema As New DBEngine.SQL.SQLServerSchema
     Private _DatabaseType As New DatabaseType
     Private _ProfilePK As Integer
     ''' <summary>
