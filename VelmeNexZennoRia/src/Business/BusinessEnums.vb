@@ -26,3 +26,33 @@ Namespace Business
     End Enum
 
 End Namespace
+
+Namespace Business
+
+    ''' <summary>
+    ''' Which rows Undo takes back to how they were last filled or saved. The parts name the
+    ''' current row two ways, so Current and CurrentRowOnly are one value.
+    ''' </summary>
+    Public Enum BusinessUndoType As Integer
+        ''' <summary>The current row only; a row not yet saved is dropped.</summary>
+        CurrentRowOnly = 0
+        Current = 0
+        ''' <summary>Every row.</summary>
+        AllRows = 1
+    End Enum
+
+    ''' <summary>
+    ''' What a form does when it closes with unsaved changes (UnsavedChangesExistEventArgs). The
+    ''' parts name cancelling two ways, so Cancel and CancelSelected are one value.
+    ''' </summary>
+    Public Enum ExitStatus As Integer
+        ''' <summary>Save the changes, then close.</summary>
+        SaveChanges = 0
+        ''' <summary>Close and leave the changes unsaved.</summary>
+        IgnoreChanges = 1
+        ''' <summary>Stay open.</summary>
+        Cancel = 2
+        CancelSelected = 2
+    End Enum
+
+End Namespace

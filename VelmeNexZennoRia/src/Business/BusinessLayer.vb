@@ -27,6 +27,23 @@ Namespace Business
         ''' New rows get negative integer keys until Save reads the identity the database gives them.
         ''' </summary>
         Private _NextProvisionalKey As Integer = -1
+        ''' <summary>
+        ''' The key each row saved under a provisional key got, by provisional key.
+        ''' </summary>
+        Private _PostSavePrimaryKeys As New Dictionary(Of Object, Object)
+        Private _ParentBusinessObject As BusinessLayer
+        ''' <summary>
+        ''' The business objects whose rows refer to this object's rows, with the key field of this
+        ''' object they refer to; Save carries a new row's key into them.
+        ''' </summary>
+        Private _ForeignKeys As New List(Of KeyValuePair(Of BusinessLayer, String))
+        Private _SkipRulesCheck As Boolean = False
+        Private _ManageUIReadOnlyState As Boolean = True
+        Private _IsEditing As Boolean = False
+        Private _InsertUsingStoredProcedure As Boolean = False
+        Private _UpdateUsingStoredProcedure As Boolean = False
+        Private _DeleteUsingStoredProcedure As Boolean = False
+        Private _RowVersionOrTimestampColumn As String = ""
 
 #End Region
 
@@ -51,6 +68,12 @@ Namespace Business
         ''' Raised by GetFieldPermission; handlers narrow the permission of the field.
         ''' </summary>
         Public Event CheckFieldSecurity(ByVal sender As Object, ByVal e As CheckFieldSecurityEventArgsBase)
+
+        ''' <summary>
+        ''' Raised by Save after the rules were checked, on the thread of SynchronizingObject;
+        ''' handlers may set IgnoreRulesAndForceSave.
+        ''' </summary>
+        Public Event BusinessRulesChecked(ByVal e As BusinessRulesCheckedEventArgs)
 
 #End Region
 
@@ -140,6 +163,127 @@ Namespace Business
         End Property
 
         ''' <summary>
+        ''' The business object this one is a child of: a new row takes its foreign key (the first
+        ''' of ParentRelationship) from the parent's current row, and the parent's Save carries the
+        ''' key a new parent row gets into this object's rows.
+        ''' </summary>
+        <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+        Public Property ParentBusinessObject() As BusinessLayer
+            Get
+                Return Me._ParentBusinessObject
+            End Get
+            Set(ByVal value As BusinessLayer)
+                If Me._ParentBusinessObject IsNot Nothing Then
+                    Me.UnregisterForeignKey(Me._ParentBusinessObject)
+                End If
+                Me._ParentBusinessObject = value
+                If value IsNot Nothing Then
+                    Me.RegisterForeignKey(value, value.PrimaryKeyFields(0))
+                End If
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' True to save without checking required fields and business rules.
+        ''' </summary>
+        Public Property SkipRulesCheck() As Boolean
+            Get
+                Return Me._SkipRulesCheck
+            End Get
+            Set(ByVal value As Boolean)
+                Me._SkipRulesCheck = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' True when the form keeps the controls bound to this object read-only unless the object
+        ''' is being edited (see IsEditing).
+        ''' </summary>
+        Public Property ManageUIReadOnlyState() As Boolean
+            Get
+                Return Me._ManageUIReadOnlyState
+            End Get
+            Set(ByVal value As Boolean)
+                Me._ManageUIReadOnlyState = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' True after Add or Edit, until the rows are saved or all undone.
+        ''' </summary>
+        <Browsable(False)> _
+        Public ReadOnly Property IsEditing() As Boolean
+            Get
+                Return Me._IsEditing
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' True to insert rows through the stored procedure [schema].[table_Insert], which takes
+        ''' every field and gives the identity key and the RowVersionOrTimestampColumn back as
+        ''' output parameters.
+        ''' </summary>
+        Public Property InsertUsingStoredProcedure() As Boolean
+            Get
+                Return Me._InsertUsingStoredProcedure
+            End Get
+            Set(ByVal value As Boolean)
+                Me._InsertUsingStoredProcedure = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' True to update rows through [schema].[table_Update], which takes every field (the
+        ''' RowVersionOrTimestampColumn as read, given back as saved).
+        ''' </summary>
+        Public Property UpdateUsingStoredProcedure() As Boolean
+            Get
+                Return Me._UpdateUsingStoredProcedure
+            End Get
+            Set(ByVal value As Boolean)
+                Me._UpdateUsingStoredProcedure = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' True to delete rows through [schema].[table_Delete], which takes the primary key fields
+        ''' and the RowVersionOrTimestampColumn.
+        ''' </summary>
+        Public Property DeleteUsingStoredProcedure() As Boolean
+            Get
+                Return Me._DeleteUsingStoredProcedure
+            End Get
+            Set(ByVal value As Boolean)
+                Me._DeleteUsingStoredProcedure = value
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' The field the database changes on each save, that the concurrency check compares.
+        ''' </summary>
+        Public Property RowVersionOrTimestampColumn() As String
+            Get
+                Return Me._RowVersionOrTimestampColumn
+            End Get
+            Set(ByVal value As String)
+                Me._RowVersionOrTimestampColumn = If(value, "")
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' A field of the current row.
+        ''' </summary>
+        <Browsable(False)> _
+        Default Public Property Item(ByVal FieldName As String) As Object
+            Get
+                Return Me.CurrentRow(FieldName)
+            End Get
+            Set(ByVal value As Object)
+                Me.CurrentRow(FieldName) = value
+            End Set
+        End Property
+
+        ''' <summary>
         ''' The rules the last Save found broken.
         ''' </summary>
         <Browsable(False)> _
@@ -176,12 +320,72 @@ Namespace Business
                     Me._NextProvisionalKey -= 1
                 End If
             Next
+            If Me._ParentBusinessObject IsNot Nothing AndAlso Me.ParentRelationship IsNot Nothing AndAlso Me._ParentBusinessObject.CurrentRowOrNothing IsNot Nothing Then
+                row(Me.ParentRelationship.ForeignKeyField(0)) = Me._ParentBusinessObject.CurrentRow(Me._ParentBusinessObject.PrimaryKeyFields(0))
+            End If
 
             table.Rows.Add(row)
             Me.NavigateToRow(row, False)
             RaiseEvent SetDefaultValues()
             Me.OnNavigated()
         End Sub
+
+        ''' <summary>
+        ''' Adds a row (NewRow) for the user to fill in; the object is being edited from now on.
+        ''' </summary>
+        Public Sub Add()
+            Me.NewRow()
+            Me._IsEditing = True
+        End Sub
+
+        ''' <summary>
+        ''' Starts editing the current rows; Undo takes them back.
+        ''' </summary>
+        Public Sub Edit()
+            Me._IsEditing = True
+        End Sub
+
+        ''' <summary>
+        ''' Takes the current row, or every row, back to how it was last filled or saved; a row
+        ''' not yet saved is dropped.
+        ''' </summary>
+        Public Function Undo(ByVal UndoType As BusinessUndoType) As SaveUndoResult
+            Dim index As Integer = Math.Max(Me.CurrentRowIndex, 0)
+
+            If UndoType = BusinessUndoType.AllRows Then
+                Me.CurrentDataTable.RejectChanges()
+                Me._IsEditing = False
+            ElseIf Me.CurrentRowOrNothing IsNot Nothing Then
+                Me.CurrentRow.RejectChanges()
+            End If
+            If Not Me.NavigateToIndex(Math.Min(index, Me.Count - 1), True) Then
+                Me.NavigateToRow(Nothing, True)
+            End If
+            Return SaveUndoResult.Success
+        End Function
+
+        ''' <summary>
+        ''' The rows one at a time: each step makes the next row of the view current and gives the
+        ''' business object itself.
+        ''' </summary>
+        Public Iterator Function GetEnumerable() As IEnumerable(Of BusinessLayer)
+            Dim rows As New List(Of DataRow)
+            For Each rowView As DataRowView In Me.CurrentDataTable.DefaultView
+                rows.Add(rowView.Row)
+            Next
+            For Each row As DataRow In rows
+                Me.NavigateToRow(row, True)
+                Yield Me
+            Next
+        End Function
+
+        ''' <summary>
+        ''' Makes current the row whose (first) primary key field holds the value. Returns False
+        ''' when the view shows no such row.
+        ''' </summary>
+        Public Function SeekToPrimaryKey(ByVal PrimaryKey As Object) As Boolean
+            Return Me.NavigateToPrimaryKey(PrimaryKey)
+        End Function
 
         ''' <summary>
         ''' Makes current the row whose (first) primary key field holds the value. Returns False
@@ -239,17 +443,58 @@ Namespace Business
             Next
             For Each row As DataRow In rows
                 Me.NavigateToRow(row, False)
-                For Each field As RequiredField In Me.RequiredFields
-                    If IsEmptyValue(row(field.FieldName)) Then
-                        Me.AddBrokenRule(field.FieldName, "A value is required.")
-                    End If
-                Next
-                RaiseEvent CheckRulesOnCurrentRow(New CheckRulesEventArgs())
+                Me.CheckCurrentRow()
             Next
             Me.NavigateToRow(previousRow, False)
 
             Return Me._BrokenRules.Count = 0
         End Function
+
+        Private Sub CheckCurrentRow()
+            For Each field As RequiredField In Me.RequiredFields
+                If IsEmptyValue(Me.CurrentRow(field.FieldName)) Then
+                    Me.AddBrokenRule(field.FieldName, "A value is required.")
+                End If
+            Next
+            RaiseEvent CheckRulesOnCurrentRow(New CheckRulesEventArgs())
+        End Sub
+
+        ''' <summary>
+        ''' Checks the current row alone, as Save would. Returns True when no rule is broken;
+        ''' BrokenRules holds those that are.
+        ''' </summary>
+        Public Function CheckRulesOnRow() As Boolean
+            Me._BrokenRules.Clear()
+            Me.CheckCurrentRow()
+            Return Me._BrokenRules.Count = 0
+        End Function
+
+        ''' <summary>
+        ''' The description a field's property carries, or the field name when it has none.
+        ''' </summary>
+        Public Function GetFieldDescription(ByVal FieldName As String) As String
+            Dim fieldProperty As Reflection.PropertyInfo = Me.GetType().GetProperty(FieldName)
+            If fieldProperty IsNot Nothing Then
+                For Each attribute As DescriptionAttribute In fieldProperty.GetCustomAttributes(GetType(DescriptionAttribute), True)
+                    If attribute.Description.Length > 0 Then
+                        Return attribute.Description
+                    End If
+                Next
+            End If
+            Return FieldName
+        End Function
+
+        ''' <summary>
+        ''' Raises BusinessRulesChecked, through SynchronizingObject when Save runs on another
+        ''' thread.
+        ''' </summary>
+        Private Sub OnBusinessRulesChecked(ByVal e As BusinessRulesCheckedEventArgs)
+            If Me.SynchronizingObject IsNot Nothing AndAlso Me.SynchronizingObject.InvokeRequired Then
+                Me.SynchronizingObject.Invoke(New Action(Of BusinessRulesCheckedEventArgs)(AddressOf Me.OnBusinessRulesChecked), New Object() {e})
+            Else
+                RaiseEvent BusinessRulesChecked(e)
+            End If
+        End Sub
 
         ''' <summary>
         ''' NULL, blank text and a numeric zero count as no value.
@@ -272,19 +517,28 @@ Namespace Business
 #Region " Save "
 
         ''' <summary>
-        ''' Raises BeforeSave, checks the rules of the added and changed rows, then writes the
-        ''' deleted, added and changed rows to the database, in that order, each row accepted as
-        ''' soon as it is written. An added row's provisional key is replaced by its identity.
+        ''' Raises BeforeSave, checks the rules of the added and changed rows (unless
+        ''' SkipRulesCheck) and raises BusinessRulesChecked, then writes the deleted, added and
+        ''' changed rows to the database, in that order, each row accepted as soon as it is
+        ''' written. An added row's provisional key is replaced by its identity, here and in the
+        ''' rows of the business objects that refer to it (see RegisterForeignKey).
         ''' </summary>
         Public Overridable Function Save() As SaveUndoResult
             Dim rows As New List(Of DataRow)
+            Dim rulesChecked As BusinessRulesCheckedEventArgs
 
             If Not Me.IsDirty Then
+                Me._IsEditing = False
                 Return SaveUndoResult.Success
             End If
             RaiseEvent BeforeSave(New BeforeSaveUndoEventArgs())
-            If Not Me.CheckRules() Then
-                Return SaveUndoResult.FailedBrokenRules
+            If Not Me.SkipRulesCheck Then
+                Me.CheckRules()
+                rulesChecked = New BusinessRulesCheckedEventArgs(Me, Me._BrokenRules)
+                Me.OnBusinessRulesChecked(rulesChecked)
+                If Me._BrokenRules.Count > 0 AndAlso Not rulesChecked.IgnoreRulesAndForceSave Then
+                    Return SaveUndoResult.FailedBrokenRules
+                End If
             End If
 
             For Each row As DataRow In Me.CurrentDataTable.Rows
@@ -312,34 +566,130 @@ Namespace Business
                     row.AcceptChanges()
                 Next
             End Using
+            Me._IsEditing = False
             Return SaveUndoResult.Success
         End Function
+
+        ''' <summary>
+        ''' The key the row that held a provisional key got when it was saved; Nothing when no row
+        ''' of this object was saved under that key.
+        ''' </summary>
+        Public Function GetPostSavePrimaryKeyValue(ByVal ProvisionalKey As Object) As Object
+            Dim value As Object = Nothing
+            If ProvisionalKey IsNot Nothing AndAlso Me._PostSavePrimaryKeys.TryGetValue(ProvisionalKey, value) Then
+                Return value
+            End If
+            Return Nothing
+        End Function
+
+        ''' <summary>
+        ''' Has the parent's Save carry the key each of its new rows gets (its ParentKeyField) into
+        ''' this object's rows that hold the row's provisional key (see GetForeignKeyFields).
+        ''' </summary>
+        Public Sub RegisterForeignKey(ByVal Parent As BusinessLayer, ByVal ParentKeyField As String)
+            Parent._ForeignKeys.Add(New KeyValuePair(Of BusinessLayer, String)(Me, ParentKeyField))
+        End Sub
+
+        Public Sub UnregisterForeignKey(ByVal Parent As BusinessLayer)
+            Parent._ForeignKeys.RemoveAll(Function(item) item.Key Is Me)
+        End Sub
+
+        ''' <summary>
+        ''' The fields of this object that hold the parent's key field: the foreign key of
+        ''' ParentRelationship when it names that field. A business object whose other fields refer
+        ''' to a key overrides this.
+        ''' </summary>
+        Protected Overridable Function GetForeignKeyFields(ByVal ParentKeyField As String) As String()
+            If Me.ParentRelationship IsNot Nothing AndAlso Me.ParentRelationship.ParentPrimaryKeyField.Length > 0 _
+                AndAlso String.Equals(Me.ParentRelationship.ParentPrimaryKeyField(0), ParentKeyField, StringComparison.OrdinalIgnoreCase) Then
+                Return New String() {Me.ParentRelationship.ForeignKeyField(0)}
+            End If
+            Return New String() {}
+        End Function
+
+        ''' <summary>
+        ''' Notes the key a row saved under a provisional key got, and writes it into the rows of
+        ''' the registered business objects that hold the provisional key.
+        ''' </summary>
+        Private Sub ReplaceProvisionalKey(ByVal FieldName As String, ByVal ProvisionalKey As Object, ByVal NewKey As Object)
+            Me._PostSavePrimaryKeys(ProvisionalKey) = NewKey
+            For Each foreignKey As KeyValuePair(Of BusinessLayer, String) In Me._ForeignKeys
+                If String.Equals(foreignKey.Value, FieldName, StringComparison.OrdinalIgnoreCase) Then
+                    For Each childField As String In foreignKey.Key.GetForeignKeyFields(FieldName)
+                        For Each row As DataRow In foreignKey.Key.CurrentDataTable.Rows
+                            If row.RowState <> DataRowState.Deleted AndAlso ProvisionalKey.Equals(row(childField)) Then
+                                row(childField) = NewKey
+                            End If
+                        Next
+                    Next
+                End If
+            Next
+        End Sub
 
         Private Sub InsertRow(ByVal Row As DataRow, ByVal Connection As SqlConnection)
             Dim fields As New List(Of String)
             Dim identityField As String = Nothing
+            Dim provisionalKey As Object = Nothing
 
             Using command As New SqlCommand()
                 For Each fieldName As String In Me.AllFieldsList
                     If Row.Table.Columns.Contains(fieldName) Then
                         If Array.IndexOf(Me.PrimaryKeyFields, fieldName) >= 0 AndAlso IsProvisionalKey(Row(fieldName)) Then
                             identityField = fieldName
+                            provisionalKey = Row(fieldName)
                         Else
                             fields.Add(fieldName)
                             command.Parameters.Add(Me.CreateParameter("@" & fieldName, fieldName, Row(fieldName)))
                         End If
                     End If
                 Next
-                command.CommandText = "INSERT INTO " & Me.TableNameAndSchema & " ([" & String.Join("],[", fields.ToArray()) & "]) VALUES (@" & String.Join(",@", fields.ToArray()) & ")"
                 command.Connection = Connection
-                If identityField Is Nothing Then
+                If Me.InsertUsingStoredProcedure Then
+                    If identityField IsNot Nothing Then
+                        command.Parameters.Add(Me.CreateParameter("@" & identityField, identityField, DBNull.Value))
+                    End If
+                    Me.ExecuteStoredProcedure(command, "Insert", Row, identityField)
+                ElseIf identityField Is Nothing Then
+                    command.CommandText = "INSERT INTO " & Me.TableNameAndSchema & " ([" & String.Join("],[", fields.ToArray()) & "]) VALUES (@" & String.Join(",@", fields.ToArray()) & ")"
                     command.ExecuteNonQuery()
                 Else
-                    command.CommandText &= "; SELECT SCOPE_IDENTITY()"
+                    command.CommandText = "INSERT INTO " & Me.TableNameAndSchema & " ([" & String.Join("],[", fields.ToArray()) & "]) VALUES (@" & String.Join(",@", fields.ToArray()) & "); SELECT SCOPE_IDENTITY()"
                     Row(identityField) = Convert.ChangeType(command.ExecuteScalar(), Row.Table.Columns(identityField).DataType)
+                End If
+                If identityField IsNot Nothing Then
+                    Me.ReplaceProvisionalKey(identityField, provisionalKey, Row(identityField))
                 End If
             End Using
         End Sub
+
+        ''' <summary>
+        ''' Runs the command as the stored procedure [schema].[table_Operation]: the identity field
+        ''' (when given) and the RowVersionOrTimestampColumn come back as output parameters and
+        ''' are written to the row. Returns the number of rows the procedure affected.
+        ''' </summary>
+        Private Function ExecuteStoredProcedure(ByVal Command As SqlCommand, ByVal Operation As String, ByVal Row As DataRow, ByVal IdentityField As String) As Integer
+            Dim outputFields As New List(Of String)
+            Dim affected As Integer
+
+            If IdentityField IsNot Nothing Then
+                outputFields.Add(IdentityField)
+            End If
+            If Me.RowVersionOrTimestampColumn.Length > 0 AndAlso Command.Parameters.Contains("@" & Me.RowVersionOrTimestampColumn) Then
+                outputFields.Add(Me.RowVersionOrTimestampColumn)
+            End If
+            For Each fieldName As String In outputFields
+                Command.Parameters("@" & fieldName).Direction = ParameterDirection.InputOutput
+            Next
+            Command.CommandText = "[" & Me.TableSchema & "].[" & Me.TableName & "_" & Operation & "]"
+            Command.CommandType = CommandType.StoredProcedure
+            affected = Command.ExecuteNonQuery()
+            If Row.RowState <> DataRowState.Deleted Then
+                For Each fieldName As String In outputFields
+                    Row(fieldName) = Convert.ChangeType(Command.Parameters("@" & fieldName).Value, Row.Table.Columns(fieldName).DataType)
+                Next
+            End If
+            Return affected
+        End Function
 
         ''' <summary>
         ''' Writes only the fields whose value changed; a row with none is left alone.
@@ -348,6 +698,16 @@ Namespace Business
             Dim assignments As New List(Of String)
 
             Using command As New SqlCommand()
+                If Me.UpdateUsingStoredProcedure Then
+                    For Each fieldName As String In Me.AllFieldsList
+                        If Row.Table.Columns.Contains(fieldName) Then
+                            command.Parameters.Add(Me.CreateParameter("@" & fieldName, fieldName, Row(fieldName, If(fieldName = Me.RowVersionOrTimestampColumn, DataRowVersion.Original, DataRowVersion.Current))))
+                        End If
+                    Next
+                    command.Connection = Connection
+                    Me.ExecuteStoredProcedure(command, "Update", Row, Nothing)
+                    Return
+                End If
                 For Each fieldName As String In Me.AllFieldsList
                     If Row.Table.Columns.Contains(fieldName) AndAlso Array.IndexOf(Me.PrimaryKeyFields, fieldName) < 0 _
                         AndAlso Not Object.Equals(Row(fieldName, DataRowVersion.Original), Row(fieldName, DataRowVersion.Current)) Then
@@ -363,13 +723,70 @@ Namespace Business
             End Using
         End Sub
 
-        Private Sub DeleteRow(ByVal Row As DataRow, ByVal Connection As SqlConnection)
+        ''' <summary>
+        ''' Deletes the row, as it was read, from the database; returns the number of rows deleted.
+        ''' </summary>
+        Private Function DeleteRow(ByVal Row As DataRow, ByVal Connection As SqlConnection) As Integer
+            Dim version As DataRowVersion = If(Row.RowState = DataRowState.Added, DataRowVersion.Current, DataRowVersion.Original)
+
             Using command As New SqlCommand()
-                command.CommandText = "DELETE FROM " & Me.TableNameAndSchema & " WHERE " & Me.CreatePrimaryKeyCriteria(Row, command)
                 command.Connection = Connection
-                command.ExecuteNonQuery()
+                If Me.DeleteUsingStoredProcedure Then
+                    For Each fieldName As String In Me.PrimaryKeyFields
+                        command.Parameters.Add(Me.CreateParameter("@" & fieldName, fieldName, Row(fieldName, version)))
+                    Next
+                    If Me.RowVersionOrTimestampColumn.Length > 0 Then
+                        command.Parameters.Add(Me.CreateParameter("@" & Me.RowVersionOrTimestampColumn, Me.RowVersionOrTimestampColumn, Row(Me.RowVersionOrTimestampColumn, version)))
+                    End If
+                    Return Me.ExecuteStoredProcedure(command, "Delete", Row, Nothing)
+                End If
+                command.CommandText = "DELETE FROM " & Me.TableNameAndSchema & " WHERE " & Me.CreatePrimaryKeyCriteria(Row, command)
+                Return command.ExecuteNonQuery()
             End Using
-        End Sub
+        End Function
+
+        ''' <summary>
+        ''' Deletes the current row: marked deleted until Save when DeferUntilSave, else at once
+        ''' in the database. Returns the number of rows deleted (1 for a deferred one).
+        ''' </summary>
+        Public Function DeleteCurrentRow(Optional ByVal DeferUntilSave As Boolean = True) As Integer
+            Dim deleted As Integer = 1
+
+            If Not DeferUntilSave AndAlso Me.CurrentRow.RowState <> DataRowState.Added Then
+                Using connection As SqlConnection = Me.CreateConnection()
+                    connection.Open()
+                    deleted = Me.DeleteRow(Me.CurrentRow, connection)
+                End Using
+            End If
+            Me.RemoveCurrentRow(Not DeferUntilSave)
+            Return deleted
+        End Function
+
+        ''' <summary>
+        ''' Deletes the row with the primary key from the database at once (and from the rows held);
+        ''' returns the number of rows deleted.
+        ''' </summary>
+        Public Function DeleteByPrimaryKey(ByVal PrimaryKey As Object) As Integer
+            Dim fieldName As String = Me.PrimaryKeyFields(0)
+
+            Me.SaveCurrentRowIndex()
+            If Me.NavigateToPrimaryKey(PrimaryKey) Then
+                Return Me.DeleteCurrentRow(False)
+            End If
+            Me.RestoreCurrentRowIndex(False)
+            If Me.DeleteUsingStoredProcedure Then
+                Dim row As DataRow = Me.CurrentDataTable.NewRow()
+                row(fieldName) = PrimaryKey
+                Using connection As SqlConnection = Me.CreateConnection()
+                    connection.Open()
+                    Return Me.DeleteRow(row, connection)
+                End Using
+            End If
+            Using command As New SqlCommand("DELETE FROM " & Me.TableNameAndSchema & " WHERE [" & fieldName & "]=@primaryKey")
+                command.Parameters.Add(Me.CreateParameter("@primaryKey", fieldName, PrimaryKey))
+                Return Me.ExecuteNonQuery(command)
+            End Using
+        End Function
 
         ''' <summary>
         ''' "[pk]=@pk_pk AND ..." over the primary key fields as the row was read, adding the
@@ -432,6 +849,17 @@ Namespace Business
 
         Protected Sub FillDataTable(ByVal SqlText As String)
             Using command As New SqlCommand(SqlText)
+                Me.FillDataTable(command)
+            End Using
+        End Sub
+
+        ''' <summary>
+        ''' Fills the row whose (first) primary key field holds the value.
+        ''' </summary>
+        Public Sub FillByPrimaryKey(ByVal PrimaryKey As Object)
+            Dim fieldName As String = Me.PrimaryKeyFields(0)
+            Using command As New SqlCommand("SELECT " & Me.AllFieldNames & " FROM " & Me.TableNameAndSchema & " WHERE [" & fieldName & "]=@primaryKey")
+                command.Parameters.Add(Me.CreateParameter("@primaryKey", fieldName, PrimaryKey))
                 Me.FillDataTable(command)
             End Using
         End Sub

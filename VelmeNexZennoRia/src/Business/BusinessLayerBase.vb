@@ -222,6 +222,27 @@ Namespace Business
             End Get
         End Property
 
+        ''' <summary>
+        ''' True when the view shows the rows marked deleted as well, so that a loop that deletes
+        ''' rows as it moves on (MoveNext) keeps its place.
+        ''' </summary>
+        <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+        Public Property ShowDeletedRows() As Boolean
+            Get
+                Return (Me._DataTable.DefaultView.RowStateFilter And DataViewRowState.Deleted) = DataViewRowState.Deleted
+            End Get
+            Set(ByVal value As Boolean)
+                Me._DataTable.DefaultView.RowStateFilter = If(value, DataViewRowState.CurrentRows Or DataViewRowState.Deleted, DataViewRowState.CurrentRows)
+            End Set
+        End Property
+
+        ''' <summary>
+        ''' True when the view shows no row.
+        ''' </summary>
+        Public Function IsEmpty() As Boolean
+            Return Me.Count = 0
+        End Function
+
 #End Region
 
 #Region " Navigation "
@@ -232,6 +253,23 @@ Namespace Business
 
         Public Function MoveNext() As Boolean
             Return Me.NavigateToIndex(Me.CurrentRowIndex + 1, True)
+        End Function
+
+        ''' <summary>
+        ''' Makes current the first row of the view that matches the filter (DataView.RowFilter
+        ''' syntax, e.g. "tbl_name='Orders'"). Returns False, and leaves the current row as it was,
+        ''' when none matches.
+        ''' </summary>
+        Public Function Seek(ByVal FilterExpression As String) As Boolean
+            Dim matches As New List(Of DataRow)(Me._DataTable.Select(FilterExpression))
+            Dim view As DataView = Me._DataTable.DefaultView
+
+            For index As Integer = 0 To view.Count - 1
+                If matches.Contains(view(index).Row) Then
+                    Return Me.NavigateToIndex(index, True)
+                End If
+            Next
+            Return False
         End Function
 
         ''' <summary>
@@ -323,14 +361,28 @@ Namespace Business
 
         ''' <summary>
         ''' Marks the current row deleted (a row not yet saved is dropped) and moves to the row
-        ''' that takes its place in the view. The deletion reaches the database on Save.
+        ''' that takes its place in the view (the row itself while ShowDeletedRows is set). The
+        ''' deletion reaches the database on Save; with AcceptDeletion the row is dropped at once.
         ''' </summary>
-        Public Sub DeleteCurrentRow()
+        Protected Sub RemoveCurrentRow(ByVal AcceptDeletion As Boolean)
             Dim index As Integer = Me.CurrentRowIndex
-            Me.CurrentRow.Delete()
+            Dim row As DataRow = Me.CurrentRow
+            row.Delete()
+            If AcceptDeletion AndAlso row.RowState = DataRowState.Deleted Then
+                row.AcceptChanges()
+            End If
             If Not Me.NavigateToIndex(Math.Min(index, Me.Count - 1), True) Then
                 Me.NavigateToRow(Nothing, True)
             End If
+        End Sub
+
+        ''' <summary>
+        ''' Drops every row, with no trace for Save.
+        ''' </summary>
+        Public Sub Clear()
+            Me._DataTable.Clear()
+            Me._DataTable.AcceptChanges()
+            Me.NavigateToRow(Nothing, True)
         End Sub
 
         ''' <summary>
