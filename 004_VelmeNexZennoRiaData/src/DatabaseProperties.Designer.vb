@@ -87,7 +87,7 @@ Partial Class DatabaseProperties
         '
         Me.DBEDatabases.ParentContainer = Me
         Me.DBEDatabases.SynchronizingObject = Me
-        Me.DBEDatabases.UpdateConcurrencyType = VelmeNex.ZennoRia.DBEngine.SQL.ConcurrencyTypeOptions.AllColumns
+        Me.DBEDatabases.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.AllColumns
         '
         'txtName
         '
@@ -170,7 +170,7 @@ Partial Class DatabaseProperties
         '
         Me.DBEHistory.ParentContainer = Me
         Me.DBEHistory.SynchronizingObject = Me
-        Me.DBEHistory.UpdateConcurrencyType = VelmeNex.ZennoRia.DBEngine.SQL.ConcurrencyTypeOptions.AllColumns
+        Me.DBEHistory.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.AllColumns
         '
         'grpOptions
         '

@@ -812,7 +812,7 @@ Partial Class DeploymentDataWizard
         '
         Me.DbeDeploymentData.ParentContainer = Me
         Me.DbeDeploymentData.SynchronizingObject = Me
-        Me.DbeDeploymentData.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.None
+        Me.DbeDeploymentData.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'tmProcess
         '
@@ -823,13 +823,13 @@ Partial Class DeploymentDataWizard
         Me.DbeTables.ParentBusinessObject = Me.DbeDatabases
         Me.DbeTables.ParentContainer = Me
         Me.DbeTables.SynchronizingObject = Me
-        Me.DbeTables.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.None
+        Me.DbeTables.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'DbeDatabases
         '
         Me.DbeDatabases.ParentContainer = Me
         Me.DbeDatabases.SynchronizingObject = Me
-        Me.DbeDatabases.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.None
+        Me.DbeDatabases.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'DeploymentDataWizard
         '

@@ -154,7 +154,7 @@ Partial Class DeploymentPackageProperties
         '
         Me.DBEDeploymentData.ParentContainer = Me
         Me.DBEDeploymentData.SynchronizingObject = Me
-        Me.DBEDeploymentData.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.None
+        Me.DBEDeploymentData.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'txtName
         '
@@ -792,13 +792,13 @@ Partial Class DeploymentPackageProperties
         '
         Me.DBEDatabases.ParentContainer = Me
         Me.DBEDatabases.SynchronizingObject = Me
-        Me.DBEDatabases.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.None
+        Me.DBEDatabases.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'DBETables
         '
         Me.DBETables.ParentContainer = Me
         Me.DBETables.SynchronizingObject = Me
-        Me.DBETables.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.None
+        Me.DBETables.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'ThemedPanel1
         '

@@ -93,7 +93,7 @@ Partial Class FileGroupProperties
         '
         Me.DBEFileGroups.ParentContainer = Me
         Me.DBEFileGroups.SynchronizingObject = Me
-        Me.DBEFileGroups.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.ChangedFields
+        Me.DBEFileGroups.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.ChangedFields
         '
         'chkReadOnly
         '
@@ -280,7 +280,7 @@ Partial Class FileGroupProperties
         Me.DBEDataFiles.ParentBusinessObject = Me.DBEFileGroups
         Me.DBEDataFiles.ParentContainer = Me
         Me.DBEDataFiles.SynchronizingObject = Me
-        Me.DBEDataFiles.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.ChangedFields
+        Me.DBEDataFiles.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.ChangedFields
         '
         'DataFileEditor
         '

@@ -118,7 +118,7 @@ Partial Class FileGroupPropertiesDataDialog
         '
         Me.DBEDataFiles.ParentContainer = CType(Me, VelmeNex.ZennoRia.UI.Windows.Forms.IContainerControl)
         Me.DBEDataFiles.SynchronizingObject = Me
-        Me.DBEDataFiles.UpdateConcurrencyType = VelmeNex.ZennoRia.DBEngine.ConcurrencyTypeOptions.None
+        Me.DBEDataFiles.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'M4Label6
         '

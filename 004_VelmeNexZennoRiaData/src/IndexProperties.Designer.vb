@@ -164,7 +164,7 @@ Partial Class IndexProperties
         '
         Me.DBEIndexes.ParentContainer = Me
         Me.DBEIndexes.SynchronizingObject = Me
-        Me.DBEIndexes.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.None
+        Me.DBEIndexes.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'txtName
         '
@@ -515,14 +515,14 @@ Partial Class IndexProperties
         Me.DBEIndexFields.ParentBusinessObject = Me.DBEIndexes
         Me.DBEIndexFields.ParentContainer = Me
         Me.DBEIndexFields.SynchronizingObject = Me
-        Me.DBEIndexFields.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.None
+        Me.DBEIndexFields.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'DBEFields
         '
         Me.DBEFields.ParentContainer = Me
         Me.DBEFields.ParentProfile = Nothing
         Me.DBEFields.SynchronizingObject = Me
-        Me.DBEFields.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.None
+        Me.DBEFields.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'IndexFieldItems
         '

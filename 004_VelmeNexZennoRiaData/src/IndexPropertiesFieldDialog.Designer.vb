@@ -95,7 +95,7 @@ Partial Class IndexPropertiesFieldDialog
         Me.DBEIndexFields.ManageUIReadOnlyState = False
         Me.DBEIndexFields.ParentContainer = Me
         Me.DBEIndexFields.SynchronizingObject = Me
-        Me.DBEIndexFields.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.Optimistic
+        Me.DBEIndexFields.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.Optimistic
         '
         'cboField
         '
@@ -168,7 +168,7 @@ Partial Class IndexPropertiesFieldDialog
         '
         Me.DBEIndexes.ParentContainer = Me
         Me.DBEIndexes.SynchronizingObject = Me
-        Me.DBEIndexes.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.Optimistic
+        Me.DBEIndexes.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.Optimistic
         '
         'ThemedPanel1
         '

@@ -98,7 +98,7 @@ Partial Public Class ProfileEditorDialog : Inherits StandardForm
             Select Case .search_Type
                 Case ProfileSearchType.Scripts
                     e.ImageKey = "profile_scripts.png"
-                Case ProfileSearchType.View
+                Case ProfileSearchType.StoredProcedure
                     e.ImageKey = "scroll.png"
                 Case ProfileSearchType.Table
                     e.ImageKey = "node.png"
@@ -425,7 +425,7 @@ Partial Public Class ProfileEditorDialog : Inherits StandardForm
             If Me.lstDetail.SelectedItems.Count > 0 Then
                 nRecordPk = CInt(Me.lstDetail.SelectedItems(0).Tag)
             End If
-        ElseIf (Me._CurrentObjectType = DBEObjectType.Table) OrElse (Me._CurrentObjectType = DBEObjectType.TemporaryTable) Then
+        ElseIf (Me._CurrentObjectType = DBEObjectType.Database) OrElse (Me._CurrentObjectType = DBEObjectType.TemporaryTable) Then
             nObjectPk = CInt(Me.lstDetail.SelectedItems(0).Tag)
         End If
         ' IgnoreHistoryRecordCreation is set on the DBEHistoryBO type rather than on an
@@ -474,7 +474,7 @@ Partial Public Class ProfileEditorDialog : Inherits StandardForm
             Select Case _CurrentObjectType
                 ' Tables open through _TablePK, which lstDetail_SelectedIndexChanged has
                 ' already set from this row, rather than through the row's Tag.
-                Case DBEObjectType.Table, DBEObjectType.TemporaryTable
+                Case DBEObjectType.Database, DBEObjectType.TemporaryTable
                     ShowTableStructureDialog(_TablePK, -1)
                 Case DBEObjectType.DeploymentPackage
                     ShowDeploymentPackageProperties(CInt(lstDetail.SelectedItems(0).Tag))
@@ -520,7 +520,7 @@ Partial Public Class ProfileEditorDialog : Inherits StandardForm
         Dim bSelected As Boolean = lstDetail.SelectedItems.Count > 0
         If e.KeyCode = Keys.Delete Then
             Select Case _CurrentObjectType
-                Case DBEObjectType.Table, DBEObjectType.TemporaryTable
+                Case DBEObjectType.Database, DBEObjectType.TemporaryTable
                     If bSelected Then DeleteTable(False, False)
                 Case DBEObjectType.View
                     ' The view to delete comes from the cached _CurrentViewName and _ViewPK,
@@ -599,7 +599,7 @@ Partial Public Class ProfileEditorDialog : Inherits StandardForm
     Private Sub lstDetail_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstDetail.SelectedIndexChanged
         Dim bSelected As Boolean = lstDetail.SelectedItems.Count > 0
         Select Case _CurrentObjectType
-            Case DBEObjectType.Table, DBEObjectType.TemporaryTable
+            Case DBEObjectType.Database, DBEObjectType.TemporaryTable
                 If bSelected Then
                     ' Each row's Tag holds its primary key and SubItems(1) holds its name. The
                     ' delete and edit handlers rely on the same layout.
@@ -623,7 +623,7 @@ Partial Public Class ProfileEditorDialog : Inherits StandardForm
     Private Sub tvProfile_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tvProfile.KeyUp
         If e.KeyCode = Keys.Delete Then
             Select Case _CurrentObjectType
-                Case DBEObjectType.Table, DBEObjectType.TableField, DBEObjectType.ViewColumn
+                Case DBEObjectType.Database, DBEObjectType.TableField, DBEObjectType.ViewColumn
                     DeleteSelectedItem()
                     tvProfile.Focus()
             End Select

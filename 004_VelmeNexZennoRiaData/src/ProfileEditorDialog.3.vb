@@ -27,7 +27,7 @@ Partial Public Class ProfileEditorDialog
         ' e.BusinessObject to the business object type loaded for that type; a mismatch throws
         ' InvalidCastException.
         Select Case _CurrentObjectType
-            Case DBEObjectType.DBETable
+            Case DBEObjectType.DBEDatabase
                 e.ImageKey = "table_sql.png"
                 With CType(e.BusinessObject, DBETablesBO)
                     e.Values(2).DisplayValue = DBEFileGroups.GetFileGroupName(.tbl_filegroup)
@@ -209,10 +209,10 @@ Partial Public Class ProfileEditorDialog
         ' run, instead of casting rows with the previous list's type.
         _CurrentObjectType = DBEObjectType.InvalidType
         Select Case tviSelected.Type
-            Case DBEObjectType.DBETable
+            Case DBEObjectType.DBEDatabase
                 'shared
                 e.Parameters(0).Value = _DatabasePK
-                _CurrentObjectType = DBEObjectType.DBETable
+                _CurrentObjectType = DBEObjectType.DBEDatabase
             Case DBEObjectType.StaticTable
                 'shared
                 e.Parameters(0).Value = _DatabasePK
@@ -303,7 +303,7 @@ Partial Public Class ProfileEditorDialog
 
     Private Sub cmi_Detail_CopyTableTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmi_Detail_CopyTableTo.Click
         Select Case _CurrentObjectType
-            ' Table copy covers field and static table lists. A DBETable list matches no case and
+            ' Table copy covers field and static table lists. A DBEDatabase list matches no case and
             ' does nothing.
             Case DBEObjectType.DBEField, DBEObjectType.StaticTable 'copy schema only
                 ' The detail menu passes 0, while the profile menu below passes the current table
@@ -466,7 +466,7 @@ Partial Public Class ProfileEditorDialog
             If lstDetail.SelectedItems.Count > 0 Then
                 int_FieldValue = lstDetail.SelectedItems(0).Tag
             End If
-        ElseIf _CurrentObjectType = DBEObjectType.DBETable OrElse _CurrentObjectType = DBEObjectType.StaticTable Then
+        ElseIf _CurrentObjectType = DBEObjectType.DBEDatabase OrElse _CurrentObjectType = DBEObjectType.StaticTable Then
             int_TableValue = lstDetail.SelectedItems(0).Tag
         End If
         ShowTableStructureDialog(int_TableValue, int_FieldValue)

@@ -78,8 +78,8 @@ Partial Public Class ProfileEditorDialog
         cmi_Detail_EditFunction.Visible = EnableItems
         cmi_Detail_DeleteFunction.Visible = EnableItems
 
-        ' The shared copy entry is changed here only for triggers.
-        If _CurrentObjectType = DBEObjectType.Trigger Then
+        ' The shared copy entry is changed here only for functions.
+        If _CurrentObjectType = DBEObjectType.UserDefinedFunction Then
             cmi_Detail_CopyTableTo.Visible = EnableItems
             cmi_Detail_CopyTableTo.Enabled = IIf(EnableItems = False, False, RC)
         End If

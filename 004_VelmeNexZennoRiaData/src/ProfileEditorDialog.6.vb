@@ -460,7 +460,7 @@ Partial Public Class ProfileEditorDialog
                 Load_DeploymentDataDetails()
             Case DBEObjectType.DBEFolders
                 Load_ViewFolderDetails()
-            Case DBEObjectType.DBEView
+            Case DBEObjectType.DBEViewField
                 Load_ViewDetails()
             Case DBEObjectType.DBEViewIndex
                 Load_ViewIndexDetails()
@@ -633,7 +633,7 @@ Partial Public Class ProfileEditorDialog
             Case DBEObjectType.DBEFolders
                 hasDatabase = True
                 hasView = True
-            Case DBEObjectType.DBEView
+            Case DBEObjectType.DBEViewField
                 hasDatabase = True
                 hasView = True
             Case DBEObjectType.DBEStoredProcedure

@@ -295,7 +295,7 @@ Partial Public Class ProfileEditorDialog
             Me.LoadTreeView()
             ' Same "schema.name" form that tv_LoadViews gives view nodes.
             currentNode.Text = properties.DBEViews.vw_schema & "." & properties.DBEViews.vw_name
-            currentNode.Type = DBEngine.SQL.DBEObjectType.View
+            currentNode.Type = DBEngine.SQL.DBEObjectType.DBEViewField
             currentNode.PrimaryKey = properties.DBEViews.vw_pk
             currentNode.Description = properties.DBEViews.vw_desc
             currentNode.ParentPK = properties.DBEViews.vw_db_pk
@@ -482,7 +482,7 @@ Partial Public Class ProfileEditorDialog
         historyNode.SelectedImageKey = "history.png"
         Dim dbeTvItem As New DBETVItem()
         dbeTvItem.Text = historyNode.Text
-        dbeTvItem.Type = DBEngine.SQL.DBEObjectType.History
+        dbeTvItem.Type = DBEngine.SQL.DBEObjectType.DBEHistory
         historyNode.Tag = dbeTvItem
         Me.tvProfile.Nodes.Add(historyNode)
     End Sub
@@ -684,7 +684,7 @@ Partial Public Class ProfileEditorDialog
                     viewNode.SelectedImageKey = "table.png"
                     dbeTvItem = New DBETVItem()
                     dbeTvItem.Text = viewNode.Text
-                    dbeTvItem.Type = DBEngine.SQL.DBEObjectType.View
+                    dbeTvItem.Type = DBEngine.SQL.DBEObjectType.DBEViewField
                     dbeTvItem.PrimaryKey = .vw_pk
                     dbeTvItem.Description = .vw_desc
                     dbeTvItem.ParentPK = .vw_db_pk

@@ -152,7 +152,7 @@ Partial Class ProfileOpen
         '
         Me.DbeProfile.ParentContainer = Me
         Me.DbeProfile.SynchronizingObject = Me
-        Me.DbeProfile.UpdateConcurrencyType = ZennoRia.Business.ConcurrencyTypeOptions.None
+        Me.DbeProfile.UpdateConcurrencyType = ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'ThemedPanel1
         '

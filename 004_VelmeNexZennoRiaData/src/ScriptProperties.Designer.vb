@@ -69,7 +69,7 @@ Partial Class ScriptProperties
         Me.scripts.ParentContainer = Me
         Me.scripts.RowVersionOrTimestampColumn = "sc_Version"
         Me.scripts.SynchronizingObject = Me
-        Me.scripts.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.LastCommittedWins
+        Me.scripts.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.LastCommittedWins
         Me.scripts.UpdateUsingStoredProcedure = True
         '
         'Label2

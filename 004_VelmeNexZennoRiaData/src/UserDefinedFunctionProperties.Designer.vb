@@ -79,7 +79,7 @@ Partial Class UserDefinedFunctionProperties
         '
         Me.DBEFunctions.ParentContainer = Me
         Me.DBEFunctions.SynchronizingObject = Me
-        Me.DBEFunctions.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.None
+        Me.DBEFunctions.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.None
         '
         'NumericUpDown1
         '

@@ -151,7 +151,7 @@ Partial Class ViewIndexProperties
         '
         Me.DBEViewIndexes.ParentContainer = Me
         Me.DBEViewIndexes.SynchronizingObject = Me
-        Me.DBEViewIndexes.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.CallerWins
+        Me.DBEViewIndexes.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.CallerWins
         '
         'txtName
         '
@@ -449,13 +449,13 @@ Partial Class ViewIndexProperties
         Me.DBEViewIndexFields.ParentBusinessObject = Me.DBEViewIndexes
         Me.DBEViewIndexFields.ParentContainer = Me
         Me.DBEViewIndexFields.SynchronizingObject = Me
-        Me.DBEViewIndexFields.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.CallerWins
+        Me.DBEViewIndexFields.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.CallerWins
         '
         'DBEViews
         '
         Me.DBEViews.ParentContainer = Me
         Me.DBEViews.SynchronizingObject = Me
-        Me.DBEViews.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.CallerWins
+        Me.DBEViews.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.CallerWins
         '
         'ThemedPanel1
         '

@@ -80,7 +80,7 @@ Partial Class ViewIndexPropertiesFieldDialog
         '
         Me.DBEViewIndexFields.ParentContainer = Me
         Me.DBEViewIndexFields.SynchronizingObject = Me
-        Me.DBEViewIndexFields.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.OptimisticAllFields
+        Me.DBEViewIndexFields.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.OptimisticAllFields
         '
         'cboField
         '

@@ -69,7 +69,7 @@ Partial Class ViewProperties
         '
         Me.DBEViews.ParentContainer = Me
         Me.DBEViews.SynchronizingObject = Me
-        Me.DBEViews.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.AllColumns
+        Me.DBEViews.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.AllColumns
         '
         'Label1
         '
@@ -237,7 +237,7 @@ Partial Class ViewProperties
         '
         Me.DBEViewIndexes.ParentContainer = Me
         Me.DBEViewIndexes.SynchronizingObject = Me
-        Me.DBEViewIndexes.UpdateConcurrencyType = VelmeNex.ZennoRia.Business.ConcurrencyTypeOptions.AllColumns
+        Me.DBEViewIndexes.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.AllColumns
         '
         'ThemedGroupBox1
         '
