@@ -12,7 +12,7 @@ if ! dotnet build VelmeNexZennoRia.sln -c Release -nologo -v q; then
 fi
 
 # The SQL Server stand-in serves the tests that need a database: port 14330 (SQL_STANDIN_PORT for
-# the tests), a fresh temporary data folder, the ZennoRia schema and the toolkit's metadata schema run first, stopped when the tests are done.
+# the tests), a fresh temporary data folder, the ZennoRia and metadata schemas run first, stopped when the tests are done.
 export SQL_STANDIN_PORT=${SQL_STANDIN_PORT:-14330}
 standin=$(mktemp -d)
 mono stubs/SqlServerStandIn/bin/Release/net48/SqlServerStandIn.exe -p "$SQL_STANDIN_PORT" -d "$standin/data" -i VelmeNexZennoRia/src/Data/ZennoRia.sql -i VelmeNexZennoRia/src/Data/ZennoRiaMetadata.sql > "$standin/log" 2>&1 &
