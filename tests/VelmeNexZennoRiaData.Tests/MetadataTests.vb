@@ -357,4 +357,34 @@ Public Class MetadataTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AConcurrencyCheckRefusesToOverwriteAChangeSavedSinceTheRowWasRead()
+        Dim profilePK As Integer
+        Dim databasePK As Integer = CreateDatabase(profilePK)
+
+        Using tables As New DBETablesBO(), first As New DBETablesBO(), second As New DBETablesBO()
+            tables.NewRow()
+            tables.tbl_db_pk = databasePK
+            tables.tbl_name = "Orders"
+            Assert.Equal(SaveUndoResult.Success, tables.Save())
+            first.FillByPrimaryKey(tables.tbl_pk)
+            second.FillByPrimaryKey(tables.tbl_pk)
+            second.UpdateConcurrencyType = VelmeNex.ZennoRia.Data.ConcurrencyTypeOptions.AllColumns
+
+            first.tbl_desc = "Saved first"
+            Assert.Equal(SaveUndoResult.Success, first.Save())
+            second.tbl_name = "Invoices"
+            Assert.Throws(Of BusinessLayerException)(Function() second.Save())
+
+            second.FillByPrimaryKey(tables.tbl_pk)
+            second.tbl_name = "Invoices"
+            Assert.Equal(SaveUndoResult.Success, second.Save())
+            first.tbl_desc = "Saved last"
+            Assert.Equal(SaveUndoResult.Success, first.Save())
+            tables.FillByPrimaryKey(tables.tbl_pk)
+            Assert.Equal("Invoices", tables.tbl_name)
+            Assert.Equal("Saved last", tables.tbl_desc)
+        End Using
+    End Sub
+
 End Class

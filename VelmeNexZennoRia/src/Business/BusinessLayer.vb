@@ -716,12 +716,55 @@ Namespace Business
                     End If
                 Next
                 If assignments.Count > 0 Then
+                    Dim versionNumber As Boolean = Me.UpdateConcurrencyType = ConcurrencyTypeOptions.UseVersionNumberColumns AndAlso Row.Table.Columns.Contains(Me.RowVersionOrTimestampColumn)
+                    If versionNumber Then
+                        assignments.Add("[" & Me.RowVersionOrTimestampColumn & "]=[" & Me.RowVersionOrTimestampColumn & "]+1")
+                    End If
                     command.CommandText = "UPDATE " & Me.TableNameAndSchema & " SET " & String.Join(",", assignments.ToArray()) & " WHERE " & Me.CreatePrimaryKeyCriteria(Row, command)
-                    command.Connection = Connection
-                    command.ExecuteNonQuery()
+                    Me.ExecuteWithConcurrencyCheck(command, Row, Connection)
+                    If versionNumber Then
+                        Row(Me.RowVersionOrTimestampColumn) = CInt(Row(Me.RowVersionOrTimestampColumn, DataRowVersion.Original)) + 1
+                    End If
                 End If
             End Using
         End Sub
+
+        ''' <summary>
+        ''' Runs the UPDATE or DELETE with the concurrency check UpdateConcurrencyType asks for
+        ''' added to its WHERE clause: the changed fields, all fields or the
+        ''' RowVersionOrTimestampColumn still hold the values the row was read with (NULL matching
+        ''' NULL). Throws when the check finds the row changed or gone; returns the rows affected.
+        ''' </summary>
+        Private Function ExecuteWithConcurrencyCheck(ByVal Command As SqlCommand, ByVal Row As DataRow, ByVal Connection As SqlConnection) As Integer
+            Dim checked As Boolean = False
+            Dim affected As Integer
+
+            For Each fieldName As String In Me.AllFieldsList
+                If Row.Table.Columns.Contains(fieldName) AndAlso Array.IndexOf(Me.PrimaryKeyFields, fieldName) < 0 AndAlso Me.IsConcurrencyField(Row, fieldName) Then
+                    Command.CommandText &= " AND ([" & fieldName & "]=@org_" & fieldName & " OR ([" & fieldName & "] IS NULL AND @org_" & fieldName & " IS NULL))"
+                    Command.Parameters.Add(Me.CreateParameter("@org_" & fieldName, fieldName, Row(fieldName, DataRowVersion.Original)))
+                    checked = True
+                End If
+            Next
+            Command.Connection = Connection
+            affected = Command.ExecuteNonQuery()
+            If checked AndAlso affected = 0 Then
+                Throw New BusinessLayerException("The " & Me.TableName & " row was changed or deleted by another user since it was read.")
+            End If
+            Return affected
+        End Function
+
+        Private Function IsConcurrencyField(ByVal Row As DataRow, ByVal FieldName As String) As Boolean
+            Select Case Me.UpdateConcurrencyType
+                Case ConcurrencyTypeOptions.DirtyOnlyConcurrency
+                    Return Row.RowState = DataRowState.Modified AndAlso Not Object.Equals(Row(FieldName, DataRowVersion.Original), Row(FieldName, DataRowVersion.Current))
+                Case ConcurrencyTypeOptions.ConcurrentWhereAllColumns
+                    Return True
+                Case ConcurrencyTypeOptions.UseVersionNumberColumns, ConcurrencyTypeOptions.UseVersionColumns
+                    Return FieldName = Me.RowVersionOrTimestampColumn
+            End Select
+            Return False
+        End Function
 
         ''' <summary>
         ''' Deletes the row, as it was read, from the database; returns the number of rows deleted.
@@ -741,7 +784,7 @@ Namespace Business
                     Return Me.ExecuteStoredProcedure(command, "Delete", Row, Nothing)
                 End If
                 command.CommandText = "DELETE FROM " & Me.TableNameAndSchema & " WHERE " & Me.CreatePrimaryKeyCriteria(Row, command)
-                Return command.ExecuteNonQuery()
+                Return Me.ExecuteWithConcurrencyCheck(command, Row, Connection)
             End Using
         End Function
 
