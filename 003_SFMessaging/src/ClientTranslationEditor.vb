@@ -206,6 +206,7 @@ Public Class ClientTranslationEditor
             Me.cmdEmail.Enabled = False
             pnlTextValue.Visible = False
             Me.pnlMessage.Visible = False
+            _LastIndex = -1
             lstKeys.Items.Clear()
         End If
     End Sub

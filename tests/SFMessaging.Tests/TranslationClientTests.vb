@@ -140,6 +140,23 @@ Public Class TranslationClientTests
     End Sub
 
     <Fact>
+    Public Sub ClosingOnTheLastKeyThenOpeningASmallerPackageLoadsItsFirstKeyAndColoursEachRowByItself()
+        _Client.Start(_Client.CreatePackage(25))
+        _Client.SelectKey(3)
+        _Client.Click("cmdClosePackage")
+
+        _Client.Expect(ClientDriver.ChooseFile(_Client.CreatePackage(25, _
+            New Object() {1, 1, "A", "A", "{\rtf1\ansi A\par}", "", False}, _
+            New Object() {2, 1, "B", "B", "{\rtf1\ansi B\par}", "{\rtf1\ansi Be\par}", True})))
+        _Client.Click("cmdOpen")
+        Assert.Equal("A", _Client.Find(Of TextBox)("txtOrgTitle").Text)
+        Assert.Equal("1/1/2", _Client.Counts())
+        _Client.SelectKey(1)
+        Assert.NotEqual(Color.PaleGreen, _Client.KeyList.Items(0).BackColor)
+        Assert.Equal(Color.PaleGreen, _Client.KeyList.Items(1).BackColor)
+    End Sub
+
+    <Fact>
     Public Sub ReturningTranslationsAsksThenMailsThePackageToItsSender()
         Dim mail As String = Path.Combine(_Client.Folder, "mail")
         Dim port As Integer = FreePort()
