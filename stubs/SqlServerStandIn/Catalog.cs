@@ -2,8 +2,8 @@
 // that SMO reads (stubs/Smo). A statement that names one gets it as a temporary table of the same
 // name, filled for that statement from SQLite's own catalog (sqlite_master, table_info, the
 // database file) and the T-SQL definitions the stand-in keeps of its tables, indexes, views,
-// functions and procedures (for what SQLite drops: identity, constraint names, clustering, index
-// options, default text and module text). Every object is in schema dbo and file group PRIMARY,
+// functions, procedures, triggers and assemblies (for what SQLite drops: identity, constraint
+// names, clustering, index options, default text and module text). Every object is in schema dbo and file group PRIMARY,
 // the one data file being the database's SQLite file.
 using System;
 using System.Collections.Generic;
@@ -36,7 +36,8 @@ namespace SqlServerStandIn
             { "foreign_keys", "object_id int, name nvarchar(128), parent_object_id int, referenced_object_id int, delete_referential_action tinyint, update_referential_action tinyint, is_disabled bit, is_not_trusted bit, is_not_for_replication bit" },
             { "foreign_key_columns", "constraint_object_id int, constraint_column_id int, parent_object_id int, parent_column_id int, referenced_object_id int, referenced_column_id int" },
             { "filegroups", "name nvarchar(128), data_space_id int, is_default bit, is_read_only bit" },
-            { "database_files", "file_id int, name nvarchar(128), physical_name nvarchar(260), type tinyint, data_space_id int, size int, max_size int, growth int, is_percent_growth bit" }
+            { "database_files", "file_id int, name nvarchar(128), physical_name nvarchar(260), type tinyint, data_space_id int, size int, max_size int, growth int, is_percent_growth bit" },
+            { "assemblies", "name nvarchar(128), assembly_id int, permission_set tinyint, permission_set_desc nvarchar(60), is_visible bit" }
         };
 
         /// <summary>
@@ -472,6 +473,31 @@ namespace SqlServerStandIn
                 int returns = t.FindIndex(k => k.Is("RETURNS"));
                 Token kind = returns >= 0 && returns + 1 < t.Count ? t[returns + 1] : null;
                 this.Module(function.Key.Substring(3), kind != null && kind.Is("TABLE") ? "IF" : kind != null && kind.Kind == TokenKind.Variable ? "TF" : "FN", function.Value);
+            }
+            this.TriggersAndAssemblies(definitions);
+        }
+
+        /// <summary>
+        /// The triggers (kept, not run), each under the table its ON names, and the assemblies with
+        /// the permission set they were created with.
+        /// </summary>
+        private void TriggersAndAssemblies(Dictionary<string, string> definitions)
+        {
+            foreach (KeyValuePair<string, string> definition in definitions.Where(d => d.Key.StartsWith("TR:", StringComparison.Ordinal) || d.Key.StartsWith("AS:", StringComparison.Ordinal)))
+            {
+                string name = definition.Key.Substring(3);
+                List<Token> t = TSql.Tokenize(definition.Value);
+                int i = t.FindIndex(k => k.Is("ON") || k.Is("PERMISSION_SET")) + 1;
+                if (definition.Key.StartsWith("TR:", StringComparison.Ordinal))
+                {
+                    this.Add("objects", Id(name), name, 1, i > 0 ? Id(TSql.ReadName(t, ref i)) : 0, "TR", false);
+                    this.Add("sql_modules", Id(name), definition.Value, true, true);
+                }
+                else
+                {
+                    string set = i > 0 && i + 1 < t.Count ? t[i + 1].Text.ToUpperInvariant() : "SAFE";
+                    this.Add("assemblies", name, Id(name), set == "UNSAFE" ? 3 : set == "EXTERNAL_ACCESS" ? 2 : 1, set == "UNSAFE" ? "UNSAFE_ACCESS" : set == "EXTERNAL_ACCESS" ? set : "SAFE_ACCESS", true);
+                }
             }
         }
 

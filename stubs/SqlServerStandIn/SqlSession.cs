@@ -5,6 +5,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using Mono.Data.Sqlite;
 
 namespace SqlServerStandIn
@@ -545,10 +546,10 @@ namespace SqlServerStandIn
         }
 
         /// <summary>
-        /// CREATE/ALTER DATABASE, TABLE, PROCEDURE and FUNCTION, CREATE VIEW and INDEX; ALTER TABLE
-        /// ADD of a column. Constraints added or checked by ALTER TABLE are not kept (SQLite keeps
-        /// them in CREATE TABLE only). The T-SQL of tables, indexes, views and functions is kept
-        /// in __definitions for the catalog views (Catalog.cs); functions are kept, not run.
+        /// CREATE/ALTER DATABASE, TABLE, PROCEDURE, FUNCTION, TRIGGER and ASSEMBLY, CREATE VIEW and
+        /// INDEX; ALTER TABLE ADD of a column or constraint (see AddConstraint). The T-SQL of tables,
+        /// indexes, views, functions, triggers and assemblies is kept in __definitions for the
+        /// catalog views (Catalog.cs); functions, triggers and assemblies are kept, not run.
         /// </summary>
         private void CreateOrAlter(Statement s, Frame f, IResultSink sink)
         {
@@ -582,10 +583,11 @@ namespace SqlServerStandIn
                     CreateDatabase(_DataFolder, name);
                 }
             }
-            else if (what.Is("FUNCTION"))
+            else if (what.Is("FUNCTION") || what.Is("TRIGGER") || what.Is("ASSEMBLY"))
             {
+                string type = what.Is("FUNCTION") ? "FN" : what.Is("TRIGGER") ? "TR" : "AS";
                 string name = TSql.ReadName(t, ref i);
-                bool exists = this.Scalar("SELECT COUNT(*) FROM __definitions WHERE type = 'FN' AND name = @p0", name).Equals(1L);
+                bool exists = this.Scalar("SELECT COUNT(*) FROM __definitions WHERE type = @p0 AND name = @p1", type, name).Equals(1L);
                 if (exists && create && !orAlter)
                 {
                     throw new SqlError("There is already an object named '" + name + "' in the database.", 2714);
@@ -594,7 +596,7 @@ namespace SqlServerStandIn
                 {
                     throw new SqlError("Cannot find the object '" + name + "'.", 3701);
                 }
-                this.Keep("FN", name, s.Source.Substring(t[0].Pos));
+                this.Keep(type, name, type == "AS" ? Text(s) : s.Source.Substring(t[0].Pos));
             }
             else if (what.Is("TABLE") && create)
             {
@@ -608,7 +610,10 @@ namespace SqlServerStandIn
             }
             else if (create && (what.Is("VIEW") || what.Is("INDEX") || what.Is("UNIQUE") || what.Is("CLUSTERED") || what.Is("NONCLUSTERED")))
             {
-                this.Query(t, f, sink, 0);
+                // A view's WITH SCHEMABINDING (or other view options) means nothing to SQLite.
+                int options = what.Is("VIEW") ? t.FindIndex(k => k.Is("WITH")) : -1;
+                int body = what.Is("VIEW") ? t.FindIndex(k => k.Is("AS")) : -1;
+                this.Query(options >= 0 && options < body ? t.Take(options).Concat(t.Skip(body)).ToList() : t, f, sink, 0);
                 i = t.FindIndex(k => k.Is("VIEW") || k.Is("INDEX")) + 1;
                 this.Keep(what.Is("VIEW") ? "V" : "IX", TSql.ReadName(t, ref i), what.Is("VIEW") ? s.Source.Substring(t[0].Pos) : Text(s));
             }
@@ -622,7 +627,12 @@ namespace SqlServerStandIn
                 Token verb = i < t.Count ? t[i] : what;
                 Token next = i + 1 < t.Count ? t[i + 1] : what;
                 bool constraint = next.Is("CONSTRAINT") || next.Is("PRIMARY") || next.Is("FOREIGN") || next.Is("UNIQUE") || next.Is("CHECK");
-                if (verb.Is("CHECK") || verb.Is("NOCHECK") || ((verb.Is("ADD") || verb.Is("DROP")) && constraint))
+                if (verb.Is("ADD") && constraint)
+                {
+                    this.AddConstraint(table, t, i + 1, s, f, sink);
+                    return;
+                }
+                if (verb.Is("CHECK") || verb.Is("NOCHECK") || (verb.Is("DROP") && constraint))
                 {
                     return;
                 }
@@ -638,6 +648,53 @@ namespace SqlServerStandIn
             else if (!what.Is("DATABASE"))
             {
                 this.Query(t, f, sink, 0);
+            }
+        }
+
+        /// <summary>
+        /// ALTER TABLE ... ADD [CONSTRAINT name] FOREIGN KEY | UNIQUE | CHECK ...: the constraint joins
+        /// the table's kept T-SQL (for the catalog) and SQLite's own table definition, changed in
+        /// place as SQLite allows for constraints that leave the stored rows as they are; a unique
+        /// constraint becomes a unique index. A primary key added later is not kept.
+        /// </summary>
+        private void AddConstraint(string table, List<Token> t, int from, Statement s, Frame f, IResultSink sink)
+        {
+            int kind = t[from].Is("CONSTRAINT") ? from + 2 : from;
+            string name = kind > from ? t[from + 1].Text : null;
+            string kept = this.Scalar("SELECT definition FROM __definitions WHERE type = 'U' AND name = @p0", table) as string;
+            string sqlite = this.Scalar("SELECT sql FROM sqlite_master WHERE type = 'table' AND name = @p0 COLLATE NOCASE", table) as string;
+            if (kind >= t.Count || t[kind].Is("PRIMARY") || sqlite == null)
+            {
+                return;
+            }
+            if (t[kind].Is("UNIQUE"))
+            {
+                int open = t.FindIndex(kind, k => k.IsSymbol("("));
+                name = name ?? "UQ__" + table + "__" + Guid.NewGuid().ToString("N").Substring(0, 8);
+                this.RunSql("CREATE UNIQUE INDEX " + TSql.Quote(name) + " ON " + TSql.Quote(table) + " " + TSql.ToSqlite(t, open, TSql.Close(t, open), f, null),
+                    new HashSet<string>(), f, sink, 0, null);
+            }
+            else
+            {
+                string constraint = TSql.ToSqlite(t, from, t.Count, f, null);
+                long version = Convert.ToInt64(this.Scalar("PRAGMA schema_version"));
+                this.NonQuery("PRAGMA writable_schema = ON");
+                try
+                {
+                    this.NonQuery("UPDATE sqlite_master SET sql = @p0 WHERE type = 'table' AND name = @p1 COLLATE NOCASE",
+                        sqlite.Substring(0, sqlite.LastIndexOf(')')) + ", " + constraint + ")", table);
+                    this.NonQuery("PRAGMA schema_version = " + (version + 1));
+                }
+                finally
+                {
+                    this.NonQuery("PRAGMA writable_schema = OFF");
+                }
+            }
+            if (kept != null)
+            {
+                List<Token> k = TSql.Tokenize(kept);
+                int end = TSql.Close(k, k.FindIndex(x => x.IsSymbol("("))) - 1;
+                this.Keep("U", table, kept.Substring(0, k[end].Pos).TrimEnd() + ",\n    " + Text(s).Substring(t[from].Pos - t[0].Pos) + "\n" + kept.Substring(k[end].Pos));
             }
         }
 
@@ -662,12 +719,13 @@ namespace SqlServerStandIn
                 }
                 while (i < t.Count && t[i++].IsSymbol(","));
             }
-            else if (what.Is("FUNCTION"))
+            else if (what.Is("FUNCTION") || what.Is("TRIGGER") || what.Is("ASSEMBLY"))
             {
                 string name = TSql.ReadName(t, ref i);
-                if (this.NonQuery("DELETE FROM __definitions WHERE type = 'FN' AND name = @p0", name) == 0 && !ifExists)
+                string type = what.Is("FUNCTION") ? "FN" : what.Is("TRIGGER") ? "TR" : "AS";
+                if (this.NonQuery("DELETE FROM __definitions WHERE type = @p0 AND name = @p1", type, name) == 0 && !ifExists)
                 {
-                    throw new SqlError("Cannot drop the function '" + name + "', because it does not exist or you do not have permission.", 3701);
+                    throw new SqlError("Cannot drop the " + what.Text.ToLowerInvariant() + " '" + name + "', because it does not exist or you do not have permission.", 3701);
                 }
             }
             else if (what.Is("INDEX"))

@@ -4,6 +4,7 @@ Imports System.Text
 Imports System.Text.RegularExpressions
 Imports System.Threading
 Imports System.Windows.Forms
+Imports VelmeNex.ZennoRia.Business
 Imports VelmeNex.ZennoRia.IO.Compression
 
 Namespace DBEngine.SQL
@@ -137,10 +138,11 @@ Namespace DBEngine.SQL
                 Me.OpenPackage(PackagePath, Password)
                 Using Connection As SqlConnection = Me.OpenConnection("master")
                     Me.SetServerMajorVersion(Connection)
+                    Me.RunProfileScripts(Connection, ScriptType.PreDeployment, 0)
                     For Each Database As DataRow In GetRows(_Package("Databases"), "", "db_name")
                         Me.BuildDatabase(Connection, Database)
                     Next
-                    Me.RunProfileScripts(Connection)
+                    Me.RunProfileScripts(Connection, ScriptType.PostDeployment, -1)
                 End Using
             Catch ex As Exception
                 Me.ReportError("The deployment of " & Path.GetFileName(PackagePath) & " stopped: " & ex.Message, "")
@@ -178,6 +180,7 @@ Namespace DBEngine.SQL
                         FileGroups.Add(CStr(Row("name")))
                     Next
                 End If
+                Me.RunProfileScripts(Connection, ScriptType.PreDeployment, DatabasePK)
                 For Each Table As DataRow In Tables
                     Me.BuildTable(Connection, Table, FileGroups)
                 Next
@@ -534,7 +537,7 @@ Namespace DBEngine.SQL
         ''' path. One that exists already is dropped first, with the package's procedures over it.
         ''' </summary>
         Private Sub BuildAssemblies(ByVal Connection As SqlConnection, ByVal DatabasePK As Integer)
-            For Each Assembly As DataRow In GetRows(_Package("Assemblies"), "as_db_pk = " & DatabasePK.ToString, "as_pk")
+            For Each Assembly As DataRow In GetRows(_Package("Assemblies"), "as_db_pk = " & DatabasePK.ToString, "as_Rank, as_pk")
                 Dim AssemblyPath As String = GetValue(Assembly, "as_assemblypath", "")
                 Dim FileName As String = AssemblyPath.Substring(AssemblyPath.LastIndexOfAny(New Char() {"\"c, "/"c}) + 1)
                 Dim Name As String = Path.GetFileNameWithoutExtension(FileName)
@@ -657,10 +660,15 @@ Namespace DBEngine.SQL
         End Function
 
         ''' <summary>
-        ''' The profile scripts by priority, each on its database (0 is master).
+        ''' The profile scripts of the type by priority, each on its database (0 is master): those of
+        ''' DatabasePK only, or all with -1. Pre-deployment scripts run before the objects of their
+        ''' database are built (those on master before any), post-deployment ones after all.
         ''' </summary>
-        Private Sub RunProfileScripts(ByVal Connection As SqlConnection)
-            For Each Script As DataRow In GetRows(_Package("ProfileScripts"), "", "sc_Priority")
+        Private Sub RunProfileScripts(ByVal Connection As SqlConnection, ByVal Type As ScriptType, ByVal DatabasePK As Integer)
+            Dim Current As String = Connection.Database
+
+            For Each Script As DataRow In GetRows(_Package("ProfileScripts"), "sc_Type = " & CInt(Type).ToString & _
+                    If(DatabasePK < 0, "", " AND sc_db_ToExecuteOn = " & DatabasePK.ToString), "sc_Priority")
                 Dim Database As DataRow = GetRows(_Package("Databases"), "db_pk = " & GetValue(Script, "sc_db_ToExecuteOn", 0).ToString, "").FirstOrDefault
                 Dim DatabaseName As String = If(Database Is Nothing, "master", GetValue(Database, "db_name", "").Trim)
 
@@ -671,7 +679,7 @@ Namespace DBEngine.SQL
                 Catch ex As SqlException
                     Me.ReportError("The script " & GetValue(Script, "sc_Description", "") & " could not run: " & ex.Message, "")
                 Finally
-                    Connection.ChangeDatabase("master")
+                    Connection.ChangeDatabase(Current)
                 End Try
                 Me.StepDone()
             Next
@@ -724,10 +732,10 @@ Namespace DBEngine.SQL
         ''' <summary>
         ''' Loads one data set: the rows of its table that its selection criteria choose and, as
         ''' deep as its children levels say, the rows of the tables whose foreign keys point at
-        ''' them. Each is matched to the destination's rows by its primary key (the root by the
-        ''' "if exists" field under IfExistsUseField) and updated or inserted; MergeDelete also
-        ''' deletes the destination's rows in the same selection that the source doesn't hold. All
-        ''' of it is one transaction, undone when a statement fails.
+        ''' them. MergeDelete deletes the destination's rows in the same selection (children first)
+        ''' and inserts the source's; IfExistsUseField inserts only the rows whose "if exists" field
+        ''' value (a child's key) the destination doesn't hold yet. Rows keep their identity values.
+        ''' All of it is one transaction, undone when a statement fails.
         ''' </summary>
         Private Sub DeployDataSet(ByVal DataSet As DataRow)
             Dim Name As String = GetValue(DataSet, "dd_name", "")
@@ -745,7 +753,7 @@ Namespace DBEngine.SQL
             End If
             Root.Condition = GetValue(DataSet, "dd_selectioncriteria", "").Trim
             Levels.Add(Root)
-            Me.AddChildLevels(Levels, Root, CInt(GetValue(DataSet, "dd_childlevels", 0)))
+            Me.AddChildLevels(Levels, Root, GetValue(DataSet, "dd_childlevels", 0))
 
             Try
                 Me.LoadSourceRows(DataSet, Levels)
@@ -755,15 +763,18 @@ Namespace DBEngine.SQL
                     Try
                         If MergeType = DBEDeploymentMergeType.MergeDelete Then
                             For Index As Integer = Levels.Count - 1 To 0 Step -1
-                                Me.DeleteMissingRows(Connection, Transaction, Levels(Index), Statement)
+                                Statement = "DELETE FROM " & Quote(GetSchema(Levels(Index).Table, "tbl_schema"), GetValue(Levels(Index).Table, "tbl_name", "")) & _
+                                    If(Levels(Index).Condition.Length > 0, " WHERE " & Levels(Index).Condition, "")
+                                Me.ExecuteData(Connection, Transaction, Statement, Nothing, Nothing)
                             Next
                         End If
                         For Each Level As DataLevel In Levels
-                            Dim MatchFields As List(Of String) = Me.GetKeyFields(Level.Table)
-                            If Level Is Root AndAlso MergeType = DBEDeploymentMergeType.IfExistsUseField Then
-                                MatchFields = New List(Of String)(New String() {Me.GetFieldName(GetValue(DataSet, "dd_fld_IfExistsField", 0))})
+                            Dim MatchFields As New List(Of String)
+                            If MergeType = DBEDeploymentMergeType.IfExistsUseField Then
+                                MatchFields = If(Level Is Root, New List(Of String)(New String() {Me.GetFieldName(GetValue(DataSet, "dd_fld_IfExistsField", 0))}), Me.GetKeyFields(Level.Table))
+                                MatchFields.RemoveAll(Function(Field) Field.Length = 0)
                             End If
-                            Me.MergeRows(Connection, Transaction, Level, MatchFields, Statement)
+                            Me.InsertRows(Connection, Transaction, Level, MatchFields, Statement)
                             Me.SendEvent(MigratorEvent.DeployDataProgress, Level.Rows.Length.ToString & " row(s) of " & GetValue(Level.Table, "tbl_name", "") & " deployed...", "")
                         Next
                         Transaction.Commit()
@@ -778,7 +789,8 @@ Namespace DBEngine.SQL
         End Sub
 
         ''' <summary>
-        ''' Adds the child tables of Level, and theirs, down to Depth levels below the root.
+        ''' Adds the child tables of Level, and theirs, down to Depth levels below it; a table is
+        ''' taken once.
         ''' </summary>
         Private Sub AddChildLevels(ByVal Levels As List(Of DataLevel), ByVal Level As DataLevel, ByVal Depth As Integer)
             If Depth <= 0 Then Return
@@ -786,7 +798,7 @@ Namespace DBEngine.SQL
             For Each Relationship As DataRow In GetRows(_Package("Relationships"), "rl_PrimaryKeyTable = " & GetValue(Level.Table, "tbl_pk", 0).ToString, "rl_pk")
                 Dim Child As New DataLevel
                 Child.Table = Me.GetTable(GetValue(Relationship, "rl_ForeignKeyTable", 0))
-                If Child.Table Is Nothing OrElse Child.Table Is Level.Table Then Continue For
+                If Child.Table Is Nothing OrElse Levels.Exists(Function(Other) Other.Table Is Child.Table) Then Continue For
                 Child.Parent = Level
                 Child.ForeignKeyField = Me.GetFieldName(GetValue(Relationship, "rl_ForeignKeyField", 0))
                 Child.ParentKeyField = Me.GetFieldName(GetValue(Relationship, "rl_PrimaryKeyField", 0))
@@ -852,45 +864,12 @@ Namespace DBEngine.SQL
         End Sub
 
         ''' <summary>
-        ''' Deletes the destination's rows in the level's selection whose key the source rows don't
-        ''' hold.
+        ''' Inserts the level's rows, with their identity values, but those that match a row of the
+        ''' destination on all of MatchFields.
         ''' </summary>
-        Private Sub DeleteMissingRows(ByVal Connection As SqlConnection, ByVal Transaction As SqlTransaction, ByVal Level As DataLevel, ByRef Statement As String)
-            Dim Keys As List(Of String) = Me.GetKeyFields(Level.Table)
+        Private Sub InsertRows(ByVal Connection As SqlConnection, ByVal Transaction As SqlTransaction, ByVal Level As DataLevel, ByVal MatchFields As List(Of String), ByRef Statement As String)
             Dim TableName As String = Quote(GetSchema(Level.Table, "tbl_schema"), GetValue(Level.Table, "tbl_name", ""))
-            Dim SourceKeys As New List(Of String)
-            Dim Existing As New DataTable
-
-            If Keys.Count = 0 Then Return
-            For Each Row As DataRow In Level.Rows
-                SourceKeys.Add(GetKeyText(Row, Keys))
-            Next
-
-            Statement = "SELECT " & String.Join(", ", Keys.ConvertAll(Function(Key) Quote(Key)).ToArray) & " FROM " & TableName & _
-                If(Level.Condition.Length > 0, " WHERE " & Level.Condition, "")
-            Using Command As New SqlCommand(Statement, Connection, Transaction)
-                Using Adapter As New SqlDataAdapter(Command)
-                    Adapter.Fill(Existing)
-                End Using
-            End Using
-
-            For Each Row As DataRow In Existing.Rows
-                If Not SourceKeys.Contains(GetKeyText(Row, Keys)) Then
-                    Statement = "DELETE FROM " & TableName & " WHERE " & GetMatchCondition(Keys)
-                    Me.ExecuteData(Connection, Transaction, Statement, Row, Keys, Keys)
-                End If
-            Next
-        End Sub
-
-        ''' <summary>
-        ''' Updates the destination row that matches each source row on MatchFields, or inserts it
-        ''' (with its identity value) when there is none.
-        ''' </summary>
-        Private Sub MergeRows(ByVal Connection As SqlConnection, ByVal Transaction As SqlTransaction, ByVal Level As DataLevel, ByVal MatchFields As List(Of String), ByRef Statement As String)
-            Dim TableName As String = Quote(GetSchema(Level.Table, "tbl_schema"), GetValue(Level.Table, "tbl_name", ""))
-            Dim Keys As List(Of String) = Me.GetKeyFields(Level.Table)
             Dim Columns As New List(Of String)
-            Dim Updated As New List(Of String)
             Dim Identity As Boolean = False
 
             If Level.Rows.Length = 0 Then Return
@@ -899,60 +878,40 @@ Namespace DBEngine.SQL
                 If GetValue(Field, "fld_type", 0) = SqlDbType.Timestamp OrElse Not Level.Rows(0).Table.Columns.Contains(FieldName) Then Continue For
                 Columns.Add(FieldName)
                 Identity = Identity OrElse GetValue(Field, "fld_identity", False)
-                If Not GetValue(Field, "fld_identity", False) AndAlso Not Keys.Contains(FieldName) AndAlso Not MatchFields.Contains(FieldName) Then Updated.Add(FieldName)
             Next
 
             If Identity Then
                 Statement = "SET IDENTITY_INSERT " & TableName & " ON"
-                Me.ExecuteData(Connection, Transaction, Statement, Nothing, Nothing, Nothing)
+                Me.ExecuteData(Connection, Transaction, Statement, Nothing, Nothing)
             End If
             For Each Row As DataRow In Level.Rows
-                Dim Count As Integer = 0
                 If MatchFields.Count > 0 Then
-                    Statement = "SELECT COUNT(*) FROM " & TableName & " WHERE " & GetMatchCondition(MatchFields)
-                    Count = CInt(Me.ExecuteData(Connection, Transaction, Statement, Row, MatchFields, Nothing))
+                    Statement = "SELECT COUNT(*) FROM " & TableName & " WHERE " & _
+                        String.Join(" AND ", MatchFields.ConvertAll(Function(Field) Quote(Field) & " = @p" & MatchFields.IndexOf(Field).ToString).ToArray)
+                    If CInt(Me.ExecuteData(Connection, Transaction, Statement, Row, MatchFields)) > 0 Then Continue For
                 End If
-                If Count = 0 Then
-                    Statement = "INSERT INTO " & TableName & " (" & String.Join(", ", Columns.ConvertAll(Function(Column) Quote(Column)).ToArray) & ") VALUES (" & _
-                        String.Join(", ", Columns.ConvertAll(Function(Column) "@p" & Columns.IndexOf(Column).ToString).ToArray) & ")"
-                    Me.ExecuteData(Connection, Transaction, Statement, Row, Columns, Nothing)
-                ElseIf Updated.Count > 0 Then
-                    Statement = "UPDATE " & TableName & " SET " & String.Join(", ", Updated.ConvertAll(Function(Column) Quote(Column) & " = @p" & Updated.IndexOf(Column).ToString).ToArray) & _
-                        " WHERE " & GetMatchCondition(MatchFields, Updated.Count)
-                    Me.ExecuteData(Connection, Transaction, Statement, Row, Updated, MatchFields)
-                End If
+                Statement = "INSERT INTO " & TableName & " (" & String.Join(", ", Columns.ConvertAll(Function(Column) Quote(Column)).ToArray) & ") VALUES (" & _
+                    String.Join(", ", Columns.ConvertAll(Function(Column) "@p" & Columns.IndexOf(Column).ToString).ToArray) & ")"
+                Me.ExecuteData(Connection, Transaction, Statement, Row, Columns)
             Next
             If Identity Then
                 Statement = "SET IDENTITY_INSERT " & TableName & " OFF"
-                Me.ExecuteData(Connection, Transaction, Statement, Nothing, Nothing, Nothing)
+                Me.ExecuteData(Connection, Transaction, Statement, Nothing, Nothing)
             End If
         End Sub
 
         ''' <summary>
-        ''' "[a] = @pN AND [b] = @pN+1 ..." for the fields, numbered from First.
+        ''' Runs a statement of the data deployment with the row's values of Fields as @p0, @p1 ...;
+        ''' returns its first value.
         ''' </summary>
-        Private Shared Function GetMatchCondition(ByVal Fields As List(Of String), Optional ByVal First As Integer = 0) As String
-            Return String.Join(" AND ", Fields.ConvertAll(Function(Field) Quote(Field) & " = @p" & (First + Fields.IndexOf(Field)).ToString).ToArray)
-        End Function
-
-        Private Shared Function GetKeyText(ByVal Row As DataRow, ByVal Keys As List(Of String)) As String
-            Return String.Join(vbTab, Keys.ConvertAll(Function(Key) Convert.ToString(Row(Key))).ToArray)
-        End Function
-
-        ''' <summary>
-        ''' Runs a statement of the data deployment with the row's values of Fields, then of
-        ''' MoreFields, as @p0, @p1 ...; returns its first value.
-        ''' </summary>
-        Private Function ExecuteData(ByVal Connection As SqlConnection, ByVal Transaction As SqlTransaction, ByVal Statement As String, ByVal Row As DataRow, _
-                                     ByVal Fields As List(Of String), ByVal MoreFields As List(Of String)) As Object
+        Private Function ExecuteData(ByVal Connection As SqlConnection, ByVal Transaction As SqlTransaction, ByVal Statement As String, ByVal Row As DataRow, ByVal Fields As List(Of String)) As Object
             Using Command As New SqlCommand(Statement, Connection, Transaction)
-                Dim Names As New List(Of String)
-                If Fields IsNot Nothing Then Names.AddRange(Fields)
-                If MoreFields IsNot Nothing Then Names.AddRange(MoreFields)
-                For Index As Integer = 0 To Names.Count - 1
-                    Dim Parameter As SqlParameter = Command.Parameters.AddWithValue("@p" & Index.ToString, Row(Names(Index)))
-                    If Row.IsNull(Names(Index)) AndAlso Row.Table.Columns(Names(Index)).DataType Is GetType(Byte()) Then Parameter.SqlDbType = SqlDbType.VarBinary
-                Next
+                If Fields IsNot Nothing Then
+                    For Index As Integer = 0 To Fields.Count - 1
+                        Dim Parameter As SqlParameter = Command.Parameters.AddWithValue("@p" & Index.ToString, Row(Fields(Index)))
+                        If Row.IsNull(Fields(Index)) AndAlso Row.Table.Columns(Fields(Index)).DataType Is GetType(Byte()) Then Parameter.SqlDbType = SqlDbType.VarBinary
+                    Next
+                End If
                 Return Command.ExecuteScalar()
             End Using
         End Function
@@ -1010,14 +969,15 @@ Namespace DBEngine.SQL
         End Function
 
         ''' <summary>
-        ''' Reads Name.xml of the package folder; a table the package doesn't hold is empty.
+        ''' Reads Name.xml of the package folder (a DataTable written with its schema, under the name of
+        ''' its business object); a table the package doesn't hold is empty.
         ''' </summary>
         Private Shared Function ReadPackageTable(ByVal Folder As String, ByVal Name As String) As DataTable
-            Dim Table As New DataTable(Name)
+            Dim Data As New DataSet
             Dim FileName As String = Path.Combine(Folder, Name & ".xml")
 
-            If File.Exists(FileName) Then Table.ReadXml(FileName)
-            Return Table
+            If File.Exists(FileName) Then Data.ReadXml(FileName, XmlReadMode.ReadSchema)
+            Return If(Data.Tables.Count > 0, Data.Tables(0), New DataTable(Name))
         End Function
 
         ''' <summary>
