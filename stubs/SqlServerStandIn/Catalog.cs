@@ -448,7 +448,11 @@ namespace SqlServerStandIn
                     def.Keys.Add(ParseIndex(definition));
                 }
             }
-            foreach (KeyValuePair<string, TableDef> table in tables.Where(d => !views.Contains(d.Key)))
+            foreach (KeyDef key in definitions.Where(d => d.Key.StartsWith("IX:", StringComparison.Ordinal)).Select(d => ParseIndex(d.Value)).Where(k => views.Contains(k.Table)))
+            {
+                tables[key.Table].Keys.Add(key);
+            }
+            foreach (KeyValuePair<string, TableDef> table in tables.Where(d => !views.Contains(d.Key) || d.Value.Keys.Count > 0))
             {
                 this.Keys(table.Key, table.Value, columns[table.Key]);
                 int n = 0;

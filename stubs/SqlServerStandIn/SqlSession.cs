@@ -611,9 +611,14 @@ namespace SqlServerStandIn
             else if (create && (what.Is("VIEW") || what.Is("INDEX") || what.Is("UNIQUE") || what.Is("CLUSTERED") || what.Is("NONCLUSTERED")))
             {
                 // A view's WITH SCHEMABINDING (or other view options) means nothing to SQLite.
+                // SQLite indexes no view: an index on one is kept for the catalog alone.
                 int options = what.Is("VIEW") ? t.FindIndex(k => k.Is("WITH")) : -1;
                 int body = what.Is("VIEW") ? t.FindIndex(k => k.Is("AS")) : -1;
-                this.Query(options >= 0 && options < body ? t.Take(options).Concat(t.Skip(body)).ToList() : t, f, sink, 0);
+                int on = t.FindIndex(k => k.Is("ON")) + 1;
+                if (what.Is("VIEW") || on == 0 || this.ViewIndexed(t, on) == null)
+                {
+                    this.Query(options >= 0 && options < body ? t.Take(options).Concat(t.Skip(body)).ToList() : t, f, sink, 0);
+                }
                 i = t.FindIndex(k => k.Is("VIEW") || k.Is("INDEX")) + 1;
                 this.Keep(what.Is("VIEW") ? "V" : "IX", TSql.ReadName(t, ref i), what.Is("VIEW") ? s.Source.Substring(t[0].Pos) : Text(s));
             }
@@ -737,7 +742,36 @@ namespace SqlServerStandIn
             else
             {
                 this.Query(t, f, sink, 0);
+                if (what.Is("VIEW"))
+                {
+                    // The indexes kept of a view go with it.
+                    string view = TSql.ReadName(t, ref i);
+                    var indexes = new List<string>();
+                    using (SqliteCommand command = this.Command("SELECT name, definition FROM __definitions WHERE type = 'IX'", new object[0]))
+                    using (SqliteDataReader reader = command.ExecuteReader())
+                    {
+                        while (reader.Read())
+                        {
+                            List<Token> k = TSql.Tokenize(reader.GetString(1));
+                            int on = k.FindIndex(x => x.Is("ON")) + 1;
+                            if (on > 0 && string.Equals(TSql.ReadName(k, ref on), view, StringComparison.OrdinalIgnoreCase))
+                            {
+                                indexes.Add(reader.GetString(0));
+                            }
+                        }
+                    }
+                    indexes.ForEach(name => this.NonQuery("DELETE FROM __definitions WHERE type = 'IX' AND name = @p0", name));
+                }
             }
+        }
+
+        /// <summary>
+        /// The view that CREATE INDEX ... ON names at on, or null when it names a table.
+        /// </summary>
+        private string ViewIndexed(List<Token> t, int on)
+        {
+            string name = TSql.ReadName(t, ref on);
+            return this.Scalar("SELECT name FROM sqlite_master WHERE type = 'view' AND name = @p0 COLLATE NOCASE", name) as string;
         }
 
         /// <summary>

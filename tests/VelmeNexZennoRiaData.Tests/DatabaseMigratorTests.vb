@@ -198,8 +198,10 @@ Public Class DatabaseMigratorTests
         Package.Add("Triggers", "tr_pk", 1, "tr_tbl_pk", 11, "tr_Name", "trOrdersAmount", "tr_ProcedureCode", _
                     "AFTER INSERT" & vbCrLf & "AS" & vbCrLf & "UPDATE [dbo].[Orders] SET Amount = 0 WHERE Amount < 0")
 
-        Package.Add("Views", "vw_pk", 1, "vw_db_pk", 1, "vw_name", "NorthOrders", "vw_schema", "dbo", "vw_bindtoschema", False, "vw_priority", 1, _
+        Package.Add("Views", "vw_pk", 1, "vw_db_pk", 1, "vw_name", "NorthOrders", "vw_schema", "dbo", "vw_bindtoschema", True, "vw_priority", 1, _
                     "vw_sqltext", "SELECT o.OrderID, c.Name, o.Amount FROM dbo.Orders o INNER JOIN dbo.Customers c ON c.CustomerID = o.CustomerID WHERE c.Region = 'North'")
+        Package.Add("ViewIndexes", "vidx_pk", 1, "vidx_vw_pk", 1, "vidx_name", "IX_NorthOrders", "vidx_clustered", True, "vidx_unique", True)
+        Package.Add("ViewIndexFields", "idf_pk", 1, "idf_vidx_pk", 1, "idf_fieldname", "OrderID", "idf_direction", 0)
         Package.Add("UserDefinedFunctions", "udf_pk", 1, "udf_db_pk", 1, "udf_Name", "OrderTax", "udf_Schema", "dbo", "udf_Priority", 1, _
                     "udf_Procedure", "(@Amount decimal(18, 2))" & vbCrLf & "RETURNS decimal(18, 2)" & vbCrLf & "AS" & vbCrLf & "BEGIN" & vbCrLf & "RETURN @Amount * 0.2" & vbCrLf & "END")
         ' A procedure as the package writes it, with its script header, and the table's insert
@@ -326,6 +328,8 @@ Public Class DatabaseMigratorTests
         ' Orders_Insert is the package's own procedure for a table that doesn't ask for it.
         Assert.DoesNotContain("Orders_Insert:P", ShopObjects)
         Assert.Equal(1, CInt(Scalar(Shop, "SELECT COUNT(*) FROM sys.indexes WHERE name = @p0 AND fill_factor = 80", "IX_Orders_CustomerID")))
+        Assert.Equal(1, CInt(Scalar(Shop, "SELECT COUNT(*) FROM sys.indexes i JOIN sys.objects o ON o.object_id = i.object_id WHERE o.name = @p0 AND i.name = @p1 AND i.is_unique = 1", _
+                                    "NorthOrders", "IX_NorthOrders")))
         Assert.Equal(1, CInt(Scalar(Shop, "SELECT COUNT(*) FROM sys.columns c JOIN sys.identity_columns i ON i.object_id = c.object_id AND i.column_id = c.column_id WHERE c.name = @p0", "OrderID")))
         Assert.Equal("(('North'))", Scalar(Shop, "SELECT definition FROM sys.default_constraints WHERE parent_column_id = 3 AND definition LIKE @p0", "%North%"))
         Assert.Equal(1, CInt(Scalar(Shop, "SELECT COUNT(*) FROM sys.assemblies WHERE name = @p0 AND permission_set_desc = @p1", "ShopClr", "SAFE_ACCESS")))
@@ -358,7 +362,7 @@ Public Class DatabaseMigratorTests
 
         ' The next version of the package adds a field and changes the view.
         Package.AddField(103, 10, "Email", SqlDbType.NVarChar, 100)
-        Package.Tables("Views").Rows(0)("vw_sqltext") = "SELECT c.Name, c.Email FROM dbo.Customers c WHERE c.Region = 'North'"
+        Package.Tables("Views").Rows(0)("vw_sqltext") = "SELECT o.OrderID, c.Email FROM dbo.Orders o INNER JOIN dbo.Customers c ON c.CustomerID = o.CustomerID WHERE c.Region = 'North'"
         Run = Build(Package.Save())
         Assert.True(Run.Errors.Count = 0, Run.ErrorText)
         Assert.Equal(2, Run.Warnings.Count)
@@ -366,6 +370,7 @@ Public Class DatabaseMigratorTests
         Assert.Contains("Email", CStr(Scalar(Shop, "SELECT m.definition FROM sys.sql_modules m JOIN sys.objects o ON o.object_id = m.object_id WHERE o.name = @p0", "NorthOrders")))
         Assert.Contains("FK_Orders_Customers:F", Objects(Shop))
         Assert.Contains("Ping:P", Objects(Shop))
+        Assert.Equal(1, CInt(Scalar(Shop, "SELECT COUNT(*) FROM sys.indexes WHERE name = @p0", "IX_NorthOrders")))
         Assert.Equal(3, CInt(Scalar(Shop, "SELECT COUNT(*) FROM dbo.Customers")))
         Assert.Equal(4, CInt(Scalar(Audit, "SELECT COUNT(*) FROM dbo.Log")))
 
