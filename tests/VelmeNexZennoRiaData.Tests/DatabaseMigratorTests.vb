@@ -17,6 +17,11 @@ Public Class DatabaseMigratorTests
 
     Private Const Password As String = "framework"
 
+    ''' <summary>
+    ''' The name of the assembly the package holds as ShopClr.dll (this one), which its procedure names.
+    ''' </summary>
+    Private Shared ReadOnly ClrAssemblyName As String = GetType(DatabaseMigratorTests).Assembly.GetName().Name
+
     Private Shared ReadOnly Server As String = "127.0.0.1," & If(Environment.GetEnvironmentVariable("SQL_STANDIN_PORT"), "14330")
 
 #Region " A run of the migrator "
@@ -220,7 +225,7 @@ Public Class DatabaseMigratorTests
         Package.Files("ShopClr.dll") = GetType(DatabaseMigratorTests).Assembly.Location
         Package.Add("Assemblies", "as_pk", 1, "as_db_pk", 1, "as_assemblypath", "C:\Build\ShopClr.dll", "as_securitylevel", 1, "as_createsps", True, "as_Rank", 1)
         Package.Add("StoredProcedures", "sp_pk", -2, "sp_db_pk", 1, "sp_name", "Ping", "sp_schema", "dbo", "sp_priority", 4, "sp_RequireVersion", False, _
-                    "sp_procedure", "@Text nvarchar(100)" & vbCrLf & "AS EXTERNAL NAME [ShopClr].[Shop.Procedures].[Ping]")
+                    "sp_procedure", "@Text nvarchar(100)" & vbCrLf & "AS EXTERNAL NAME [" & ClrAssemblyName & "].[Shop.Procedures].[Ping]")
 
         Package.Add("Tables", "tbl_pk", 20, "tbl_db_pk", 2, "tbl_name", "Log", "tbl_schema", "dbo", "tbl_filegroup", 0)
         Package.AddField(200, 20, "LogID", SqlDbType.Int, 4, Identity:=True, Key:=True)
@@ -332,7 +337,7 @@ Public Class DatabaseMigratorTests
                                     "NorthOrders", "IX_NorthOrders")))
         Assert.Equal(1, CInt(Scalar(Shop, "SELECT COUNT(*) FROM sys.columns c JOIN sys.identity_columns i ON i.object_id = c.object_id AND i.column_id = c.column_id WHERE c.name = @p0", "OrderID")))
         Assert.Equal("(('North'))", Scalar(Shop, "SELECT definition FROM sys.default_constraints WHERE parent_column_id = 3 AND definition LIKE @p0", "%North%"))
-        Assert.Equal(1, CInt(Scalar(Shop, "SELECT COUNT(*) FROM sys.assemblies WHERE name = @p0 AND permission_set_desc = @p1", "ShopClr", "SAFE_ACCESS")))
+        Assert.Equal(1, CInt(Scalar(Shop, "SELECT COUNT(*) FROM sys.assemblies WHERE name = @p0 AND permission_set_desc = @p1", ClrAssemblyName, "SAFE_ACCESS")))
         Assert.Contains("Log:U", Objects(Audit))
         Assert.Equal(2, CInt(Scalar(Audit, "SELECT COUNT(*) FROM dbo.Log")))
 

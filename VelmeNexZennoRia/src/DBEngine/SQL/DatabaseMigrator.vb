@@ -534,22 +534,27 @@ Namespace DBEngine.SQL
 
         ''' <summary>
         ''' The CLR assemblies, from the file of the same name in the package or else from their
-        ''' path. One that exists already is dropped first, with the package's procedures over it.
+        ''' path, each under its own assembly name (the name its procedures' EXTERNAL NAME gives).
+        ''' One that exists already is dropped first, with the package's procedures over it.
         ''' </summary>
         Private Sub BuildAssemblies(ByVal Connection As SqlConnection, ByVal DatabasePK As Integer)
             For Each Assembly As DataRow In GetRows(_Package("Assemblies"), "as_db_pk = " & DatabasePK.ToString, "as_Rank, as_pk")
                 Dim AssemblyPath As String = GetValue(Assembly, "as_assemblypath", "")
                 Dim FileName As String = AssemblyPath.Substring(AssemblyPath.LastIndexOfAny(New Char() {"\"c, "/"c}) + 1)
                 Dim Name As String = Path.GetFileNameWithoutExtension(FileName)
-                Dim Bits As Byte() = Me.ReadPackageFile(FileName, AssemblyPath)
+                Dim Found As String = Me.FindPackageFile(FileName, AssemblyPath)
                 Dim Exists As Object
 
                 Me.SendEvent(MigratorEvent.ProgressUpdate, "Building assembly " & Name & "...", "")
-                If Bits Is Nothing Then
+                If Found Is Nothing Then
                     Me.ReportError("The assembly " & FileName & " is neither in the package nor at " & AssemblyPath & "...", "")
                     Me.StepDone()
                     Continue For
                 End If
+                Try
+                    Name = System.Reflection.AssemblyName.GetAssemblyName(Found).Name
+                Catch ex As BadImageFormatException
+                End Try
 
                 Exists = Me.Scalar(Connection, "SELECT COUNT(*) FROM sys.assemblies WHERE name = @p0", Name)
                 If Exists IsNot Nothing AndAlso CInt(Exists) > 0 Then
@@ -562,7 +567,7 @@ Namespace DBEngine.SQL
                 End If
 
                 Me.Execute(Connection, "CREATE ASSEMBLY " & Quote(Name) & " FROM @p0 WITH PERMISSION_SET = " & _
-                    GetPermissionSet(GetValue(Assembly, "as_securitylevel", 1)), Bits)
+                    GetPermissionSet(GetValue(Assembly, "as_securitylevel", 1)), File.ReadAllBytes(Found))
                 Me.StepDone()
             Next
         End Sub
@@ -821,11 +826,9 @@ Namespace DBEngine.SQL
             If CType(GetValue(DataSet, "dd_type", 0), DBEDeploymentDataImportType) = DBEDeploymentDataImportType.FromStaticXMLFile Then
                 Dim FileName As String = Source.Substring(Source.LastIndexOfAny(New Char() {"\"c, "/"c}) + 1)
                 Dim Data As New DataSet
-                Dim Bits As Byte() = Me.ReadPackageFile(FileName, Source)
-                If Bits Is Nothing Then Throw New FileNotFoundException("The data file " & Source & " is neither in the package nor on this machine.")
-                Using Stream As New MemoryStream(Bits)
-                    Data.ReadXml(Stream)
-                End Using
+                Dim Found As String = Me.FindPackageFile(FileName, Source)
+                If Found Is Nothing Then Throw New FileNotFoundException("The data file " & Source & " is neither in the package nor on this machine.")
+                Data.ReadXml(Found)
                 For Each Level As DataLevel In Levels
                     Dim Table As DataTable = Data.Tables(GetValue(Level.Table, "tbl_name", ""))
                     If Table Is Nothing AndAlso Level.Parent Is Nothing AndAlso Data.Tables.Count > 0 Then Table = Data.Tables(0)
@@ -981,15 +984,15 @@ Namespace DBEngine.SQL
         End Function
 
         ''' <summary>
-        ''' The bytes of the package's file of that name, else of the file at OtherPath, else Nothing.
+        ''' The package's file of that name, else the file at OtherPath, else Nothing.
         ''' </summary>
-        Private Function ReadPackageFile(ByVal FileName As String, ByVal OtherPath As String) As Byte()
+        Private Function FindPackageFile(ByVal FileName As String, ByVal OtherPath As String) As String
             If FileName.Length > 0 Then
                 For Each Found As String In Directory.GetFiles(_PackageFolder)
-                    If String.Equals(Path.GetFileName(Found), FileName, StringComparison.OrdinalIgnoreCase) Then Return File.ReadAllBytes(Found)
+                    If String.Equals(Path.GetFileName(Found), FileName, StringComparison.OrdinalIgnoreCase) Then Return Found
                 Next
             End If
-            If OtherPath.Length > 0 AndAlso File.Exists(OtherPath) Then Return File.ReadAllBytes(OtherPath)
+            If OtherPath.Length > 0 AndAlso File.Exists(OtherPath) Then Return OtherPath
             Return Nothing
         End Function
 
