@@ -13,9 +13,19 @@ Namespace Messaging
 
         Private Shared _Alerts As New List(Of InfoBox)
         Private Shared _AlertBoxSettings As New InfoBoxSettings()
+        Private Shared _ErrorBoxSettings As New InfoBoxSettings()
+        Private Shared _DefaultSpecialEffect As InfoBoxSpecialEffect = InfoBoxSpecialEffect.Sound
 
-        Private Sub New(ByVal Title As String, ByVal Message As String, ByVal Icon As MessagingIcon, ByVal Sound As MessagingSounds)
-            MyBase.New(Title, Message, "", MessageFunction.OKOnly, Icon, Sound)
+        Private _SpecialEffect As InfoBoxSpecialEffect
+        Private _GlowColor As Color
+
+        ''' <summary>
+        ''' The box plays its sound only when its effect is Sound.
+        ''' </summary>
+        Private Sub New(ByVal Title As String, ByVal Message As String, ByVal Icon As MessagingIcon, ByVal Sound As MessagingSounds, ByVal Settings As InfoBoxSettings)
+            MyBase.New(Title, Message, "", MessageFunction.OKOnly, Icon, If(Settings.EffectInForce = InfoBoxSpecialEffect.Sound, Sound, CType(0, MessagingSounds)))
+            Me._SpecialEffect = Settings.EffectInForce
+            Me._GlowColor = If(Icon = MessagingIcon.Error, Color.Red, SystemColors.Highlight)
             Me.FormBorderStyle = FormBorderStyle.FixedToolWindow
             Me.StartPosition = FormStartPosition.Manual
             Me.TopMost = True
@@ -33,10 +43,31 @@ Namespace Messaging
         End Property
 
         ''' <summary>
+        ''' The settings of the error alerts.
+        ''' </summary>
+        Public Shared ReadOnly Property ErrorBoxSettings() As InfoBoxSettings
+            Get
+                Return _ErrorBoxSettings
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The effect of the alerts whose settings name none.
+        ''' </summary>
+        Public Shared Property DefaultSpecialEffect() As InfoBoxSpecialEffect
+            Get
+                Return _DefaultSpecialEffect
+            End Get
+            Set(ByVal value As InfoBoxSpecialEffect)
+                _DefaultSpecialEffect = value
+            End Set
+        End Property
+
+        ''' <summary>
         ''' Shows an error alert.
         ''' </summary>
         Public Shared Sub ErrorBox(ByVal Title As String, ByVal Message As String)
-            ShowAlert(New InfoBox(Title, Message, MessagingIcon.Error, MessagingSounds.Error_Alert), Nothing, MessagingCardinalPosition.BottomRight)
+            ShowAlert(New InfoBox(Title, Message, MessagingIcon.Error, MessagingSounds.Error_Alert, _ErrorBoxSettings), Nothing, MessagingCardinalPosition.BottomRight)
         End Sub
 
         ''' <summary>
@@ -45,7 +76,7 @@ Namespace Messaging
         ''' </summary>
         Public Shared Sub ErrorBox(ByVal Title As String, ByVal Message As String, ByVal Owner As Control, ByVal CustomImage As Image, _
                                    ByVal Position As MessagingCardinalPosition, ByVal Icon As MessagingIcon)
-            ShowAlert(New InfoBox(Title, Message, Icon, MessagingSounds.Error_Alert), Owner, Position, CustomImage)
+            ShowAlert(New InfoBox(Title, Message, Icon, MessagingSounds.Error_Alert, _ErrorBoxSettings), Owner, Position, CustomImage)
         End Sub
 
         ''' <summary>
@@ -53,7 +84,7 @@ Namespace Messaging
         ''' </summary>
         Public Shared Sub AlertBox(ByVal Title As String, ByVal Message As String, ByVal Owner As Control, ByVal CustomImage As Image, _
                                    ByVal Position As MessagingCardinalPosition, ByVal Icon As MessagingIcon)
-            ShowAlert(New InfoBox(Title, Message, Icon, MessagingSounds.Success), Owner, Position, CustomImage)
+            ShowAlert(New InfoBox(Title, Message, Icon, MessagingSounds.Success, _AlertBoxSettings), Owner, Position, CustomImage)
         End Sub
 
         ''' <summary>
@@ -77,6 +108,8 @@ Namespace Messaging
             End If
             If Position = MessagingCardinalPosition.InsideFormTop AndAlso Owner IsNot Nothing Then
                 Box.Location = InsideFormTop(Owner.FindForm(), Box.Size)
+            ElseIf Position = MessagingCardinalPosition.Center Then
+                Box.Location = CenterOf(If(Owner Is Nothing, Nothing, Owner.FindForm()), Box.Size)
             Else
                 For Each open As InfoBox In _Alerts
                     top = Math.Min(top, open.Top)
@@ -95,6 +128,29 @@ Namespace Messaging
             Return New Point(Owner.Left + (Owner.Width - Size.Width) \ 2, Owner.PointToScreen(Point.Empty).Y + 8)
         End Function
 
+        ''' <summary>
+        ''' Where a window of the size goes to stand centred over the form, or over the screen
+        ''' without one.
+        ''' </summary>
+        Friend Shared Function CenterOf(ByVal Owner As Form, ByVal Size As Size) As Point
+            Dim area As Rectangle = If(Owner Is Nothing, Screen.PrimaryScreen.WorkingArea, Owner.Bounds)
+            Return New Point(area.Left + (area.Width - Size.Width) \ 2, area.Top + (area.Height - Size.Height) \ 2)
+        End Function
+
+        ''' <summary>
+        ''' A glowing border: bands of the icon's colour, fading towards the inside.
+        ''' </summary>
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If Me._SpecialEffect = InfoBoxSpecialEffect.GlowBorder Then
+                For band As Integer = 0 To 3
+                    Using pen As New Pen(Color.FromArgb(200 - band * 50, Me._GlowColor))
+                        e.Graphics.DrawRectangle(pen, band, band, Me.ClientSize.Width - 1 - band * 2, Me.ClientSize.Height - 1 - band * 2)
+                    End Using
+                Next
+            End If
+        End Sub
+
         Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
             _Alerts.Remove(Me)
             MyBase.OnFormClosed(e)
@@ -111,6 +167,17 @@ Namespace Messaging
 
         Private _CardinalPosition As MessagingCardinalPosition = MessagingCardinalPosition.BottomRight
 
+        ''' <summary>
+        ''' The effect of this kind of alert; InfoBox.DefaultSpecialEffect while not set.
+        ''' </summary>
+        Public Property SpecialEffect() As InfoBoxSpecialEffect?
+
+        Friend ReadOnly Property EffectInForce() As InfoBoxSpecialEffect
+            Get
+                Return If(Me.SpecialEffect, InfoBox.DefaultSpecialEffect)
+            End Get
+        End Property
+
         Public Property CardinalPosition() As MessagingCardinalPosition
             Get
                 Return Me._CardinalPosition
@@ -121,5 +188,13 @@ Namespace Messaging
         End Property
 
     End Class
+
+    ''' <summary>
+    ''' How an alert draws attention: a glowing border, or its sound.
+    ''' </summary>
+    Public Enum InfoBoxSpecialEffect As Integer
+        GlowBorder = 1
+        Sound = 2
+    End Enum
 
 End Namespace

@@ -8,6 +8,8 @@ Namespace Messaging
         BottomRight = 0
         ''' <summary>Centred inside the top of the owner form (the bottom right without one).</summary>
         InsideFormTop = 1
+        ''' <summary>Centred over the owner form (the screen without one).</summary>
+        Center = 2
     End Enum
 
 End Namespace

@@ -90,12 +90,23 @@ Namespace Messaging
                 Me._Window.Show(owner)
                 If Me.WaitWindowLocation = MessagingCardinalPosition.InsideFormTop Then
                     Me._Window.Location = InfoBox.InsideFormTop(owner, Me._Window.Size)
+                ElseIf Me.WaitWindowLocation = MessagingCardinalPosition.Center Then
+                    Me._Window.Location = InfoBox.CenterOf(owner, Me._Window.Size)
                 Else
                     Me._Window.Location = New Point(owner.Right - Me._Window.Width - 8, owner.Bottom - Me._Window.Height - 8)
                 End If
             End If
             ' The window is mapped and painted before the caller's work holds the thread.
             System.Windows.Forms.Application.DoEvents()
+        End Sub
+
+        ''' <summary>
+        ''' Shows the window with the given title and message, which it keeps.
+        ''' </summary>
+        Public Sub ShowWaitWindow(ByVal Title As String, ByVal Message As String)
+            Me.Title = Title
+            Me.Message = Message
+            Me.ShowWaitWindow()
         End Sub
 
         Public Sub HideWaitWindow()
