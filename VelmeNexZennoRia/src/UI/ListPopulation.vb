@@ -1,10 +1,13 @@
+Imports System.ComponentModel
+Imports VelmeNex.ZennoRia.Business
+
 Namespace UI
 
     ''' <summary>
-    ''' Where a list takes its rows from: a business object created from its type name, filled
-    ''' by one of its methods, and the fields each row shows.
+    ''' Where a list or combo box takes its rows from: a business object created from its type
+    ''' name, filled by one of its methods, and the fields each row shows.
     ''' </summary>
-    Public Class ListViewPopulationSettings
+    Public Class ListPopulationSettings
 
         ''' <summary>
         ''' The full name of the business object class.
@@ -23,19 +26,87 @@ Namespace UI
         Public ReadOnly Property DisplayFieldNames() As New List(Of String)
 
         ''' <summary>
-        ''' The columns, in order, each formatted over the display fields.
-        ''' </summary>
-        Public ReadOnly Property FormatColumns() As New List(Of ListViewPopulationColumn)
-
-        ''' <summary>
         ''' The format of a row shown as one text.
         ''' </summary>
         Public Property FormatString() As String = ""
 
         ''' <summary>
-        ''' The field whose value each row keeps (in the list item's Tag).
+        ''' The format of a row in a drop-down list; FormatString while empty.
+        ''' </summary>
+        Public Property DropDownFormatString() As String = ""
+
+        ''' <summary>
+        ''' The field whose value each row keeps (in the list item's Tag, or as a combo box's
+        ''' selected value).
         ''' </summary>
         Public Property ValueMember() As String = ""
+
+        ''' <summary>
+        ''' Creates the business object, raises the ListPopulating of the list through
+        ''' RaiseListPopulating for the method's parameters, and calls the method. The caller
+        ''' disposes the business object.
+        ''' </summary>
+        Friend Function CreateBusinessObject(ByVal RaiseListPopulating As Action(Of ListPopulatingEventArgs)) As BusinessLayerBase
+            Dim method() As String = Me.MethodToExecute.Split(";"c)
+            Dim parameterTypes() As Type = If(method.Length > 1 AndAlso method(1).Trim().Length > 0, method(1).Split(","c).Select(Function(name) FindType(name)).ToArray(), Type.EmptyTypes)
+            Dim e As New ListPopulatingEventArgs(parameterTypes.Length)
+            Dim bo As BusinessLayerBase
+
+            RaiseListPopulating(e)
+            bo = CType(Activator.CreateInstance(FindType(Me.BusinessObjectType)), BusinessLayerBase)
+            bo.GetType().GetMethod(method(0), parameterTypes).Invoke(bo, e.Parameters.Select(Function(parameter) parameter.Value).ToArray())
+            Return bo
+        End Function
+
+        ''' <summary>
+        ''' The values of the display fields on the current row of the business object.
+        ''' </summary>
+        Friend Function GetDisplayValues(ByVal BusinessObject As BusinessLayerBase) As Object()
+            Dim fields As PropertyDescriptorCollection = TypeDescriptor.GetProperties(BusinessObject)
+            Return Me.DisplayFieldNames.Select(Function(name) fields(name).GetValue(BusinessObject)).ToArray()
+        End Function
+
+        ''' <summary>
+        ''' The value of the ValueMember field on the current row of the business object.
+        ''' </summary>
+        Friend Function GetValue(ByVal BusinessObject As BusinessLayerBase) As Object
+            Return TypeDescriptor.GetProperties(BusinessObject)(Me.ValueMember).GetValue(BusinessObject)
+        End Function
+
+        ''' <summary>
+        ''' The type of a full name, from any assembly loaded.
+        ''' </summary>
+        Friend Shared Function FindType(ByVal TypeName As String) As Type
+            Return AppDomain.CurrentDomain.GetAssemblies().Select(Function(assembly) assembly.GetType(TypeName.Trim())).First(Function(found) found IsNot Nothing)
+        End Function
+
+    End Class
+
+    ''' <summary>
+    ''' The settings of a list view: those of ListPopulationSettings, and its columns.
+    ''' </summary>
+    Public Class ListViewPopulationSettings
+        Inherits ListPopulationSettings
+
+        ''' <summary>
+        ''' The columns, in order, each formatted over the display fields.
+        ''' </summary>
+        Public ReadOnly Property FormatColumns() As New ListViewPopulationColumnCollection
+
+    End Class
+
+    ''' <summary>
+    ''' The columns of a list view's settings.
+    ''' </summary>
+    Public Class ListViewPopulationColumnCollection
+        Inherits List(Of ListViewPopulationColumn)
+
+        Public Overloads Sub Add(ByVal FormatString As String, ByVal PopulationType As ListViewColumnPopulationType)
+            Dim column As New ListViewPopulationColumn()
+            column.FormatString = FormatString
+            column.PopulationType = PopulationType
+            Me.Add(column)
+        End Sub
 
     End Class
 

@@ -47,9 +47,28 @@ Namespace UI.Windows.Forms
             End Get
         End Property
 
+        ''' <summary>
+        ''' The theme's properties, or the built-in theme's while none is set.
+        ''' </summary>
+        Friend Shared ReadOnly Property PropertiesInForce() As ApplicationThemeProperties
+            Get
+                Return If(_ThemeProperties, New CoolBreezeTheme())
+            End Get
+        End Property
+
 #End Region
 
 #Region "Public Methods"
+
+        ''' <summary>
+        ''' Makes the named theme the application's and tells the controls. The Office 2007
+        ''' themes draw with the blue colours of <see cref="CoolBreezeTheme"/>.
+        ''' </summary>
+        Friend Shared Sub SetTheme(ByVal Theme As ApplicationThemeName)
+            _Theme = Theme
+            _ThemeProperties = New CoolBreezeTheme()
+            RaiseEvent ApplicationThemeChanged(Nothing, EventArgs.Empty)
+        End Sub
 
         ''' <summary>
         ''' Creates a translucent glass highlight of the area's size: white, fading from the top

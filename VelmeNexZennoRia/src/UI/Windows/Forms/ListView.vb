@@ -25,6 +25,11 @@ Namespace UI.Windows.Forms
         ''' </summary>
         Public Event RowPopulating(ByVal e As RowPopulatingEventArgs)
 
+        ''' <summary>
+        ''' Raised when Requery has added every row.
+        ''' </summary>
+        Public Event AfterRequery()
+
 #Region " Properties "
 
         Public Property ParentContainer() As ContainerControl
@@ -43,15 +48,7 @@ Namespace UI.Windows.Forms
         ''' group (one a header text) and its colour.
         ''' </summary>
         Public Sub Requery()
-            Dim settings As ListViewPopulationSettings = Me.PopulationDataSourceSettings
-            Dim method() As String = settings.MethodToExecute.Split(";"c)
-            Dim parameterTypes() As Type = If(method.Length > 1, method(1).Split(","c).Select(Function(name) FindType(name)).ToArray(), Type.EmptyTypes)
-            Dim e As New ListPopulatingEventArgs(parameterTypes.Length)
-
-            RaiseEvent ListPopulating(e)
-            Using bo As BusinessLayerBase = CType(Activator.CreateInstance(FindType(settings.BusinessObjectType)), BusinessLayerBase)
-                bo.GetType().GetMethod(method(0), parameterTypes).Invoke(bo, e.Parameters.Select(Function(parameter) parameter.Value).ToArray())
-
+            Using bo As BusinessLayerBase = Me.PopulationDataSourceSettings.CreateBusinessObject(Sub(e) RaiseEvent ListPopulating(e))
                 Me.BeginUpdate()
                 Me.Items.Clear()
                 Me.Groups.Clear()
@@ -62,37 +59,42 @@ Namespace UI.Windows.Forms
                 End If
                 Me.EndUpdate()
             End Using
+            RaiseEvent AfterRequery()
         End Sub
 
 #End Region
 
 #Region " Private Members "
 
+        ''' <summary>
+        ''' The row of the business object's current row: each column starts as its format string
+        ''' over the display fields (empty for a column left to the event), then RowPopulating may
+        ''' change the values, the image, the group and the colours.
+        ''' </summary>
         Private Function CreateRow(ByVal BusinessObject As BusinessLayerBase) As ListViewItem
             Dim settings As ListViewPopulationSettings = Me.PopulationDataSourceSettings
-            Dim fields As PropertyDescriptorCollection = TypeDescriptor.GetProperties(BusinessObject)
-            Dim values() As Object = settings.DisplayFieldNames.Select(Function(name) fields(name).GetValue(BusinessObject)).ToArray()
-            Dim item As New ListViewItem(settings.FormatColumns.Select(Function(column) String.Format(column.FormatString, values)).ToArray())
-            Dim e As New RowPopulatingEventArgs(BusinessObject)
-
-            item.Tag = fields(settings.ValueMember).GetValue(BusinessObject)
+            Dim values() As Object = settings.GetDisplayValues(BusinessObject)
+            Dim e As New RowPopulatingEventArgs(BusinessObject, settings.FormatColumns.Select(Function(column) If(column.PopulationType = ListViewColumnPopulationType.PopulatedThroughEvent, "", String.Format(column.FormatString, values))))
+            Dim item As ListViewItem
 
             RaiseEvent RowPopulating(e)
-            item.ImageIndex = e.ImageIndex
+            item = New ListViewItem(e.Values.Select(Function(value) If(value.DisplayValue Is Nothing, "", value.DisplayValue.ToString())).ToArray())
+            item.Tag = settings.GetValue(BusinessObject)
+            If e.ImageKey.Length > 0 Then
+                item.ImageKey = e.ImageKey
+            Else
+                item.ImageIndex = e.ImageIndex
+            End If
             If e.UseGroup Then
                 item.Group = If(Me.Groups(e.GroupHeaderText), Me.Groups.Add(e.GroupHeaderText, e.GroupHeaderText))
             End If
             If Not e.RowBackColor.IsEmpty Then
                 item.BackColor = e.RowBackColor
             End If
+            If Not e.RowForeColor.IsEmpty Then
+                item.ForeColor = e.RowForeColor
+            End If
             Return item
-        End Function
-
-        ''' <summary>
-        ''' The type of a full name, from any assembly loaded.
-        ''' </summary>
-        Private Shared Function FindType(ByVal TypeName As String) As Type
-            Return AppDomain.CurrentDomain.GetAssemblies().Select(Function(assembly) assembly.GetType(TypeName.Trim())).First(Function(found) found IsNot Nothing)
         End Function
 
 #End Region
@@ -107,8 +109,13 @@ Namespace UI.Windows.Forms
 
         Private _BusinessObject As BusinessLayerBase
 
-        Public Sub New(ByVal BusinessObject As BusinessLayerBase)
+        Private _Values As New RowPopulatingValueCollection()
+
+        Public Sub New(ByVal BusinessObject As BusinessLayerBase, ByVal ColumnValues As IEnumerable(Of String))
             Me._BusinessObject = BusinessObject
+            For Each value As String In ColumnValues
+                Me._Values.Add(New RowPopulatingValue(value))
+            Next
         End Sub
 
         Public ReadOnly Property BusinessObject() As BusinessLayerBase
@@ -118,9 +125,24 @@ Namespace UI.Windows.Forms
         End Property
 
         ''' <summary>
+        ''' The values of the row's columns, the first column first.
+        ''' </summary>
+        Public ReadOnly Property Values() As RowPopulatingValueCollection
+            Get
+                Return Me._Values
+            End Get
+        End Property
+
+        ''' <summary>
         ''' The image of the row in the list's image list; -1 for none.
         ''' </summary>
         Public Property ImageIndex() As Integer = -1
+
+        ''' <summary>
+        ''' The key of the row's image in the list's image list; it takes the place of ImageIndex
+        ''' when set.
+        ''' </summary>
+        Public Property ImageKey() As String = ""
 
         ''' <summary>
         ''' Whether the row goes into the group of GroupHeaderText.
@@ -133,6 +155,36 @@ Namespace UI.Windows.Forms
         ''' The background of the row; the list's own while empty.
         ''' </summary>
         Public Property RowBackColor() As Color = Color.Empty
+
+        ''' <summary>
+        ''' The text colour of the row; the list's own while empty.
+        ''' </summary>
+        Public Property RowForeColor() As Color = Color.Empty
+
+    End Class
+
+    ''' <summary>
+    ''' The values of a row's columns, by column index.
+    ''' </summary>
+    Public Class RowPopulatingValueCollection
+        Inherits List(Of RowPopulatingValue)
+
+        Public Function ItemByColumnIndex(ByVal ColumnIndex As Integer) As RowPopulatingValue
+            Return Me(ColumnIndex)
+        End Function
+
+    End Class
+
+    ''' <summary>
+    ''' The value a column of a row shows.
+    ''' </summary>
+    Public Class RowPopulatingValue
+
+        Public Sub New(ByVal DisplayValue As Object)
+            Me.DisplayValue = DisplayValue
+        End Sub
+
+        Public Property DisplayValue() As Object
 
     End Class
 
