@@ -23,6 +23,8 @@ Namespace Business
         Successful = 0
         ''' <summary>A required field was empty or a business rule was broken; nothing was saved.</summary>
         FailedBrokenRules = 1
+        ''' <summary>A form's save was cancelled (BeforeSave) or failed with an error (ErrorSaving).</summary>
+        Failed = 2
     End Enum
 
 End Namespace

@@ -38,7 +38,7 @@ Namespace Business
         ''' </summary>
         Private _ForeignKeys As New List(Of KeyValuePair(Of BusinessLayer, String))
         Private _SkipRulesCheck As Boolean = False
-        Private _ManageUIReadOnlyState As Boolean = True
+        Private _ManageUIReadOnlyState As Boolean = False
         Private _IsEditing As Boolean = False
         Private _InsertUsingStoredProcedure As Boolean = False
         Private _UpdateUsingStoredProcedure As Boolean = False
@@ -747,10 +747,17 @@ Namespace Business
 
         ''' <summary>
         ''' Deletes the current row: marked deleted until Save when DeferUntilSave, else at once
-        ''' in the database. Returns the number of rows deleted (1 for a deferred one).
+        ''' in the database. Returns the number of rows deleted (1 for a deferred one), 0 when the
+        ''' user does not confirm the deletion that the form asks about (see
+        ''' StandardForm.ConfirmDelete).
         ''' </summary>
         Public Function DeleteCurrentRow(Optional ByVal DeferUntilSave As Boolean = True) As Integer
             Dim deleted As Integer = 1
+            Dim form As UI.Windows.Forms.StandardForm = TryCast(Me.ParentContainer, UI.Windows.Forms.StandardForm)
+
+            If form IsNot Nothing AndAlso Not form.ConfirmDelete() Then
+                Return 0
+            End If
 
             If Not DeferUntilSave AndAlso Me.CurrentRow.RowState <> DataRowState.Added Then
                 Using connection As SqlConnection = Me.CreateConnection()

@@ -308,7 +308,8 @@ Namespace Business
             Try
                 For Each control As IBusinessBindable In Me._BoundControls
                     If Me._CurrentRow IsNot Nothing AndAlso control.BindingField.Length > 0 Then
-                        TypeDescriptor.GetProperties(control)(control.BindingProperty).SetValue(control, TypeDescriptor.GetProperties(Me)(control.BindingField).GetValue(Me))
+                        Dim target As PropertyDescriptor = TypeDescriptor.GetProperties(control)(control.BindingProperty)
+                        target.SetValue(control, ConvertForBinding(TypeDescriptor.GetProperties(Me)(control.BindingField).GetValue(Me), target.PropertyType))
                     End If
                 Next
             Finally
@@ -352,8 +353,28 @@ Namespace Business
             If Me._UpdatingBoundControls OrElse Me._CurrentRow Is Nothing OrElse control.BindingField.Length = 0 Then
                 Return
             End If
-            TypeDescriptor.GetProperties(Me)(control.BindingField).SetValue(Me, TypeDescriptor.GetProperties(control)(control.BindingProperty).GetValue(control))
+            Dim field As PropertyDescriptor = TypeDescriptor.GetProperties(Me)(control.BindingField)
+            field.SetValue(Me, ConvertForBinding(TypeDescriptor.GetProperties(control)(control.BindingProperty).GetValue(control), field.PropertyType))
         End Sub
+
+        ''' <summary>
+        ''' The value as the type a bound property or field takes: a number as an enum or as
+        ''' another number (a NumericUpDown's Decimal for an Integer field), a text as a number; an
+        ''' empty value, or one of the type already, as it is.
+        ''' </summary>
+        Friend Shared Function ConvertForBinding(ByVal Value As Object, ByVal TargetType As Type) As Object
+            Dim underlying As Type = If(Nullable.GetUnderlyingType(TargetType), TargetType)
+            If Value Is Nothing OrElse Value Is DBNull.Value OrElse TargetType.IsInstanceOfType(Value) OrElse TargetType Is GetType(Object) Then
+                Return Value
+            End If
+            If underlying.IsEnum Then
+                Return [Enum].ToObject(underlying, Convert.ChangeType(Value, [Enum].GetUnderlyingType(underlying)))
+            End If
+            If TypeOf Value Is IConvertible AndAlso GetType(IConvertible).IsAssignableFrom(underlying) Then
+                Return Convert.ChangeType(If(TypeOf Value Is [Enum], Convert.ToInt32(Value), Value), underlying)
+            End If
+            Return Value
+        End Function
 
 #End Region
 

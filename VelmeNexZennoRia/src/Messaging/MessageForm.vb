@@ -52,6 +52,10 @@ Namespace Messaging
                 Case MessageFunction.YesNo
                     Me.AddButton("&No", MessageFunctionType.No)
                     Me.AddButton("&Yes", MessageFunctionType.Yes)
+                Case MessageFunction.YesNoCancel
+                    Me.AddButton("Cancel", MessageFunctionType.Cancel)
+                    Me.AddButton("&No", MessageFunctionType.No)
+                    Me.AddButton("&Yes", MessageFunctionType.Yes)
                 Case MessageFunction.OKCancel
                     Me.AddButton("Cancel", MessageFunctionType.Cancel)
                     Me.AddButton("OK", MessageFunctionType.OK)

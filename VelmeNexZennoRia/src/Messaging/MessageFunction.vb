@@ -8,6 +8,7 @@ Namespace Messaging
         AcknowledgeOK = 2
         YesNo = 3
         OKCancel = 4
+        YesNoCancel = 5
     End Enum
 
 End Namespace
