@@ -20,6 +20,28 @@ Namespace Business
         ''' </summary>
         Property BindingProperty() As String
 
+        ''' <summary>
+        ''' Whether the field may be edited through the control.
+        ''' </summary>
+        Property BindingEditable() As Boolean
+
+        ''' <summary>
+        ''' The format the field's value is shown in; as it is while empty.
+        ''' </summary>
+        Property BindingFormat() As String
+
+        ''' <summary>
+        ''' When the control shows a change of the field (see ControlUpdateMode).
+        ''' </summary>
+        Property ControlSourceUpdateMode() As System.Windows.Forms.ControlUpdateMode
+
+        ''' <summary>
+        ''' For the designer: whether the data source update mode differs from its default, and
+        ''' putting it back.
+        ''' </summary>
+        Function ShouldSerializeBindingUpdateMode() As Boolean
+        Sub ResetBindingUpdateMode()
+
     End Interface
 
 End Namespace

@@ -39,6 +39,22 @@ Namespace UI.Windows.Forms
         End Property
 
         ''' <summary>
+        ''' Whether the field may be edited through the control.
+        ''' </summary>
+        Public Property BindingEditable() As Boolean = True Implements IBusinessBindable.BindingEditable
+
+        Public Property BindingFormat() As String = "" Implements IBusinessBindable.BindingFormat
+
+        Public Property ControlSourceUpdateMode() As ControlUpdateMode = ControlUpdateMode.OnPropertyChanged Implements IBusinessBindable.ControlSourceUpdateMode
+
+        Private Function ShouldSerializeBindingUpdateMode() As Boolean Implements IBusinessBindable.ShouldSerializeBindingUpdateMode
+            Return False
+        End Function
+
+        Private Sub ResetBindingUpdateMode() Implements IBusinessBindable.ResetBindingUpdateMode
+        End Sub
+
+        ''' <summary>
         ''' Set by the designer once it has read the business object's fields.
         ''' </summary>
         Public Property BusinessObjectEvaluated() As Boolean

@@ -31,10 +31,21 @@ Namespace UI.Windows.Forms
             End Set
         End Property
 
+        Public Property BindingFormat() As String = "" Implements IBusinessBindable.BindingFormat
+
+        Public Property ControlSourceUpdateMode() As ControlUpdateMode = ControlUpdateMode.OnPropertyChanged Implements IBusinessBindable.ControlSourceUpdateMode
+
+        Private Function ShouldSerializeBindingUpdateMode() As Boolean Implements IBusinessBindable.ShouldSerializeBindingUpdateMode
+            Return False
+        End Function
+
+        Private Sub ResetBindingUpdateMode() Implements IBusinessBindable.ResetBindingUpdateMode
+        End Sub
+
         ''' <summary>
         ''' Whether the field may be edited through the control.
         ''' </summary>
-        Public Property BindingEditable() As Boolean
+        Public Property BindingEditable() As Boolean Implements IBusinessBindable.BindingEditable
 
         ''' <summary>
         ''' Set by the designer once it has read the business object's fields.
