@@ -21,7 +21,7 @@ namespace StrataExample
 		private StrataCollapsableContainer _Container = new StrataCollapsableContainer();
 		private StrataListView _List = new StrataListView();
 		private TextBox _SearchText = new TextBox();
-		private ComboBox _SearchColumn = new ComboBox();
+		private System.Windows.Forms.ComboBox _SearchColumn = new System.Windows.Forms.ComboBox();
 		private System.Windows.Forms.Label _Status = new System.Windows.Forms.Label();
 		private ImageList _Images = new ImageList();
 
