@@ -74,10 +74,25 @@ Namespace UI
         End Function
 
         ''' <summary>
-        ''' The type of a full name, from any assembly loaded.
+        ''' The type of a full name, from any assembly loaded, or else from an assembly that a
+        ''' loaded one references (such as one whose types no code has touched yet).
         ''' </summary>
         Friend Shared Function FindType(ByVal TypeName As String) As Type
-            Return AppDomain.CurrentDomain.GetAssemblies().Select(Function(assembly) assembly.GetType(TypeName.Trim())).First(Function(found) found IsNot Nothing)
+            Dim name As String = TypeName.Trim()
+            Dim found As Type = AppDomain.CurrentDomain.GetAssemblies().Select(Function(assembly) assembly.GetType(name)).FirstOrDefault(Function(candidate) candidate IsNot Nothing)
+
+            If found Is Nothing Then
+                For Each reference As Reflection.AssemblyName In AppDomain.CurrentDomain.GetAssemblies().SelectMany(Function(assembly) assembly.GetReferencedAssemblies()).ToList()
+                    found = Type.GetType(name & ", " & reference.FullName, False)
+                    If found IsNot Nothing Then
+                        Exit For
+                    End If
+                Next
+            End If
+            If found Is Nothing Then
+                Throw New TypeLoadException("The type " & name & " was not found.")
+            End If
+            Return found
         End Function
 
     End Class
