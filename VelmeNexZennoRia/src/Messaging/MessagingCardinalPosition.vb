@@ -8,6 +8,10 @@ Namespace Messaging
         BottomRight = 0
         ''' <summary>Centred inside the top of the owner form (the bottom right without one).</summary>
         InsideFormTop = 1
+        ''' <summary>Centred on the owner form.</summary>
+        Center = 2
+        ''' <summary>The same place as Center.</summary>
+        Middle = Center
     End Enum
 
 End Namespace
