@@ -96,7 +96,8 @@ Public Class ProgressDetailDialog
 
 
     Private Sub ProgressDetailDialog_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If e.CloseReason = CloseReason.UserClosing Then
+        ' CloseWindow's close (DialogResult OK) is no abort, though Mono reports it as UserClosing.
+        If e.CloseReason = CloseReason.UserClosing AndAlso Me.DialogResult <> DialogResult.OK Then
             ' Runs ThrowException on the thread that owns the sync TextBox, so the
             ' InstallException surfaces there and stops the setup rather than on this form's
             ' thread.

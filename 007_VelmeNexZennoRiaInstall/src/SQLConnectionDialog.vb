@@ -33,10 +33,10 @@ Public Class SQLConnectionDialog
         ' The results are copied only after a connection test succeeds. Otherwise the dialog stays
         ' open and the properties keep their earlier values.
         If ValidateServerInformation() = True Then
-            _SQLServer = cboSQLServer.Text
+            _SQLServer = cboSQLServer.Text.Trim
             _WindowsAuthentication = opgWindows.Checked
-            _UserName = txtUsername.Text
-            _Password = txtPassword.Text
+            _UserName = txtUsername.Text.Trim
+            _Password = txtPassword.Text.Trim
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub

@@ -171,10 +171,9 @@ Imports VelmeNex.ZennoRia.Extensibility
             _SQLManager = New DatabaseMigrator(_SQLConnectionDialog.SQLServer, _SQLConnectionDialog.WindowsAuthentication, _ProgressWindow, _SQLConnectionDialog.UserName, _SQLConnectionDialog.Password)
             _SQLManager.DeployData(Me.GetPackagePath, Me.GetPackagePassword, PackageIDs.ToArray)
         Catch ex As Exception
-            ' Exceptions are only logged. Without DeployDataComplete, the wait in StartAfterCommit
-            ' ends only when _WaitForCompletion is cleared elsewhere, such as by closing the
-            ' progress window.
+            ' No DeployDataComplete will come, so the wait in StartAfterCommit ends here.
             WriteNewLogEntry(ex.Message, True)
+            _WaitForCompletion = False
         End Try
     End Sub
 
@@ -192,6 +191,7 @@ Imports VelmeNex.ZennoRia.Extensibility
             _SQLManager.DeployData(Me.GetSamplePackagePath, Me.GetPackagePassword, PackageIDs.ToArray)
         Catch ex As Exception
             WriteNewLogEntry(ex.Message, True)
+            _WaitForCompletion = False
         End Try
 
     End Sub
@@ -508,6 +508,7 @@ Imports VelmeNex.ZennoRia.Extensibility
         ' although Int32.Parse in the other parameter checks accepts them.
         If "1".Equals(Context.Parameters("launchactivation"), StringComparison.OrdinalIgnoreCase) Then
             Key = My.Computer.Registry.LocalMachine.OpenSubKey("Software\VelmeNex", False)
+            If Key Is Nothing Then Return
             ActivateFileName = CType(Key.GetValue("InstallDir", ""), String)
             Key.Close()
             Key = Nothing
@@ -622,7 +623,13 @@ Imports VelmeNex.ZennoRia.Extensibility
     End Sub
 
     Private Sub StartDeployment()
-        Me.DeployZennoRiaMetaData()
+        Try
+            Me.DeployZennoRiaMetaData()
+        Catch ex As Exception
+            ' A missing package or folder ends the deployment (and the wait) with its error logged.
+            WriteNewLogEntry(ex.Message, True)
+            _WaitForCompletion = False
+        End Try
     End Sub
 
 #End Region
