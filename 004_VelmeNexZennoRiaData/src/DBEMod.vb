@@ -191,7 +191,7 @@ Public Module DBEMod
 
     End Function
 
-    Public Function DBEIncrementVersion(ByVal ProfilePK As Integer, ByVal VersionType As ZennoRia.DBEngine.SQL.DBEObjectType) As Boolean
+    Public Function DBEIncrementVersion(ByVal ProfilePK As Integer, Optional ByVal VersionType As ZennoRia.DBEngine.SQL.DBEObjectType = DBEngine.SQL.DBEObjectType.Profile) As Boolean
         Dim oProfile As New DBEProfileBO
         Dim Result As Boolean
         oProfile.FillByPrimaryKey(ProfilePK)
