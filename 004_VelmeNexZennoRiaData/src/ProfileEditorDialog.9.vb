@@ -122,6 +122,16 @@ Partial Public Class ProfileEditorDialog
 #Region " List Loaders "
 
     ''' <summary>
+    ''' Makes a database the current one; its name is looked up only when it changes.
+    ''' </summary>
+    Private Sub SetCurrentDatabase(ByVal DatabasePK As Integer)
+        If _DatabasePK <> DatabasePK Then
+            _DatabasePK = DatabasePK
+            _CurrentDatabaseName = DBEDatabases.GetDatabaseName(_DatabasePK)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Lists the file groups of the database whose File Groups folder is selected.
     ''' </summary>
     Private Sub Load_FileGroupDetails()
@@ -131,10 +141,7 @@ Partial Public Class ProfileEditorDialog
         DBETVItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
 
         ' The folder node carries its database's key.
-        If _DatabasePK <> DBETVItemTag.PrimaryKey Then
-            _DatabasePK = DBETVItemTag.PrimaryKey
-            _CurrentDatabaseName = DBEDatabases.GetDatabaseName(_DatabasePK)
-        End If
+        SetCurrentDatabase(DBETVItemTag.PrimaryKey)
 
         'Setup the column specifications
         With lstDetail.Columns
@@ -216,10 +223,7 @@ Partial Public Class ProfileEditorDialog
         DBETVItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
 
         ' The folder and its category nodes carry their database's key.
-        If _DatabasePK <> DBETVItemTag.PrimaryKey Then
-            _DatabasePK = DBETVItemTag.PrimaryKey
-            _CurrentDatabaseName = DBEDatabases.GetDatabaseName(_DatabasePK)
-        End If
+        SetCurrentDatabase(DBETVItemTag.PrimaryKey)
 
         'Setup the column specifications
         With lstDetail.Columns
@@ -263,10 +267,7 @@ Partial Public Class ProfileEditorDialog
 
         DBETVItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
 
-        If _DatabasePK <> DBETVItemTag.PrimaryKey Then
-            _DatabasePK = DBETVItemTag.PrimaryKey
-            _CurrentDatabaseName = DBEDatabases.GetDatabaseName(_DatabasePK)
-        End If
+        SetCurrentDatabase(DBETVItemTag.PrimaryKey)
 
         'Setup the column specifications
         With lstDetail.Columns
@@ -305,10 +306,7 @@ Partial Public Class ProfileEditorDialog
 
         DBETVItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
 
-        If _DatabasePK <> DBETVItemTag.PrimaryKey Then
-            _DatabasePK = DBETVItemTag.PrimaryKey
-            _CurrentDatabaseName = DBEDatabases.GetDatabaseName(_DatabasePK)
-        End If
+        SetCurrentDatabase(DBETVItemTag.PrimaryKey)
 
         'Setup the column specifications
         With lstDetail.Columns
@@ -354,10 +352,7 @@ Partial Public Class ProfileEditorDialog
             _TablePK = DBETVItemTag.ParentPK
             _CurrentTableName = DBETables.GetTableNameAndSchema(_TablePK)
         End If
-        If _DatabasePK <> DBETVItemTag.DatabasePK Then
-            _DatabasePK = DBETVItemTag.DatabasePK
-            _CurrentDatabaseName = DBEDatabases.GetDatabaseName(_DatabasePK)
-        End If
+        SetCurrentDatabase(DBETVItemTag.DatabasePK)
 
         'Setup the column specifications
         With lstDetail.Columns
