@@ -68,7 +68,7 @@ Partial Public Class ProfileEditorDialog
     ''' Ctrl is read through the form's key preview, so that the detail menu can offer the
     ''' structure change without object history.
     ''' </summary>
-    Private Sub ProfileEditorDialog_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub ProfileEditorDialog_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         Me.KeyPreview = True
     End Sub
 
@@ -511,9 +511,9 @@ Partial Public Class ProfileEditorDialog
             If Not Directory.Exists(DBEProfile.dbe_packagelocation) Then
                 Directory.CreateDirectory(DBEProfile.dbe_packagelocation)
             End If
-            Dim Package As New PackageFile(PackagePath, DBEProfile.dbe_packagepassword.Length > 0, True, DBEProfile.dbe_packagepassword, CompressionType.Unknown)
-            Package.AddFiles(Files.ToArray())
-            Package.Close()
+            Using Package As New PackageFile(PackagePath, DBEProfile.dbe_packagepassword.Length > 0, True, DBEProfile.dbe_packagepassword, CompressionType.Unknown)
+                Package.AddFiles(Files.ToArray())
+            End Using
         Catch ex As Exception
             If Not unattended Then
                 InfoBox.ErrorBox("Package Not Created", ex.Message)
