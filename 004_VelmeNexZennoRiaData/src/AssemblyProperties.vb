@@ -59,7 +59,7 @@ Public Class AssemblyProperties
 
     Private Sub txtPath_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPath.TextChanged
 
-        If IO.File.Exists(txtPath.Text) Then
+        If System.IO.File.Exists(txtPath.Text) Then
 
             Try
 
@@ -81,7 +81,7 @@ Public Class AssemblyProperties
 
             ' The name is set even when loading failed, and is the file name without extension, so
             ' "C:\libs\Foo.Bar.dll" gives "Foo.Bar".
-            txtName.Text = IO.Path.GetFileNameWithoutExtension(txtPath.Text)
+            txtName.Text = System.IO.Path.GetFileNameWithoutExtension(txtPath.Text)
 
         Else
 

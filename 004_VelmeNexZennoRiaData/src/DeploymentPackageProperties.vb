@@ -132,7 +132,7 @@ Public Class DeploymentPackageProperties
         ' Any import type other than 1 browses for an XML file instead of a server.
         If CInt(cboImportType.SelectedValue) = 1 Then
             Dim bs As New BrowseSQLServers
-            If bs.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            If bs.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 txtServerorFileName.Text = bs.SelectedSQLServer.Trim()
             End If
 

@@ -6,7 +6,6 @@ Imports VelmeNex.ZennoRia.DBEngine.SQL
 Imports VelmeNex.ZennoRia.Tools
 Imports VelmeNex.ZennoRia.UI
 Imports VelmeNex.ZennoRia.UI.Windows.Forms
-Imports System.Data.SqlClient
 Imports System.Windows.Forms
 
 Partial Public Class ProfileEditorDialog : Inherits StandardForm

@@ -246,7 +246,7 @@ Partial Public Class ProfileEditorDialog
             .FormatColumns.Add("{3}.{0}", ListViewColumnPopulationType.DisplayField)
             .FormatColumns.Add("{1}", ListViewColumnPopulationType.DisplayField)
             .FormatColumns.Add("{2}", ListViewColumnPopulationType.DisplayField)
-            .MethodToExecute = "GetAllForList;System.Int32,System.Boolean,System.Boolean,System.String"
+            .MethodToExecute = "GetAll;System.Int32,System.Boolean,System.Boolean,System.String"
             .ValueMember = "sp_pk"
         End With
 
@@ -371,7 +371,7 @@ Partial Public Class ProfileEditorDialog
             .FormatColumns.Add("{0}", ListViewColumnPopulationType.DisplayField)
             .FormatColumns.Add("{1}", ListViewColumnPopulationType.DisplayField)
             .FormatColumns.Add("{2}", ListViewColumnPopulationType.DisplayField)
-            .MethodToExecute = "FillByParentPrimaryKey;System.Object"
+            .MethodToExecute = "GetAll;System.Int32"
             .ValueMember = "tr_pk"
         End With
 
@@ -422,19 +422,16 @@ Partial Public Class ProfileEditorDialog
                   boAssemblies As New DBEAssembliesBO, boProcedures As New DBEProceduresBO, boFunctions As New DBEFunctionsBO, _
                   boScripts As New DBEScriptsBO, boDeploymentData As New DBEDeploymentDataBO, boHistory As New DBEHistoryBO
 
-                ' The procedures file gets its columns even for a profile without procedures.
-                boProcedures.GetAllByProfilePK(_ProfilePK)
-                AddPackageRows(Tables, "StoredProcedures.xml", "DBEProcedures", boProcedures)
-                For Each Row As DataRow In Tables("StoredProcedures.xml").Rows
-                    Row("sp_procedure") = CreateProcedureScript("PROCEDURE", CStr(Row("sp_schema")), CStr(Row("sp_name")), NzString(Row("sp_precreate")), CStr(Row("sp_procedure")))
-                Next
-
                 boDatabases.GetAll(_ProfilePK)
                 AddPackageRows(Tables, "Databases.xml", "DBEDatabases", boDatabases)
                 For Each Database As DataRow In boDatabases.CurrentDataTable.Select()
                     Dim DatabasePK As Integer = CInt(Database("db_pk"))
 
-                    boFileGroups.FillByParentPrimaryKey(DatabasePK)
+                    ' The database's own procedures come first; the generated ones follow.
+                    boProcedures.GetAll(DatabasePK, False, False, "")
+                    AddPackageRows(Tables, "StoredProcedures.xml", "DBEProcedures", boProcedures)
+
+                    boFileGroups.GetAll(DatabasePK)
                     AddPackageRows(Tables, "FileGroups.xml", "DBEFileGroups", boFileGroups)
                     For Each FileGroup As DataRow In boFileGroups.CurrentDataTable.Select()
                         boDataFiles.GetAll(CInt(FileGroup("fg_pk")))
@@ -445,11 +442,11 @@ Partial Public Class ProfileEditorDialog
                     AddPackageRows(Tables, "Tables.xml", "DBETables", boTables)
                     If boTables.MoveFirst() Then
                         Do
-                            boFields.FillByParentPrimaryKey(boTables.tbl_pk)
+                            boFields.GetAll(boTables.tbl_pk)
                             AddPackageRows(Tables, "Fields.xml", "DBEFields", boFields)
                             AddGeneratedProcedures(Tables("StoredProcedures.xml"), boTables, boFields)
 
-                            boIndexes.FillByParentPrimaryKey(boTables.tbl_pk)
+                            boIndexes.GetAll(boTables.tbl_pk)
                             AddPackageRows(Tables, "Indexes.xml", "DBEIndexes", boIndexes)
                             For Each Index As DataRow In boIndexes.CurrentDataTable.Select()
                                 boIndexFields.GetAll(CInt(Index("idx_pk")))
@@ -458,7 +455,7 @@ Partial Public Class ProfileEditorDialog
 
                             boRelationships.FillByParentPrimaryKey(boTables.tbl_pk)
                             AddPackageRows(Tables, "Relationships.xml", "DBERelationships", boRelationships)
-                            boTriggers.FillByParentPrimaryKey(boTables.tbl_pk)
+                            boTriggers.GetAll(boTables.tbl_pk)
                             AddPackageRows(Tables, "Triggers.xml", "DBETriggers", boTriggers)
                         Loop While boTables.MoveNext()
                     End If
@@ -466,7 +463,7 @@ Partial Public Class ProfileEditorDialog
                     boViews.GetAll(DatabasePK)
                     AddPackageRows(Tables, "Views.xml", "DBEViews", boViews)
                     For Each View As DataRow In boViews.CurrentDataTable.Select()
-                        boViewIndexes.FillByParentPrimaryKey(CInt(View("vw_pk")))
+                        boViewIndexes.GetAll(CInt(View("vw_pk")))
                         AddPackageRows(Tables, "ViewIndexes.xml", "DBEViewIndexes", boViewIndexes)
                         For Each ViewIndex As DataRow In boViewIndexes.CurrentDataTable.Select()
                             boViewIndexFields.FillByParentPrimaryKey(CInt(ViewIndex("vidx_pk")))
@@ -478,7 +475,7 @@ Partial Public Class ProfileEditorDialog
                     AddPackageRows(Tables, "Assemblies.xml", "DBEAssemblies", boAssemblies)
                     AddAssemblyProcedures(Tables("StoredProcedures.xml"), boAssemblies, WorkFolder)
 
-                    boFunctions.FillByParentPrimaryKey(DatabasePK)
+                    boFunctions.GetAll(DatabasePK)
                     AddPackageRows(Tables, "UserDefinedFunctions.xml", "DBEFunctions", boFunctions)
                 Next
 
@@ -487,8 +484,12 @@ Partial Public Class ProfileEditorDialog
                         {"FileGroups.xml", boFileGroups}, {"DataFiles.xml", boDataFiles}, {"Tables.xml", boTables}, {"Fields.xml", boFields}, _
                         {"Indexes.xml", boIndexes}, {"IndexFields.xml", boIndexFields}, {"Relationships.xml", boRelationships}, _
                         {"Triggers.xml", boTriggers}, {"Views.xml", boViews}, {"ViewIndexes.xml", boViewIndexes}, _
-                        {"ViewIndexFields.xml", boViewIndexFields}, {"Assemblies.xml", boAssemblies}, {"UserDefinedFunctions.xml", boFunctions}}
+                        {"ViewIndexFields.xml", boViewIndexFields}, {"Assemblies.xml", boAssemblies}, {"StoredProcedures.xml", boProcedures}, _
+                        {"UserDefinedFunctions.xml", boFunctions}}
                     AddPackageRows(Tables, Item.Key, Item.Value.TableName, Item.Value, False)
+                Next
+                For Each Row As DataRow In Tables("StoredProcedures.xml").Select("sp_pk > 0")
+                    Row("sp_procedure") = CreateProcedureScript("PROCEDURE", CStr(Row("sp_schema")), CStr(Row("sp_name")), NzString(Row("sp_precreate")), CStr(Row("sp_procedure")))
                 Next
                 For Each Row As DataRow In Tables("UserDefinedFunctions.xml").Rows
                     Row("udf_Procedure") = CreateProcedureScript("FUNCTION", CStr(Row("udf_Schema")), CStr(Row("udf_Name")), NzString(Row("udf_PreCreate")), CStr(Row("udf_Procedure")))

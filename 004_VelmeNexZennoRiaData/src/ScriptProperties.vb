@@ -39,7 +39,7 @@ Public Class ScriptProperties
     e.Parameters(0).Value = _ProfilePK
   End Sub
 
-  Private Sub ScriptProperties_AfterSave(ByVal e As UI.AfterSaveUndoByFormEventArgs) Handles MyBase.AfterSave
+  Private Sub ScriptProperties_AfterSave(ByVal e As UI.Windows.Forms.AfterSaveUndoByFormEventArgs) Handles MyBase.AfterSave
     ' update the version number of the profile when a script is updated
     DBEIncrementVersion(_ProfilePK, SQL.DBEObjectType.Script)
 
