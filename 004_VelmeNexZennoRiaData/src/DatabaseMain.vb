@@ -271,8 +271,11 @@ Public Class DatabaseMain
 
     Private Sub SetupMDICLient()
 
+        ' The window is made an MDI container first and its own client area is the one kept,
+        ' since not every runtime makes a form an MDI container when a client is added to it.
+        Me.IsMdiContainer = True
+        _MDIClient = Me.Controls.OfType(Of MdiClient)().First()
         _MDIClient.BackColor = Color.White
-        Me.Controls.Add(_MDIClient)
 
     End Sub
 
