@@ -505,7 +505,11 @@ Partial Public Class ProfileEditorDialog
 
             Directory.CreateDirectory(WorkFolder)
             For Each Item As KeyValuePair(Of String, DataTable) In Tables
-                Item.Value.WriteXml(WorkFolder & Item.Key, XmlWriteMode.WriteSchema)
+                ' Line breaks are written as character references, so that the scripts keep their
+                ' CR LF when the file is read back.
+                Using Writer As System.Xml.XmlWriter = System.Xml.XmlWriter.Create(WorkFolder & Item.Key, New System.Xml.XmlWriterSettings With {.NewLineHandling = System.Xml.NewLineHandling.Entitize})
+                    Item.Value.WriteXml(Writer, XmlWriteMode.WriteSchema)
+                End Using
                 Files.Add(WorkFolder & Item.Key)
             Next
 

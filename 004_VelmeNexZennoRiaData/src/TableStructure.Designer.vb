@@ -488,6 +488,8 @@ Partial Class TableStructure
         'TableStructure
         '
         Me.AcceptButton = Me.cmdSave
+        Me.AutoDeleteMessage = "Are you sure you wish to delete the selected field?"
+        Me.AutoDeleteTitle = "Delete Field?"
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.AutoShowSaveChangesMessage = False
         Me.CancelButton = Me.cmdCancel

@@ -149,16 +149,13 @@ Public Class TableStructure
             Exit Sub
         End If
 
+        ' The form asks before the row goes (AutoDeleteMessage).
         Dim Item As ListViewItem = lstFields.SelectedItems(0)
-        If ShowMessageByKey("DMTDeleteField", Item.Text, DBETables.tbl_name) <> MessageFunctionType.Yes Then
+        If Not DBEFields.SeekToPrimaryKey(Item.Tag) OrElse DBEFields.DeleteCurrentRow() = 0 Then
             Exit Sub
         End If
-
-        If DBEFields.SeekToPrimaryKey(Item.Tag) Then
-            If _OrgFieldNames.ContainsKey(CInt(Item.Tag)) Then
-                _DeletedFieldPKs.Add(CInt(Item.Tag))
-            End If
-            DBEFields.DeleteCurrentRow()
+        If _OrgFieldNames.ContainsKey(CInt(Item.Tag)) Then
+            _DeletedFieldPKs.Add(CInt(Item.Tag))
         End If
         _EditFieldPK = 0
         lstFields.Items.Remove(Item)

@@ -1,0 +1,150 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports VelmeNex.ZennoRia.Application
+Imports VelmeNex.ZennoRia.Business
+Imports VelmeNex.ZennoRia.Data
+Imports VelmeNex.ZennoRia.UI
+
+''' <summary>
+''' Drives the Database Deployment Toolkit as its AppMain starts it: the data sources and the
+''' forms of InitializingApplication, the main window; answers the modal dialogs it opens from a
+''' timer that ticks in their loops; and makes the metadata the tests start from.
+''' </summary>
+Friend Class ToolkitDriver
+    Implements IDisposable
+
+    Public Main As DatabaseMain
+    ''' <summary>
+    ''' Answers the modal dialogs, as it does for the Translation Client's tests.
+    ''' </summary>
+    Private ReadOnly _Dialogs As New ClientDriver()
+
+    Public Sub New()
+        StandIn.Connect()
+        ' The toolkit's own messages, not those of the other programs built beside the tests.
+        Localization.MessageXmlPath = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "004_VelmeNexZennoRiaData", "src")) & Path.DirectorySeparatorChar
+    End Sub
+
+#Region " Start "
+
+    ''' <summary>
+    ''' Raises AppMain's own SetDataSources and InitApplication handlers as RunApplication raises
+    ''' them, and returns the form types the program asks to run.
+    ''' </summary>
+    Public Shared Function Initialize() As List(Of Type)
+        Dim e As New InitializingApplicationEventArgs()
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+        GetType(AppMain).GetMethod("SetDataSources", flags).Invoke(Nothing, Nothing)
+        GetType(AppMain).GetMethod("InitApplication", flags).Invoke(Nothing, New Object() {e})
+        Return e.Forms
+    End Function
+
+    ''' <summary>
+    ''' Creates and shows the main window of the given type, as RunApplication runs it.
+    ''' </summary>
+    Public Sub Start(ByVal MainForm As Type)
+        Me.Main = CType(Activator.CreateInstance(MainForm), DatabaseMain)
+        Me.Main.Show()
+        ClientDriver.Wait(800)
+    End Sub
+
+    Public ReadOnly Property Editor() As ProfileEditorDialog
+        Get
+            Return Me.Main.MdiChildren.OfType(Of ProfileEditorDialog)().FirstOrDefault()
+        End Get
+    End Property
+
+#End Region
+
+#Region " Dialogs "
+
+    Public Sub Expect(ByVal Answer As Action(Of Form))
+        _Dialogs.Expect(Answer)
+    End Sub
+
+
+    ''' <summary>
+    ''' Fills the profile dialog and saves it.
+    ''' </summary>
+    Public Shared Function SaveProfile(ByVal Title As String, ByVal Category As String, ByVal Location As String, ByVal FileName As String, ByVal Password As String) As Action(Of Form)
+        Return Sub(dialog)
+                   Find(Of TextBox)(dialog, "txtTitle").Text = Title
+                   Find(Of TextBox)(dialog, "txtCategory").Text = Category
+                   Find(Of TextBox)(dialog, "txtDescription").Text = "Made by the tests"
+                   Find(Of TextBox)(dialog, "txtPackageLocation").Text = Location
+                   Find(Of TextBox)(dialog, "txtPackageName").Text = FileName
+                   Find(Of TextBox)(dialog, "txtPackagePassword").Text = Password
+                   Find(Of Button)(dialog, "cmdSave").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' Opens the profile with this key from the profile list.
+    ''' </summary>
+    Public Shared Function OpenProfile(ByVal ProfilePK As Integer) As Action(Of Form)
+        Return Sub(dialog)
+                   Dim tree As TreeView = Find(Of TreeView)(dialog, "tvProfiles")
+                   tree.SelectedNode = tree.Nodes.Cast(Of TreeNode)().SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)()).First(Function(n) CInt(n.Tag) = ProfilePK)
+                   Find(Of Button)(dialog, "cmdOpen").PerformClick()
+               End Sub
+    End Function
+
+
+#End Region
+
+#Region " Metadata "
+
+    ''' <summary>
+    ''' A saved profile (its package in Folder) with one database; returns the profile key.
+    ''' </summary>
+    Public Shared Function CreateProfile(ByVal Folder As String, ByRef DatabasePK As Integer) As Integer
+        Using profile As New DBEProfileBO(), databases As New DBEDatabasesBO()
+            profile.NewRow()
+            profile.dbe_title = "Profile " & Guid.NewGuid().ToString("N")
+            profile.dbe_packagelocation = Folder
+            profile.dbe_packagename = "build.pkg"
+            profile.dbe_packagepassword = "secret"
+            Xunit.Assert.Equal(SaveUndoResult.Success, profile.Save())
+            databases.NewRow()
+            databases.db_dbe_pk = profile.dbe_pk
+            databases.db_name = "Sales"
+            Xunit.Assert.Equal(SaveUndoResult.Success, databases.Save())
+            DatabasePK = databases.db_pk
+            Return profile.dbe_pk
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' A saved table of the database; returns its key.
+    ''' </summary>
+    Public Shared Function CreateTable(ByVal DatabasePK As Integer, ByVal Name As String, ByVal InsertProcedure As Boolean) As Integer
+        Using tables As New DBETablesBO()
+            tables.NewRow()
+            tables.tbl_db_pk = DatabasePK
+            tables.tbl_name = Name
+            tables.tbl_schema = "dbo"
+            tables.tbl_AutoPkIndexGeneration = True
+            tables.tbl_insertsproc = InsertProcedure
+            tables.tbl_insertsprocname = Name & "_Insert"
+            Xunit.Assert.Equal(SaveUndoResult.Success, tables.Save())
+            Return tables.tbl_pk
+        End Using
+    End Function
+
+#End Region
+
+    Public Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
+        Return CType(Parent.Controls.Find(Name, True)(0), T)
+    End Function
+
+
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Me.Main IsNot Nothing AndAlso Not Me.Main.IsDisposed Then
+            Me.Main.Close()
+            Me.Main.Dispose()
+        End If
+        _Dialogs.Dispose()
+    End Sub
+
+End Class
