@@ -389,12 +389,12 @@ Partial Public Class ProfileEditorDialog
     ''' <summary>
     ''' Writes the profile's deployment package, dbe_packagename in dbe_packagelocation,
     ''' protected by dbe_packagepassword: one XML file (with its schema) a metadata table, as the
-    ''' import wizard and the deployment read them. The stored procedures file also holds the
-    ''' insert, update and delete procedures generated for the tables that ask for them and the
-    ''' procedures of the SQLCLR methods of the assemblies that ask for them; each procedure's
-    ''' text is a whole script that drops and creates it. Unattended (the /Build switch) it
-    ''' shows nothing; otherwise the profile is validated first and the outcome is shown.
-    ''' Returns whether the package was written.
+    ''' import wizard and the deployment read them, and the assembly and static data files they
+    ''' name. The stored procedures file also holds the insert, update and delete procedures
+    ''' generated for the tables that ask for them and the procedures of the SQLCLR methods of the
+    ''' assemblies that ask for them; each procedure's text is a whole script that drops and
+    ''' creates it. Unattended (the /Build switch) it shows nothing; otherwise the profile is
+    ''' validated first and the outcome is shown. Returns whether the package was written.
     ''' </summary>
     Private Function PackageProfileForInstall(ByVal unattended As Boolean) As Boolean
         Dim PackagePath As String = AddBS(DBEProfile.dbe_packagelocation) & DBEProfile.dbe_packagename
@@ -511,6 +511,14 @@ Partial Public Class ProfileEditorDialog
                     Item.Value.WriteXml(Writer, XmlWriteMode.WriteSchema)
                 End Using
                 Files.Add(WorkFolder & Item.Key)
+            Next
+
+            ' The files the tables name go along: the assemblies and the static data files.
+            For Each Row As DataRow In Tables("Assemblies.xml").Rows
+                If File.Exists(CStr(Row("as_assemblypath"))) Then Files.Add(CStr(Row("as_assemblypath")))
+            Next
+            For Each Row As DataRow In Tables("DeploymentData.xml").Select("dd_type = " & CInt(DBEDeploymentType.StaticData).ToString())
+                If File.Exists(NzString(Row("dd_serverorfilename"))) Then Files.Add(CStr(Row("dd_serverorfilename")))
             Next
 
             If Not Directory.Exists(DBEProfile.dbe_packagelocation) Then
