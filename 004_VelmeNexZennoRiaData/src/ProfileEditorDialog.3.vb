@@ -303,9 +303,8 @@ Partial Public Class ProfileEditorDialog
 
     Private Sub cmi_Detail_CopyTableTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmi_Detail_CopyTableTo.Click
         Select Case _CurrentObjectType
-            ' Table copy covers field and static table lists. A DBEDatabase list matches no case and
-            ' does nothing.
-            Case DBEObjectType.DBEField, DBEObjectType.StaticTable 'copy schema only
+            ' Table copy covers the table lists of a database and of its Tables folder.
+            Case DBEObjectType.DBEField, DBEObjectType.StaticTable, DBEObjectType.DBEDatabase 'copy schema only
                 ' The detail menu passes 0, while the profile menu below passes the current table
                 ' or view key.
                 CopyTableTo(0)

@@ -157,6 +157,49 @@ Public Class ProfileEditorJobTests
         End Using
     End Function
 
+    ''' <summary>
+    ''' A saved field of a table; returns its key.
+    ''' </summary>
+    Private Shared Function CreateField(ByVal TablePK As Integer, ByVal Name As String, ByVal PrimaryKey As Boolean) As Integer
+        Using fields As New DBEFieldsBO()
+            fields.NewRow()
+            fields.fld_tbl_pk = TablePK
+            fields.fld_name = Name
+            fields.fld_type = SqlDbType.Int
+            fields.fld_primarykey = PrimaryKey
+            fields.fld_rank = 1
+            Assert.Equal(SaveUndoResult.Success, fields.Save())
+            Return fields.fld_pk
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' A saved relationship: the foreign key field of one table to the primary key of another;
+    ''' as RelationshipProperties makes it, it belongs to the primary key table.
+    ''' </summary>
+    Private Shared Sub CreateRelationship(ByVal PrimaryTable As Integer, ByVal PrimaryField As Integer, ByVal ForeignTable As Integer, ByVal ForeignField As Integer)
+        Using relationships As New DBERelationshipsBO()
+            relationships.NewRow()
+            relationships.rl_tbl_pk = PrimaryTable
+            relationships.rl_name = "FK_" & ForeignTable & "_" & PrimaryTable
+            relationships.rl_PrimaryKeyTable = PrimaryTable
+            relationships.rl_PrimaryKeyField = PrimaryField
+            relationships.rl_ForeignKeyTable = ForeignTable
+            relationships.rl_ForeignKeyField = ForeignField
+            Assert.Equal(SaveUndoResult.Success, relationships.Save())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Holds Ctrl down while the detail list's menu opens, as the user does for the variants it
+    ''' offers then.
+    ''' </summary>
+    Private Sub OpenDetailMenuWithCtrl()
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(_Editor, New Object() {New KeyEventArgs(Keys.Control Or Keys.ControlKey)})
+        Dim menu As ContextMenuStrip = CType(GetType(ProfileEditorDialog).GetProperty("cmsListDetail", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(_Editor), ContextMenuStrip)
+        GetType(ToolStripDropDown).GetMethod("OnOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(menu, New Object() {New System.ComponentModel.CancelEventArgs()})
+    End Sub
+
 #End Region
 
 #Region " Databases "
@@ -193,6 +236,180 @@ Public Class ProfileEditorJobTests
         Assert.DoesNotContain("Archive2", Me.Tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
         Assert.Equal(before + 2, Me.Profile().dbe_databaseversion)
         Assert.Equal(CInt(DBEHistoryType.Deleted), CInt(Me.History().Last()("dbh_historytype")))
+    End Sub
+
+#End Region
+
+#Region " Tables "
+
+    ''' <summary>
+    ''' A table made from the tree menu (a nameless one refused) gets the default file group and
+    ''' the insert procedure's default name; the detail menu's Table Properties renames it (history
+    ''' "schema.name", table version up); a double-click opens its structure, and with Ctrl held
+    ''' the detail menu changes the structure without object history.
+    ''' </summary>
+    <Fact>
+    Public Sub TablesPropertiesAndStructure()
+        Me.Open()
+        Me.SelectNode("Sales")
+        Dim procedureName As String = ""
+        Dim versionFieldEnabled As Boolean
+        Dialog(Of TableProperties)(Sub(dialog)
+                                       ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "Orders"
+                                       ToolkitDriver.Find(Of CheckBox)(dialog, "chkCreateInsertSproc").Checked = True
+                                       procedureName = ToolkitDriver.Find(Of Control)(dialog, "txtInsertSprocName").Text
+                                       ToolkitDriver.Find(Of CheckBox)(dialog, "chkCreateUpdateSproc").Checked = True
+                                       ToolkitDriver.Find(Of ComboBox)(dialog, "cboUpdateConcurrencyType").SelectedValue = CInt(ConcurrencyTypeOptions.UseVersionNumberColumns)
+                                       versionFieldEnabled = ToolkitDriver.Find(Of ComboBox)(dialog, "cboVersionField").Enabled
+                                   End Sub, Text(Of TableProperties)("txtName", ""))
+        Me.Click("cmi_Profile_AddTable")
+        ' The new table is chosen in the tree.
+        Assert.Equal("dbo.Orders", Me.Tree.SelectedNode.Text)
+        Assert.Equal("Orders_Insert", procedureName)
+        Assert.True(versionFieldEnabled, "version field")
+        Dim ordersPk As Integer
+        Using tables As New DBETablesBO(), fileGroups As New DBEFileGroupsBO()
+            tables.GetAll(_DatabasePK)
+            Assert.True(tables.MoveByTableNameAndSchema(_DatabasePK, "Orders", "dbo"))
+            ordersPk = tables.tbl_pk
+            Assert.True(tables.tbl_insertsproc AndAlso tables.tbl_updatesproc, "procedure flags")
+            Assert.Equal("Orders_Insert", tables.tbl_insertsprocname)
+            Assert.Equal(fileGroups.GetDefaultFileGroup(_DatabasePK), tables.tbl_filegroup)
+        End Using
+
+        Dim before As Integer = Me.Profile().dbe_tableversion
+        Me.SelectNode("Sales")
+        Me.SelectRows("dbo.Orders")
+        Dialog(Of TableProperties)(Text(Of TableProperties)("txtName", "SalesOrders"))
+        Me.Click("cmi_Detail_TableProperties")
+        Assert.Equal(before + 1, Me.Profile().dbe_tableversion)
+        Assert.Equal("dbo.Orders", Me.History().Last()("dbh_oldname"))
+        Assert.Equal(CInt(DBEObjectType.Table), CInt(Me.History().Last()("dbh_type")))
+
+        Me.SelectNode("Sales")
+        CreateField(ordersPk, "Old", False)
+        _Driver.Expect(Sub(dialog) Assert.IsType(Of TableStructure)(dialog).Close())
+        Me.DoubleClickRow("dbo.SalesOrders")
+        Me.SelectRows("dbo.SalesOrders")
+        Me.OpenDetailMenuWithCtrl()
+        Assert.True(Me.Item("cmi_Detail_ModifyTable_NoHistory").Available AndAlso Not Me.Item("cmi_Detail_ModifyTable").Available, "ctrl menu")
+        Dim historyBefore As Integer = Me.History().Length
+        _Driver.Expect(Sub(dialog)
+                           ToolkitDriver.Find(Of ListView)(dialog, "lstFields").Items(0).Selected = True
+                           _Driver.Expect(ClientDriver.Press("Yes"))
+                           ToolkitDriver.Find(Of Button)(dialog, "cmdDeleteField").PerformClick()
+                           ToolkitDriver.Find(Of Button)(dialog, "cmdSave").PerformClick()
+                       End Sub)
+        Me.Click("cmi_Detail_ModifyTable_NoHistory")
+        Using fields As New DBEFieldsBO()
+            fields.GetAll(ordersPk)
+            Assert.Equal(0, fields.Count)
+        End Using
+        Assert.Equal(historyBefore, Me.History().Length)
+        Assert.False(DBEHistoryBO.IgnoreHistoryRecordCreation)
+    End Sub
+
+    ''' <summary>
+    ''' A table that holds a foreign key is not deleted (Delete key); the primary key table is, after
+    ''' the warning about the relationships that go with it (toolbar), with a history entry and a
+    ''' table version bump; Delete Selected Tables deletes every selected table.
+    ''' </summary>
+    <Fact>
+    Public Sub TablesDeleteRules()
+        Me.Open()
+        Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
+        Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
+        ToolkitDriver.CreateTable(_DatabasePK, "Notes", False)
+        CreateRelationship(customers, CreateField(customers, "CustomerID", True), orders, CreateField(orders, "CustomerID", False))
+        Me.SelectNode("Sales")
+
+        Me.SelectRows("dbo.Orders")
+        Answer("Delete Table", "OK")
+        KeyUp(Me.List, Keys.Delete)
+        Assert.Contains("dbo.Orders", Me.Rows())
+
+        Dim before As Integer = Me.Profile().dbe_tableversion
+        Me.SelectRows("dbo.Customers")
+        Answer("Delete Table", "Yes")
+        Answer("Delete Table", "Yes")
+        Me.Click("cmdDeleteTable")
+        Me.SelectNode("Sales")
+        Assert.Equal({"dbo.Notes", "dbo.Orders"}, Me.Rows().OrderBy(Function(n) n).ToArray())
+        Assert.Equal(before + 1, Me.Profile().dbe_tableversion)
+        Assert.Equal("dbo.Customers", Me.History().Last()("dbh_oldname"))
+        Assert.Equal(CInt(DBEHistoryType.Deleted), CInt(Me.History().Last()("dbh_historytype")))
+
+        Me.SelectRows("dbo.Orders", "dbo.Notes")
+        Answer("Delete Tables", "Yes")
+        Me.Click("cmi_Detail_DeleteTable")
+        Me.SelectNode("Sales")
+        Assert.Empty(Me.Rows())
+    End Sub
+
+    ''' <summary>
+    ''' Copy to, from a database's table list, copies the selected tables into another database
+    ''' with their fields, indexes and relationships, each under the first free name (_1, _2).
+    ''' </summary>
+    <Fact>
+    Public Sub TablesCopyToAnotherDatabase()
+        Me.Open()
+        Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
+        Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
+        Dim customerId As Integer = CreateField(customers, "CustomerID", True)
+        CreateRelationship(customers, customerId, orders, CreateField(orders, "CustomerID", False))
+        Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO()
+            indexes.NewRow()
+            indexes.idx_tbl_pk = customers
+            indexes.idx_name = "PK_Customers"
+            Assert.Equal(SaveUndoResult.Success, indexes.Save())
+            indexFields.NewRow()
+            indexFields.idf_idx_pk = indexes.idx_pk
+            indexFields.idf_fieldpk = customerId
+            Assert.Equal(SaveUndoResult.Success, indexFields.Save())
+        End Using
+        Dim archive As Integer
+        Using databases As New DBEDatabasesBO()
+            databases.NewRow()
+            databases.db_dbe_pk = _ProfilePK
+            databases.db_name = "Archive"
+            Assert.Equal(SaveUndoResult.Success, databases.Save())
+            archive = databases.db_pk
+        End Using
+        ToolkitDriver.CreateTable(archive, "Customers", False)
+        ToolkitDriver.CreateTable(archive, "Customers_1", False)
+        ToolkitDriver.CreateTable(archive, "Orders", False)
+        Me.SelectNode("Sales")
+
+        Me.SelectRows("dbo.Customers", "dbo.Orders")
+        _Driver.Expect(Sub(dialog)
+                           ToolkitDriver.Find(Of ComboBox)(dialog, "cboProfile").SelectedValue = _ProfilePK
+                           ToolkitDriver.Find(Of ComboBox)(dialog, "cboDatabase").SelectedValue = archive
+                           ToolkitDriver.Find(Of Button)(dialog, "cmdOK").PerformClick()
+                       End Sub)
+        Me.Click("cmi_Detail_CopyTableTo")
+
+        Using tables As New DBETablesBO(), fields As New DBEFieldsBO(), indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO()
+            tables.GetAll(archive)
+            Assert.Equal({"Customers", "Customers_1", "Customers_2", "Orders", "Orders_1"}, tables.CurrentDataTable.Select("", "tbl_name").Select(Function(r) CStr(r("tbl_name"))).ToArray())
+            Assert.True(tables.MoveByTableNameAndSchema(archive, "Customers_2", "dbo"))
+            Dim newCustomers As Integer = tables.tbl_pk
+            Assert.True(tables.MoveByTableNameAndSchema(archive, "Orders_1", "dbo"))
+            Dim newOrders As Integer = tables.tbl_pk
+            fields.GetAll(newCustomers)
+            Assert.True(fields.MoveByFieldName(newCustomers, "CustomerID"))
+            Dim newKey As Integer = fields.fld_pk
+            indexes.GetAll(newCustomers)
+            Assert.Equal("PK_Customers", indexes.idx_name)
+            indexFields.GetAll(indexes.idx_pk)
+            Assert.Equal(newKey, indexFields.idf_fieldpk)
+            relationships.FillByParentPrimaryKey(newCustomers)
+            Assert.Equal(1, relationships.Count)
+            Assert.Equal(newOrders, relationships.rl_ForeignKeyTable)
+            Assert.Equal(newKey, relationships.rl_PrimaryKeyField)
+            fields.GetAll(newOrders)
+            Assert.True(fields.MoveByFieldName(newOrders, "CustomerID"))
+            Assert.Equal(fields.fld_pk, relationships.rl_ForeignKeyField)
+        End Using
     End Sub
 
 #End Region

@@ -32,6 +32,10 @@ Namespace Business
         ''' write nothing back.
         ''' </summary>
         Private _UpdatingBoundControls As Boolean = False
+        ''' <summary>
+        ''' The bound control whose change is being written to the current row.
+        ''' </summary>
+        Private _ChangingControl As IBusinessBindable
 
 #End Region
 
@@ -50,6 +54,7 @@ Namespace Business
             MyBase.New()
             Me._DataTable = New DataTable(Me.TableName)
             Me._DataTable.Columns.AddRange(Me.CreateTableSchema())
+            AddHandler Me._DataTable.ColumnChanged, AddressOf Me.DataTable_ColumnChanged
         End Sub
 
         ''' <summary>
@@ -304,17 +309,7 @@ Namespace Business
         ''' Shows the current row in the bound controls, then raises Navigated.
         ''' </summary>
         Protected Sub OnNavigated()
-            Me._UpdatingBoundControls = True
-            Try
-                For Each control As IBusinessBindable In Me._BoundControls
-                    If Me._CurrentRow IsNot Nothing AndAlso control.BindingField.Length > 0 Then
-                        Dim target As PropertyDescriptor = TypeDescriptor.GetProperties(control)(control.BindingProperty)
-                        target.SetValue(control, ConvertForBinding(TypeDescriptor.GetProperties(Me)(control.BindingField).GetValue(Me), target.PropertyType))
-                    End If
-                Next
-            Finally
-                Me._UpdatingBoundControls = False
-            End Try
+            Me.ShowInBoundControls("")
             RaiseEvent Navigated(New NavigatedEventArgs())
         End Sub
 
@@ -354,7 +349,40 @@ Namespace Business
                 Return
             End If
             Dim field As PropertyDescriptor = TypeDescriptor.GetProperties(Me)(control.BindingField)
-            field.SetValue(Me, ConvertForBinding(TypeDescriptor.GetProperties(control)(control.BindingProperty).GetValue(control), field.PropertyType))
+            Me._ChangingControl = control
+            Try
+                field.SetValue(Me, ConvertForBinding(TypeDescriptor.GetProperties(control)(control.BindingProperty).GetValue(control), field.PropertyType))
+            Finally
+                Me._ChangingControl = Nothing
+            End Try
+        End Sub
+
+        ''' <summary>
+        ''' Shows a value that code sets in the current row in the other controls bound to its field.
+        ''' </summary>
+        Private Sub DataTable_ColumnChanged(ByVal sender As Object, ByVal e As DataColumnChangeEventArgs)
+            If e.Row Is Me._CurrentRow AndAlso Not Me._UpdatingBoundControls Then
+                Me.ShowInBoundControls(e.Column.ColumnName)
+            End If
+        End Sub
+
+        ''' <summary>
+        ''' Shows the current row in the bound controls (those bound to Field, or all when it is
+        ''' empty), but for the control whose change is being written to it.
+        ''' </summary>
+        Private Sub ShowInBoundControls(ByVal Field As String)
+            Me._UpdatingBoundControls = True
+            Try
+                For Each control As IBusinessBindable In Me._BoundControls
+                    If Me._CurrentRow IsNot Nothing AndAlso control.BindingField.Length > 0 AndAlso control IsNot Me._ChangingControl AndAlso _
+                       (Field.Length = 0 OrElse String.Equals(control.BindingField, Field, StringComparison.OrdinalIgnoreCase)) Then
+                        Dim target As PropertyDescriptor = TypeDescriptor.GetProperties(control)(control.BindingProperty)
+                        target.SetValue(control, ConvertForBinding(TypeDescriptor.GetProperties(Me)(control.BindingField).GetValue(Me), target.PropertyType))
+                    End If
+                Next
+            Finally
+                Me._UpdatingBoundControls = False
+            End Try
         End Sub
 
         ''' <summary>
