@@ -19,18 +19,22 @@ Public Class ProfileEditorJobTests
     Private _ProfilePK As Integer
     Private _DatabasePK As Integer
     Private _Editor As ProfileEditorDialog
+    ''' <summary>
+    ''' What went wrong in a dialog the test expected.
+    ''' </summary>
+    Private _DialogError As String
 
     Public Sub New()
         Directory.CreateDirectory(_Folder)
+        _ProfilePK = ToolkitDriver.CreateProfile(_Folder, _DatabasePK)
     End Sub
 
 #Region " Driving the editor "
 
     ''' <summary>
-    ''' A new profile with the database "Sales", opened in its editor from the main window.
+    ''' The test's profile (with the database "Sales"), opened in its editor from the main window.
     ''' </summary>
     Private Function Open() As ProfileEditorDialog
-        _ProfilePK = ToolkitDriver.CreateProfile(_Folder, _DatabasePK)
         Dim forms As List(Of Type) = ToolkitDriver.Initialize()
         _Driver.Expect(ToolkitDriver.OpenProfile(_ProfilePK))
         _Driver.Start(forms(0))
@@ -66,20 +70,20 @@ Public Class ProfileEditorJobTests
     End Sub
 
     ''' <summary>
-    ''' Selects the list rows that show these names (in their second column).
+    ''' Selects the list rows that show one of these names.
     ''' </summary>
     Private Sub SelectRows(ByVal ParamArray Names() As String)
         For Each item As ListViewItem In Me.List.Items
-            item.Selected = Names.Contains(item.SubItems(1).Text)
+            item.Selected = item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Any(Function(cell) Names.Contains(cell.Text))
         Next
         ClientDriver.Wait(200)
     End Sub
 
     ''' <summary>
-    ''' The second column of every row of the list.
+    ''' A column (the second unless told) of every row of the list.
     ''' </summary>
-    Private Function Rows() As String()
-        Return Me.List.Items.Cast(Of ListViewItem)().Select(Function(item) item.SubItems(1).Text).ToArray()
+    Private Function Rows(Optional ByVal Column As Integer = 1) As String()
+        Return Me.List.Items.Cast(Of ListViewItem)().Select(Function(item) item.SubItems(Column).Text).ToArray()
     End Function
 
     ''' <summary>
@@ -97,6 +101,7 @@ Public Class ProfileEditorJobTests
         Assert.True(entry.Enabled, Name & " is not enabled")
         entry.PerformClick()
         ClientDriver.Wait(300)
+        Assert.Null(_DialogError)
     End Sub
 
     ''' <summary>
@@ -111,6 +116,7 @@ Public Class ProfileEditorJobTests
         Me.SelectRows(Name)
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Me.List, New Object() {EventArgs.Empty})
         ClientDriver.Wait(300)
+        Assert.Null(_DialogError)
     End Sub
 
     ''' <summary>
@@ -128,15 +134,30 @@ Public Class ProfileEditorJobTests
     ''' Mistake set, Save is first pressed once on what Mistake leaves and must not close it.
     ''' </summary>
     Private Sub Dialog(Of T As Form)(ByVal Fill As Action(Of T), Optional ByVal Mistake As Action(Of T) = Nothing, Optional ByVal SaveButton As String = "cmdSave")
+        Me.Expect(Of T)(Sub(dialog)
+                            If Mistake IsNot Nothing Then
+                                Mistake(dialog)
+                                CType(ToolkitDriver.Find(Of Control)(dialog, SaveButton), IButtonControl).PerformClick()
+                                If Not dialog.Visible OrElse dialog.DialogResult <> DialogResult.None Then
+                                    _DialogError = GetType(T).Name & " saved the mistake"
+                                End If
+                            End If
+                            Fill(dialog)
+                            CType(ToolkitDriver.Find(Of Control)(dialog, SaveButton), IButtonControl).PerformClick()
+                        End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Expects a dialog of this type and answers it; what goes wrong is kept for the test.
+    ''' </summary>
+    Private Sub Expect(Of T As Form)(ByVal Answer As Action(Of T))
         _Driver.Expect(Sub(form)
-                           Dim dialog As T = Assert.IsType(Of T)(form)
-                           If Mistake IsNot Nothing Then
-                               Mistake(dialog)
-                               CType(ToolkitDriver.Find(Of Control)(dialog, SaveButton), IButtonControl).PerformClick()
-                               Assert.True(dialog.Visible AndAlso dialog.DialogResult = DialogResult.None, GetType(T).Name & " saved the mistake")
-                           End If
-                           Fill(dialog)
-                           CType(ToolkitDriver.Find(Of Control)(dialog, SaveButton), IButtonControl).PerformClick()
+                           Try
+                               Answer(CType(form, T))
+                           Catch ex As Exception
+                               _DialogError = form.GetType().Name & ": " & ex.ToString()
+                               form.DialogResult = DialogResult.Cancel
+                           End Try
                        End Sub)
     End Sub
 
@@ -199,6 +220,31 @@ Public Class ProfileEditorJobTests
         Dim menu As ContextMenuStrip = CType(GetType(ProfileEditorDialog).GetProperty("cmsListDetail", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(_Editor), ContextMenuStrip)
         GetType(ToolStripDropDown).GetMethod("OnOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(menu, New Object() {New System.ComponentModel.CancelEventArgs()})
     End Sub
+
+    ''' <summary>
+    ''' A saved view of the database; returns its key.
+    ''' </summary>
+    Private Function CreateView(ByVal Name As String, ByVal Sql As String, ByVal BindToSchema As Boolean) As Integer
+        Using views As New DBEViewsBO()
+            views.NewRow()
+            views.vw_db_pk = _DatabasePK
+            views.vw_name = Name
+            views.vw_schema = "dbo"
+            views.vw_sqltext = Sql
+            views.vw_bindtoschema = BindToSchema
+            Assert.Equal(SaveUndoResult.Success, views.Save())
+            Return views.vw_pk
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The text a message shows.
+    ''' </summary>
+    Private Shared Function MessageText(ByVal Message As Form) As String
+        Dim text As String = String.Join(vbLf, Message.Controls.OfType(Of Label)().Select(Function(label) label.Text))
+        ClientDriver.FindButton(Message, "OK").PerformClick()
+        Return text
+    End Function
 
 #End Region
 
@@ -409,6 +455,138 @@ Public Class ProfileEditorJobTests
             fields.GetAll(newOrders)
             Assert.True(fields.MoveByFieldName(newOrders, "CustomerID"))
             Assert.Equal(fields.fld_pk, relationships.rl_ForeignKeyField)
+        End Using
+    End Sub
+
+#End Region
+
+#Region " Indexes, relationships, triggers and views "
+
+    ''' <summary>
+    ''' An index made from the toolbar is refused with no field, then takes its field through the
+    ''' field dialog; the Delete key deletes it. A view's index is refused while the view does not
+    ''' bind to its schema.
+    ''' </summary>
+    <Fact>
+    Public Sub IndexesAndViewIndexes()
+        Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
+        CreateField(customers, "CustomerID", True)
+        CreateView("vwCustomers", "SELECT c.CustomerID FROM dbo.Customers c", False)
+        Me.Open()
+        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Indexes")
+
+        Dialog(Of IndexProperties)(Sub(dialog)
+                                       Me.Expect(Of IndexPropertiesFieldDialog)(Sub(fieldDialog)
+                                                          ToolkitDriver.Find(Of ComboBox)(fieldDialog, "cboField").SelectedIndex = 0
+                                                          ToolkitDriver.Find(Of Button)(fieldDialog, "cmdOK").PerformClick()
+                                                      End Sub)
+                                       CType(GetType(IndexProperties).GetProperty("cmdAddField", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ToolStripItem).PerformClick()
+                                   End Sub,
+                                   Sub(dialog)
+                                       ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "IX_Customers"
+                                       Answer("Index", "OK")
+                                   End Sub)
+        Me.Click("cmdAddIndex")
+        Assert.Equal({"IX_Customers"}, Me.Rows())
+        Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO()
+            indexes.GetAll(customers)
+            indexFields.GetAll(indexes.idx_pk)
+            Assert.Equal(1, indexFields.Count)
+        End Using
+        Me.SelectRows("IX_Customers")
+        Answer("Delete Index", "Yes")
+        KeyUp(Me.List, Keys.Delete)
+        Assert.Empty(Me.Rows())
+
+        Me.SelectNode("Sales", "Views", "dbo.vwCustomers", "Indexes")
+        Answer("View Index", "OK")
+        Me.Click("cmdAddIndex")
+        Assert.Empty(Me.Rows())
+    End Sub
+
+    ''' <summary>
+    ''' A relationship made from the toolbar joins the key of the table to a field of another; in
+    ''' that other table's list it shows as inherited and can neither be opened nor deleted there,
+    ''' while in its own table's list the Delete key deletes it.
+    ''' </summary>
+    <Fact>
+    Public Sub RelationshipsOwnAndInherited()
+        Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
+        Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
+        CreateField(customers, "CustomerID", True)
+        Dim foreignField As Integer = CreateField(orders, "CustomerID", False)
+        Me.Open()
+        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Relationships")
+
+        Dialog(Of RelationshipProperties)(Sub(dialog)
+                                              ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "FK_Orders_Customers"
+                                              ToolkitDriver.Find(Of ComboBox)(dialog, "cboPrimaryKeyField").SelectedIndex = 0
+                                              ToolkitDriver.Find(Of ComboBox)(dialog, "cboForeignKeyTable").SelectedValue = orders
+                                              ToolkitDriver.Find(Of ComboBox)(dialog, "cboForeignKeyField").SelectedValue = foreignField
+                                          End Sub)
+        Me.Click("cmdNewRelationship")
+        Assert.Equal({"FK_Orders_Customers"}, Me.Rows())
+
+        Me.SelectNode("Sales", "Tables", "dbo.Orders", "Relationships")
+        Assert.Equal({"FK_Orders_Customers"}, Me.Rows())
+        Assert.Equal("branch_gray.png", Me.List.Items(0).ImageKey)
+        Me.DoubleClickRow("FK_Orders_Customers")
+        Answer("Delete Relationship", "OK")
+        KeyUp(Me.List, Keys.Delete)
+        Assert.Equal({"FK_Orders_Customers"}, Me.Rows())
+
+        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Relationships")
+        Me.SelectRows("FK_Orders_Customers")
+        Answer("Delete Relationship", "Yes")
+        KeyUp(Me.List, Keys.Delete)
+        Assert.Empty(Me.Rows())
+    End Sub
+
+    ''' <summary>
+    ''' A trigger is made from the toolbar (a nameless one refused) and deleted from the detail
+    ''' menu; a view's Show Tables and Show Fields list what its SQL names, and unbinding the
+    ''' schema of a view with indexes deletes them once the user agrees.
+    ''' </summary>
+    <Fact>
+    Public Sub TriggersAndViews()
+        ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
+        Me.Open()
+        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Triggers")
+        Dialog(Of TriggerProperties)(Sub(dialog)
+                                         ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "trCustomers"
+                                         ToolkitDriver.Find(Of Control)(dialog, "syntaxCode").Text = "FOR INSERT AS SET NOCOUNT ON"
+                                     End Sub, Text(Of TriggerProperties)("txtName", ""))
+        Me.Click("cmdTriggerAdd")
+        Assert.Equal({"trCustomers"}, Me.Rows())
+        Me.SelectRows("trCustomers")
+        Answer("Delete Trigger", "Yes")
+        Me.Click("cmi_Detail_DeleteTrigger")
+        Assert.Empty(Me.Rows())
+
+        Dim viewPk As Integer = CreateView("vwOrders", "SELECT o.OrderID, c.Name AS CustomerName FROM dbo.Orders o INNER JOIN dbo.Customers c ON c.CustomerID = o.CustomerID", True)
+        Using indexes As New DBEViewIndexesBO()
+            indexes.NewRow()
+            indexes.vidx_vw_pk = viewPk
+            indexes.vidx_name = "IX_vwOrders"
+            Assert.Equal(SaveUndoResult.Success, indexes.Save())
+        End Using
+        Me.SelectNode("Sales", "Views")
+        Dim tables As String = "", fields As String = ""
+        Dialog(Of ViewProperties)(Sub(dialog)
+                                      _Driver.Expect(Sub(message) tables = MessageText(message))
+                                      ToolkitDriver.Find(Of Button)(dialog, "Button1").PerformClick()
+                                      _Driver.Expect(Sub(message) fields = MessageText(message))
+                                      ToolkitDriver.Find(Of Button)(dialog, "Button2").PerformClick()
+                                      ToolkitDriver.Find(Of CheckBox)(dialog, "CheckBox1").Checked = False
+                                      Answer("View Indexes", "Yes")
+                                  End Sub)
+        Me.DoubleClickRow("dbo.vwOrders")
+        Assert.Contains("dbo.Orders" & vbCrLf & "dbo.Customers", tables.Replace(vbLf, vbCrLf).Replace(vbCr & vbCrLf, vbCrLf))
+        Assert.Contains("Orders.OrderID", fields)
+        Assert.Contains("Customers.CustomerName", fields)
+        Using indexes As New DBEViewIndexesBO()
+            indexes.GetAll(viewPk)
+            Assert.Equal(0, indexes.Count)
         End Using
     End Sub
 

@@ -683,7 +683,7 @@ Namespace Business
             Command.CommandText = "[" & Me.TableSchema & "].[" & Me.TableName & "_" & Operation & "]"
             Command.CommandType = CommandType.StoredProcedure
             affected = Command.ExecuteNonQuery()
-            If Row.RowState <> DataRowState.Deleted Then
+            If Operation <> "Delete" Then
                 For Each fieldName As String In outputFields
                     Row(fieldName) = Convert.ChangeType(Command.Parameters("@" & fieldName).Value, Row.Table.Columns(fieldName).DataType)
                 Next
@@ -770,7 +770,7 @@ Namespace Business
         ''' Deletes the row, as it was read, from the database; returns the number of rows deleted.
         ''' </summary>
         Private Function DeleteRow(ByVal Row As DataRow, ByVal Connection As SqlConnection) As Integer
-            Dim version As DataRowVersion = If(Row.RowState = DataRowState.Added, DataRowVersion.Current, DataRowVersion.Original)
+            Dim version As DataRowVersion = If(Row.HasVersion(DataRowVersion.Original), DataRowVersion.Original, DataRowVersion.Default)
 
             Using command As New SqlCommand()
                 command.Connection = Connection

@@ -534,19 +534,20 @@ Namespace Business
 		''' Fills one row for each field the view selects, with vw_fieldname and vw_tablename set.
 		''' </summary>
 		Public Sub FillWithFieldsAndTables(ByVal ViewPK As Int32)
-			Dim view As DataRow
+			Dim view() As Object
 			Dim row As DataRow
 
 			Me.FillByPrimaryKey(ViewPK)
 			If Me.IsEmpty() Then
 				Return
 			End If
-			view = Me.CurrentRow
+			' The view's values are kept, for its row goes with Clear.
+			view = Me.CurrentRow.ItemArray
 			Dim fields As New List(Of ViewFieldDefinition)(Me.GetFieldsInView())
 			Me.Clear()
 			For Each field As ViewFieldDefinition In fields
 				row = Me.CurrentDataTable.NewRow()
-				row.ItemArray = view.ItemArray
+				row.ItemArray = view
 				row("vw_fieldname") = field.FieldName
 				row("vw_tablename") = field.TableName
 				Me.CurrentDataTable.Rows.Add(row)
