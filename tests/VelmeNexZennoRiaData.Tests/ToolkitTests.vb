@@ -25,12 +25,14 @@ Public Class ToolkitTests
     ''' <summary>
     ''' AppMain runs the main window, which opens the profile list on its own; opening a profile
     ''' there shows it in an editor window whose tree starts with the history, deployment data and
-    ''' script nodes, then each database with its folders, and the main window lists it.
+    ''' script nodes, then each database with its folders, each node filling the list, and the main
+    ''' window lists it.
     ''' </summary>
     <Fact>
     Public Sub StartOpensTheProfileListAndTheChosenProfile()
         Dim databasePk As Integer
         Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
+        ToolkitDriver.CreateTable(databasePk, "Orders", True)
         Dim forms As List(Of Type) = ToolkitDriver.Initialize()
 
         Assert.Equal({GetType(DatabaseMain)}, forms.ToArray())
@@ -44,7 +46,27 @@ Public Class ToolkitTests
         Assert.Equal({"Object Name History", "Deployment Data", "Profile Scripts", "Sales"}, tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
         Assert.Equal({"File Groups", "Stored Procedures", "Assemblies", "Tables", "Views", "User-Defined Functions"}, tree.Nodes(3).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray())
         Assert.Equal(editor.Text, ToolkitDriver.Find(Of VelmeNex.ZennoRia.UI.Windows.Forms.ThemedLinkMenu)(_Driver.Main, "tlmOpenProfiles").ItemCollection.Item(profilePk.ToString()).Title)
+
+        ' Every node fills the list without an error; the procedures show the generated one.
+        Dim list As ListView = ToolkitDriver.Find(Of ListView)(editor, "lstDetail")
+        For Each node As TreeNode In AllNodes(tree.Nodes)
+            tree.SelectedNode = node
+            ClientDriver.Wait(50)
+            If node.Text = "Stored Procedures" Then
+                Assert.Equal("dbo.Orders_Insert", list.Items.Cast(Of ListViewItem)().Single().SubItems(2).Text)
+                Assert.Equal(0, CInt(list.Items(0).Tag))
+            End If
+        Next
     End Sub
+
+    Private Shared Iterator Function AllNodes(ByVal Nodes As TreeNodeCollection) As IEnumerable(Of TreeNode)
+        For Each node As TreeNode In Nodes
+            Yield node
+            For Each child As TreeNode In AllNodes(node.Nodes)
+                Yield child
+            Next
+        Next
+    End Function
 
     ''' <summary>
     ''' A profile made through the properties dialog comes back with what was typed when it is
