@@ -218,6 +218,16 @@ Public Module DBEMod
 
     End Function
 
+    ''' <summary>
+    ''' The text of a column value; empty for a null.
+    ''' </summary>
+    Public Function NzString(ByVal Value As Object) As String
+        If Value Is Nothing OrElse IsDBNull(Value) Then
+            Return ""
+        End If
+        Return CStr(Value)
+    End Function
+
 #End Region
 
 End Module

@@ -666,13 +666,6 @@ Partial Public Class ProfileEditorDialog
         Return Script.ToString()
     End Function
 
-    Private Shared Function NzString(ByVal Value As Object) As String
-        If Value Is Nothing OrElse IsDBNull(Value) Then
-            Return ""
-        End If
-        Return CStr(Value)
-    End Function
-
 #End Region
 
 End Class

@@ -389,13 +389,6 @@ Public Class TableStructure
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
 
-    Private Shared Function NzString(ByVal Value As Object) As String
-        If Value Is Nothing OrElse IsDBNull(Value) Then
-            Return ""
-        End If
-        Return CStr(Value)
-    End Function
-
 #End Region
 
 End Class
