@@ -193,7 +193,7 @@ Partial Public Class ProfileEditorDialog
                 e.UseGroup = True
                 ' Scripts are grouped by the display value of their type.
                 e.GroupHeaderText = GetEnumDisplayValue(CType(e.BusinessObject, DBEScriptsBO).sc_Type)
-                e.ImageKey = "profile_script.png"
+                e.ImageKey = "profile_scripts.png"
             Case DBEObjectType.DBETrigger
                 e.ImageKey = "trigger"
         End Select
