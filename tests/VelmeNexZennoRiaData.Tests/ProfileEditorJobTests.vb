@@ -592,6 +592,108 @@ Public Class ProfileEditorJobTests
 
 #End Region
 
+#Region " Procedures, functions and assemblies "
+
+    ''' <summary>
+    ''' The procedures of a database are grouped by category in the tree; a table's generated
+    ''' insert procedure is listed (while the toolbar shows them) and cannot be opened; a procedure
+    ''' made from the toolbar (a nameless one refused) in a new category gets its tree node; the
+    ''' Delete key deletes it. A function is made and deleted the same way.
+    ''' </summary>
+    <Fact>
+    Public Sub ProceduresAndFunctions()
+        ToolkitDriver.CreateTable(_DatabasePK, "Orders", True)
+        Using procedures As New DBEProceduresBO()
+            procedures.NewRow()
+            procedures.sp_db_pk = _DatabasePK
+            procedures.sp_name = "GetOrders"
+            procedures.sp_schema = "dbo"
+            procedures.sp_Category = "Reports"
+            procedures.sp_procedure = "AS SELECT 1"
+            Assert.Equal(SaveUndoResult.Success, procedures.Save())
+        End Using
+        Me.Open()
+        Me.SelectNode("Sales", "Stored Procedures", "Reports")
+        Assert.Equal({"dbo.GetOrders"}, Me.Rows(2))
+
+        Me.SelectNode("Sales", "Stored Procedures")
+        ' The toolbar's choice is kept from the last run.
+        If Not CType(Me.Item("cmdShowAutoGenProcedures"), ToolStripButton).Checked Then
+            Me.Click("cmdShowAutoGenProcedures")
+        End If
+        Assert.Contains("dbo.Orders_Insert", Me.Rows(2))
+        Answer("Generated Procedure", "OK")
+        Me.DoubleClickRow("dbo.Orders_Insert")
+        Me.Click("cmdShowAutoGenProcedures")
+        Assert.DoesNotContain("dbo.Orders_Insert", Me.Rows(2))
+
+        Dialog(Of StoredProceduresProperties)(Sub(dialog)
+                                                  ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "GetCustomers"
+                                                  ToolkitDriver.Find(Of Control)(dialog, "cboCategory").Text = "Lists"
+                                                  ToolkitDriver.Find(Of Control)(dialog, "syntaxCode").Text = "AS SELECT 2"
+                                              End Sub, Text(Of StoredProceduresProperties)("txtName", ""))
+        Me.Click("cmdNewProcedure")
+        Me.SelectNode("Sales", "Stored Procedures", "Lists")
+        Assert.Equal({"dbo.GetCustomers"}, Me.Rows(2))
+        Me.SelectRows("dbo.GetCustomers")
+        Answer("Delete Stored Procedure", "Yes")
+        KeyUp(Me.List, Keys.Delete)
+        Assert.Empty(Me.Rows(2))
+
+        Me.SelectNode("Sales", "User-Defined Functions")
+        Dialog(Of UserDefinedFunctionProperties)(Sub(dialog)
+                                                     ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "fnTotal"
+                                                     ToolkitDriver.Find(Of Control)(dialog, "syntaxCode").Text = "() RETURNS int AS BEGIN RETURN 1 END"
+                                                 End Sub, Text(Of UserDefinedFunctionProperties)("txtName", ""))
+        Me.Click("cmdNewFunction")
+        Assert.Contains("dbo.fnTotal", Me.Rows(2))
+        Me.SelectRows("dbo.fnTotal")
+        Answer("Delete Function", "Yes")
+        Me.Click("cmi_Detail_DeleteFunction")
+        Assert.Empty(Me.Rows())
+    End Sub
+
+    ''' <summary>
+    ''' An assembly chosen by its path shows the details read from the DLL; moving it up keeps the
+    ''' new order as the ranks; an assembly whose DLL is gone shows the missing icon.
+    ''' </summary>
+    <Fact>
+    Public Sub AssembliesDetailsRankAndMissingFile()
+        Dim dll As String = Path.Combine(_Folder, "Sales.Clr.dll")
+        File.Copy(GetType(ProfileEditorJobTests).Assembly.Location, dll)
+        Using assemblies As New DBEAssembliesBO()
+            assemblies.NewRow()
+            assemblies.as_db_pk = _DatabasePK
+            assemblies.as_assemblypath = Path.Combine(_Folder, "Gone.dll")
+            assemblies.as_Rank = 1
+            Assert.Equal(SaveUndoResult.Success, assemblies.Save())
+        End Using
+        Me.Open()
+        Me.SelectNode("Sales", "Assemblies")
+        Assert.Equal("gear_error.png", Me.List.Items(0).ImageKey)
+
+        Dim details As Object = Nothing
+        Dialog(Of AssemblyProperties)(Sub(dialog)
+                                          ToolkitDriver.Find(Of Control)(dialog, "txtPath").Text = dll
+                                          details = ToolkitDriver.Find(Of PropertyGrid)(dialog, "grdProperty").SelectedObject
+                                      End Sub)
+        Me.Click("cmdNewAssembly")
+        Assert.Equal({"Sales.Clr", "Gone"}, Me.Rows())
+        Assert.Equal(GetType(ProfileEditorJobTests).Assembly.FullName, details.GetType().GetProperty("Name").GetValue(details))
+        Assert.Equal("gear.png", Me.List.Items(0).ImageKey)
+
+        Me.SelectRows("Gone")
+        Me.Click("cmi_Detail_MoveAssemblyUp")
+        Me.SelectNode("Sales", "Assemblies")
+        Assert.Equal({"Gone", "Sales.Clr"}, Me.Rows())
+        Using assemblies As New DBEAssembliesBO()
+            assemblies.GetAll(_DatabasePK)
+            Assert.Equal({"Gone.dll", "Sales.Clr.dll"}, assemblies.CurrentDataTable.Select("", "as_Rank").Select(Function(r) Path.GetFileName(CStr(r("as_assemblypath")))).ToArray())
+        End Using
+    End Sub
+
+#End Region
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _Driver.Dispose()
         Directory.Delete(_Folder, True)
