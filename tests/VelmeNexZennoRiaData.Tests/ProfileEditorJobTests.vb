@@ -694,6 +694,88 @@ Public Class ProfileEditorJobTests
 
 #End Region
 
+#Region " Profiles and object name history "
+
+    ''' <summary>
+    ''' The profile list groups the profiles by category; Delete takes one away after the
+    ''' confirmation (No keeps it); the editor's Profile button edits the opened profile and its
+    ''' title follows.
+    ''' </summary>
+    <Fact>
+    Public Sub ProfilesListDeleteAndProperties()
+        Dim otherPk As Integer
+        Dim other As Integer = ToolkitDriver.CreateProfile(_Folder, otherPk)
+        Dim category As String = "Retail " & Guid.NewGuid().ToString("N")
+        For Each pk As Integer In {_ProfilePK, other}
+            Using profile As New DBEProfileBO()
+                profile.FillByPrimaryKey(pk)
+                profile.dbe_Category = category
+                Assert.Equal(SaveUndoResult.Success, profile.Save())
+            End Using
+        Next
+        Dim grouped As String() = Nothing
+        Expect(Of ProfileOpen)(Sub(dialog)
+                                   Dim tree As TreeView = ToolkitDriver.Find(Of TreeView)(dialog, "tvProfiles")
+                                   Dim group As TreeNode = tree.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = category)
+                                   grouped = group.Nodes.Cast(Of TreeNode)().Select(Function(n) CStr(CInt(n.Tag))).ToArray()
+                                   tree.SelectedNode = group.Nodes.Cast(Of TreeNode)().First(Function(n) CInt(n.Tag) = other)
+                                   Answer("Delete Data Profile?", "No")
+                                   ToolkitDriver.Find(Of Button)(dialog, "cmdDelete").PerformClick()
+                                   Answer("Delete Data Profile?", "Yes")
+                                   ToolkitDriver.Find(Of Button)(dialog, "cmdDelete").PerformClick()
+                                   ToolkitDriver.OpenProfile(_ProfilePK)(dialog)
+                               End Sub)
+        _Driver.Start(ToolkitDriver.Initialize()(0))
+        _Editor = _Driver.Editor
+        Assert.Null(_DialogError)
+        Assert.Equal({_ProfilePK.ToString(), other.ToString()}.OrderBy(Function(k) k), grouped.OrderBy(Function(k) k))
+        Using profile As New DBEProfileBO()
+            profile.FillByPrimaryKey(other)
+            Assert.Equal(0, profile.Count)
+        End Using
+
+        Dialog(Of ProfileProperties)(Text(Of ProfileProperties)("txtTitle", "Renamed profile"), Text(Of ProfileProperties)("txtTitle", ""))
+        Me.Click("cmdProfileSettings")
+        Assert.Equal("Renamed profile", _Editor.Text)
+    End Sub
+
+    ''' <summary>
+    ''' The object name history lists the renames and deletions, filtered by object type and by
+    ''' status; Delete deletes the selected entry and Clear History all of them.
+    ''' </summary>
+    <Fact>
+    Public Sub HistoryFiltersDeleteAndClear()
+        Using history As New DBEHistoryBO()
+            history.CreateHistoryEntry("OldSales", DBEObjectType.Database, _ProfilePK, _DatabasePK, _ProfilePK, DBEHistoryType.Renamed, True)
+            history.CreateHistoryEntry("dbo.Gone", DBEObjectType.Table, _ProfilePK, 1, _DatabasePK, DBEHistoryType.Deleted, True)
+            history.CreateHistoryEntry("dbo.Before", DBEObjectType.Table, _ProfilePK, 2, _DatabasePK, DBEHistoryType.Renamed, True)
+        End Using
+        Me.Open()
+        Me.SelectNode("Object Name History")
+        Assert.Equal(3, Me.List.Items.Count)
+        CType(Me.Item("cboHistoryObjectType"), ToolStripComboBox).SelectedIndex = 2
+        ClientDriver.Wait(300)
+        Assert.Equal(2, Me.List.Items.Count)
+        CType(Me.Item("cboHistoryFilterStatus"), ToolStripComboBox).SelectedIndex = 1
+        ClientDriver.Wait(300)
+        Assert.Equal(1, Me.List.Items.Count)
+        Assert.Contains("dbo.Gone", Me.List.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(cell) cell.Text))
+
+        Me.List.Items(0).Selected = True
+        Answer("Delete History Entries", "Yes")
+        KeyUp(Me.List, Keys.Delete)
+        CType(Me.Item("cboHistoryObjectType"), ToolStripComboBox).SelectedIndex = 0
+        CType(Me.Item("cboHistoryFilterStatus"), ToolStripComboBox).SelectedIndex = 0
+        ClientDriver.Wait(300)
+        Assert.Equal(2, Me.List.Items.Count)
+        Answer("Clear Object Name History", "Yes")
+        Me.Click("cmdClearHistory")
+        Assert.Equal(0, Me.List.Items.Count)
+        Assert.Empty(Me.History())
+    End Sub
+
+#End Region
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _Driver.Dispose()
         Directory.Delete(_Folder, True)
