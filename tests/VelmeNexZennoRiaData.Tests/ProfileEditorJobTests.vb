@@ -776,6 +776,47 @@ Public Class ProfileEditorJobTests
 
 #End Region
 
+#Region " Search "
+
+    ''' <summary>
+    ''' Search finds a procedure by its name and a double-click opens it; with procedures left out
+    ''' of the options it is not found, and the options are kept for the next window.
+    ''' </summary>
+    <Fact>
+    Public Sub SearchFindsOpensAndKeepsItsOptions()
+        Using procedures As New DBEProceduresBO()
+            procedures.NewRow()
+            procedures.sp_db_pk = _DatabasePK
+            procedures.sp_name = "FindMeOrders"
+            procedures.sp_schema = "dbo"
+            procedures.sp_procedure = "AS SELECT 1"
+            Assert.Equal(SaveUndoResult.Success, procedures.Save())
+        End Using
+        Me.Open()
+        Dim options As ToolStripMenuItem = CType(Me.Item("mi_Search_StoredProcedures"), ToolStripMenuItem)
+        options.Checked = True
+        Me.Click("cmdSearchArea")
+        Me.Item("txtSearchText").Text = "FindMe"
+        Me.Click("cmdFind")
+        Dim results As ListView = ToolkitDriver.Find(Of ListView)(_Editor, "lstSearchResults")
+        Assert.Equal(1, results.Items.Count)
+        results.Items(0).Selected = True
+        Me.Expect(Of StoredProceduresProperties)(Sub(dialog) ToolkitDriver.Find(Of Button)(dialog, "cmdCancel").PerformClick())
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(results, New Object() {EventArgs.Empty})
+        ClientDriver.Wait(300)
+        Assert.Null(_DialogError)
+
+        options.Checked = False
+        Me.Click("cmdFind")
+        Assert.Equal(0, results.Items.Count)
+        _Editor.Close()
+        Using reopened As New ProfileEditorDialog(_ProfilePK)
+            Assert.False(CType(GetType(ProfileEditorDialog).GetProperty("mi_Search_StoredProcedures", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(reopened), ToolStripMenuItem).Checked)
+        End Using
+    End Sub
+
+#End Region
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _Driver.Dispose()
         Directory.Delete(_Folder, True)
