@@ -238,6 +238,21 @@ Public Class ProfileEditorJobTests
     End Function
 
     ''' <summary>
+    ''' A saved procedure of the database in a category.
+    ''' </summary>
+    Private Sub CreateProcedure(ByVal Name As String, ByVal Category As String)
+        Using procedures As New DBEProceduresBO()
+            procedures.NewRow()
+            procedures.sp_db_pk = _DatabasePK
+            procedures.sp_name = Name
+            procedures.sp_schema = "dbo"
+            procedures.sp_Category = Category
+            procedures.sp_procedure = "AS SELECT 1"
+            Assert.Equal(SaveUndoResult.Success, procedures.Save())
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The text a message shows.
     ''' </summary>
     Private Shared Function MessageText(ByVal Message As Form) As String
@@ -603,15 +618,7 @@ Public Class ProfileEditorJobTests
     <Fact>
     Public Sub ProceduresAndFunctions()
         ToolkitDriver.CreateTable(_DatabasePK, "Orders", True)
-        Using procedures As New DBEProceduresBO()
-            procedures.NewRow()
-            procedures.sp_db_pk = _DatabasePK
-            procedures.sp_name = "GetOrders"
-            procedures.sp_schema = "dbo"
-            procedures.sp_Category = "Reports"
-            procedures.sp_procedure = "AS SELECT 1"
-            Assert.Equal(SaveUndoResult.Success, procedures.Save())
-        End Using
+        Me.CreateProcedure("GetOrders", "Reports")
         Me.Open()
         Me.SelectNode("Sales", "Stored Procedures", "Reports")
         Assert.Equal({"dbo.GetOrders"}, Me.Rows(2))
@@ -784,14 +791,7 @@ Public Class ProfileEditorJobTests
     ''' </summary>
     <Fact>
     Public Sub SearchFindsOpensAndKeepsItsOptions()
-        Using procedures As New DBEProceduresBO()
-            procedures.NewRow()
-            procedures.sp_db_pk = _DatabasePK
-            procedures.sp_name = "FindMeOrders"
-            procedures.sp_schema = "dbo"
-            procedures.sp_procedure = "AS SELECT 1"
-            Assert.Equal(SaveUndoResult.Success, procedures.Save())
-        End Using
+        Me.CreateProcedure("FindMeOrders", "")
         Me.Open()
         Dim options As ToolStripMenuItem = CType(Me.Item("mi_Search_StoredProcedures"), ToolStripMenuItem)
         options.Checked = True
