@@ -817,6 +817,52 @@ Public Class ProfileEditorJobTests
 
 #End Region
 
+#Region " Setup "
+
+    ''' <summary>
+    ''' Setup's Database Connection tests a connection string (a wrong port, then the right one),
+    ''' keeps the one chosen and closes the profile windows, which then open on it; About shows
+    ''' the version.
+    ''' </summary>
+    <Fact>
+    Public Sub SetupConnectionAndAbout()
+        Me.Open()
+        Dim good As String = ""
+        Dim tests As New List(Of String)
+        _Driver.Expect(Sub(dialog)
+                           Dim connection As TextBox = ToolkitDriver.Find(Of TextBox)(dialog, "txtConnection")
+                           good = connection.Text
+                           For Each text As String In {"Data Source=127.0.0.1,1;User ID=sa;Password=any", good}
+                               connection.Text = text
+                               _Driver.Expect(Sub(message)
+                                                  tests.Add(message.Text)
+                                                  message.Close()
+                                              End Sub)
+                               ClientDriver.FindButton(dialog, "Test").PerformClick()
+                           Next
+                           ClientDriver.FindButton(dialog, "OK").PerformClick()
+                       End Sub)
+        GetType(DatabaseMain).GetMethod("mi_Setup_DatabaseConnection_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(_Driver.Main, New Object() {Nothing, EventArgs.Empty})
+        ClientDriver.Wait(300)
+        ' Each test reports (the message box draws its text itself).
+        Assert.Equal(2, tests.Count)
+        Assert.Empty(_Driver.Main.MdiChildren)
+        Assert.Contains(good, File.ReadAllText(VelmeNex.ZennoRia.Data.ConnectionManager.SettingsFilePath))
+        GetType(DatabaseMain).GetMethod("OpenDialog", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(_Driver.Main, New Object() {_ProfilePK})
+        Assert.NotNull(_Driver.Editor)
+
+        Dim version As String = ""
+        _Driver.Expect(Sub(dialog)
+                           version = ToolkitDriver.Find(Of Label)(dialog, "lblVersion").Text
+                           dialog.Close()
+                       End Sub)
+        GetType(DatabaseMain).GetMethod("mi_Setup_About_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(_Driver.Main, New Object() {Nothing, EventArgs.Empty})
+        ClientDriver.Wait(300)
+        Assert.Equal(Diagnostics.FileVersionInfo.GetVersionInfo(GetType(DatabaseMain).Assembly.Location).FileVersion, version)
+    End Sub
+
+#End Region
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _Driver.Dispose()
         Directory.Delete(_Folder, True)
