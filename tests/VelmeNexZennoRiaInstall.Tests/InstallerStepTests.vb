@@ -66,8 +66,9 @@ Public Class InstallerStepTests
         Next
         File.WriteAllText(Path.Combine(folder, "ZennoRia_results.log"), "")
         File.WriteAllText(Path.Combine(folder, "ZennoRia_results1.log"), "")
-        SetupDriver.WritePackage(Path.Combine(folder, "ZennoRia.pkg"), "ZennoRiaSetupTest", "Alpha", "Beta", "Gamma")
-        SetupDriver.WritePackage(Path.Combine(folder, "ZennoRiaSample.pkg"), "ZennoRiaSetupSample", "Sample")
+        ' The packages that ship with setup.
+        File.Copy(Path.Combine(SetupDriver.Shipped, "ZennoRia.pkg"), Path.Combine(folder, "ZennoRia.pkg"))
+        File.Copy(Path.Combine(SetupDriver.Shipped, "ZennoRiaSample.pkg"), Path.Combine(folder, "ZennoRiaSample.pkg"))
         Try
             Using driver As New SetupDriver()
                 ' Windows security is refused here, a login to the server taken.
@@ -92,10 +93,12 @@ Public Class InstallerStepTests
             End Using
 
             Assert.EndsWith("<Assembly>" & StringBasicsAddBS(Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles)) & "VelmeNex\ZennoRia\VelmeNex ZennoRia AddIns.dll</Assembly></Addin></Extensibility>", File.ReadAllText(addIn))
-            Assert.Equal({"Alpha", "Beta", "Gamma"}, SetupDriver.Query("ZennoRiaSetupTest", "SELECT it_name FROM Items ORDER BY it_pk").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
-            Assert.Equal({"Sample"}, SetupDriver.Query("ZennoRiaSetupSample", "SELECT it_name FROM Items").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
+            ' The common repository is deployed unless the database holds one already.
+            Assert.Equal({"Common Repository"}, SetupDriver.Query("ZennoRia", "SELECT prj_title FROM MessageProjects WHERE prj_type = 1").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
+            Assert.Equal({"Ada Lindqvist", "Bruno Ferreira", "Chloe Martin"}, SetupDriver.Query("ZennoRiaSample", "SELECT ct_name FROM Contacts ORDER BY ct_pk").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
             Assert.Contains("Databases built successfully...", File.ReadAllText(Path.Combine(folder, "ZennoRia_results2.log")))
-            Assert.Contains("Data deployed successfully...", File.ReadAllText(Path.Combine(folder, "ZennoRiaSample_results.log")))
+            ' Both packages' data sets log to the sample log, the last one opened.
+            Assert.Equal(2, File.ReadAllText(Path.Combine(folder, "ZennoRiaSample_results.log")).Split({"Data deployed successfully..."}, StringSplitOptions.None).Length - 1)
         Finally
             For Each name As String In made
                 File.Delete(Path.Combine(folder, name))

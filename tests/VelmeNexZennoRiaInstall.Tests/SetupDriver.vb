@@ -4,7 +4,6 @@ Imports System.Reflection
 Imports System.Threading
 Imports InstallerHost.InstallerHost
 Imports Microsoft.Win32
-Imports VelmeNex.ZennoRia.IO.Compression
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -24,6 +23,11 @@ Friend NotInheritable Class SetupDriver
     ''' Where the step looks for its packages, readme and logs.
     ''' </summary>
     Public Shared ReadOnly SetupFolder As String = Path.GetDirectoryName(Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles) & "\VelmeNex\ZennoRia\ZennoRia.pkg")
+
+    ''' <summary>
+    ''' Setup's files as the build lays them out below the output folder.
+    ''' </summary>
+    Public Shared ReadOnly Shipped As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VelmeNex", "ZennoRia")
 
     ''' <summary>
     ''' The titles (or type names) of the forms answered, in order.
@@ -160,50 +164,6 @@ Friend NotInheritable Class SetupDriver
             Return "127.0.0.1," & If(Environment.GetEnvironmentVariable("SQL_STANDIN_PORT"), "14330")
         End Get
     End Property
-
-    ''' <summary>
-    ''' Writes a deployment package (password "framework") with one database of one table,
-    ''' "Items" (it_pk int key, it_name nvarchar(50)), and a deployment data set that loads the
-    ''' names given from the package's static XML file.
-    ''' </summary>
-    Public Shared Sub WritePackage(ByVal FileName As String, ByVal DatabaseName As String, ParamArray Names() As String)
-        Dim folder As String = Path.Combine(Root, Path.GetFileNameWithoutExtension(FileName))
-        Dim tables As New List(Of DataTable)
-        Dim items As New DataTable("Items")
-
-        Directory.CreateDirectory(folder)
-        tables.Add(MakeTable("Databases", {"db_pk", "db_name"}, {1, DatabaseName}))
-        tables.Add(MakeTable("Tables", {"tbl_pk", "tbl_db_pk", "tbl_name"}, {1, 1, "Items"}))
-        tables.Add(MakeTable("Fields", {"fld_pk", "fld_tbl_pk", "fld_name", "fld_type", "fld_size", "fld_rank", "fld_primarykey", "fld_allownull"}, _
-                             {1, 1, "it_pk", CInt(SqlDbType.Int), 0, 1, True, False}, {2, 1, "it_name", CInt(SqlDbType.NVarChar), 50, 2, False, True}))
-        tables.Add(MakeTable("DeploymentData", {"dd_pk", "dd_name", "dd_desc", "dd_database", "dd_table", "dd_type", "dd_serverorfilename", "dd_mergetype", "dd_childlevels"}, _
-                             {1, "Items", "The items", 1, 1, 0, "Items.xml", 0, 0}))
-        items.Columns.Add("it_pk", GetType(Integer))
-        items.Columns.Add("it_name", GetType(String))
-        For index As Integer = 0 To Names.Length - 1
-            items.Rows.Add(index + 1, Names(index))
-        Next
-        tables.Add(items)
-        For Each table As DataTable In tables
-            table.WriteXml(Path.Combine(folder, table.TableName & ".xml"), XmlWriteMode.WriteSchema)
-        Next
-
-        File.Delete(FileName)
-        Using package As New PackageFile(FileName, True, True, "framework", CompressionType.Unknown)
-            package.AddFiles(tables.Select(Function(t) Path.Combine(folder, t.TableName & ".xml")).ToArray())
-        End Using
-    End Sub
-
-    Private Shared Function MakeTable(ByVal Name As String, ByVal Columns As String(), ParamArray Rows()() As Object) As DataTable
-        Dim table As New DataTable(Name)
-        For index As Integer = 0 To Columns.Length - 1
-            table.Columns.Add(Columns(index), Rows(0)(index).GetType())
-        Next
-        For Each row() As Object In Rows
-            table.Rows.Add(row)
-        Next
-        Return table
-    End Function
 
     Public Shared Function Query(ByVal Database As String, ByVal Sql As String) As DataTable
         Dim table As New DataTable()
