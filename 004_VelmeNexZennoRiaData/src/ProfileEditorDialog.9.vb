@@ -597,7 +597,7 @@ Partial Public Class ProfileEditorDialog
         For Each Assembly As DataRow In Assemblies.CurrentDataTable.Select()
             If CBool(Assembly("as_createsps")) Then
                 Dim Schema As String = NzString(Assembly("as_autosprocschema"))
-                Dim Enumerator As New ProcessStartInfo(Path.Combine(System.Windows.Forms.Application.StartupPath, "ClrAssemblyEnumerator.exe"))
+                Dim Enumerator As New ProcessStartInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ClrAssemblyEnumerator.exe"))
 
                 If Schema.Length = 0 Then Schema = "dbo"
                 Directory.CreateDirectory(WorkFolder)
