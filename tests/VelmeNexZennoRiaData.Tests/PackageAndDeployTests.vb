@@ -210,6 +210,84 @@ Public Class PackageAndDeployTests
         Assert.True(Procedures.Select("sp_name <> 'GetCustomerOrders'").All(Function(r) CInt(r("sp_pk")) <= 0))
     End Sub
 
+    Private Shared ReadOnly Server As String = "127.0.0.1," & If(Environment.GetEnvironmentVariable("SQL_STANDIN_PORT"), "14330")
+
+    Private Shared Sub WaitFor(ByVal Condition As Func(Of Boolean), ByVal What As String)
+        Dim Started As Date = Date.Now
+        Do Until Condition()
+            Assert.True(Date.Now - Started < TimeSpan.FromMinutes(2), What)
+            ClientDriver.Wait(50)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' The first column of a query's rows on a database of the stand-in.
+    ''' </summary>
+    Private Shared Function Values(ByVal Database As String, ByVal Sql As String) As List(Of String)
+        Dim Result As New List(Of String)
+        Using Connection As New SqlConnection("Data Source=" & Server & ";Initial Catalog=" & Database & ";User ID=sa;Password=standin;Pooling=False")
+            Connection.Open()
+            Using Command As New SqlCommand(Sql, Connection), Reader As SqlDataReader = Command.ExecuteReader()
+                Do While Reader.Read()
+                    Result.Add(Reader.GetString(0))
+                Loop
+            End Using
+        End Using
+        Return Result
+    End Function
+
+    ''' <summary>
+    ''' Deploy to Server asks whether to package first (Yes packages), then deploys through
+    ''' MDDeployMain: a Windows login, which the stand-in refuses, ends in the migrator's error;
+    ''' the SQL login builds both databases with every object of the profile, runs the script and
+    ''' loads the data set, the assembly and the data file coming from the package alone.
+    ''' </summary>
+    <Fact>
+    Public Sub DeployToServerPackagesThenBuildsEveryObject()
+        Dim Source As String = Path.Combine(_Folder, "source")
+        Dim ProfilePK As Integer = CreateProfile(Source)
+        Dim Messages As New List(Of String)
+
+        Using Editor As New ProfileEditorDialog(ProfilePK)
+            Editor.Show()
+            _Driver.Expect(ClientDriver.Press("Yes"))
+            _Driver.Expect(FinishValidation())
+            _Driver.Expect(ClientDriver.Press("OK"))
+            _Driver.Expect(Sub(dialog)
+                               Dim List As ListBox = ToolkitDriver.Find(Of ListBox)(dialog, "lstMessages")
+                               Dim Deploy As Button = ToolkitDriver.Find(Of Button)(dialog, "cmdDeploy")
+                               Directory.Delete(Source, True)
+                               ToolkitDriver.Find(Of TextBox)(dialog, "txtServer").Text = Server
+                               ToolkitDriver.Find(Of CheckBox)(dialog, "chkWindowsAuth").Checked = True
+                               Deploy.PerformClick()
+                               WaitFor(Function() Deploy.Enabled, "The deployment with a Windows login did not end.")
+                               Messages.AddRange(List.Items.Cast(Of String)())
+                               Messages.Add("--")
+                               ToolkitDriver.Find(Of CheckBox)(dialog, "chkWindowsAuth").Checked = False
+                               ToolkitDriver.Find(Of TextBox)(dialog, "txtUserName").Text = "sa"
+                               ToolkitDriver.Find(Of TextBox)(dialog, "txtPassword").Text = "standin"
+                               Deploy.PerformClick()
+                               WaitFor(Function() Deploy.Enabled, "The deployment did not end.")
+                               Messages.AddRange(List.Items.Cast(Of String)())
+                               Messages.Add(ToolkitDriver.Find(Of ProgressBar)(dialog, "prgDeploy").Value.ToString())
+                               ToolkitDriver.Find(Of Button)(dialog, "cmdClose").PerformClick()
+                           End Sub)
+            ClickToolbar(Editor, "cmdDeployToServer")
+        End Using
+
+        Assert.StartsWith("Error: The deployment of shop.pkg stopped: ", Messages(1))
+        Messages = Messages.Skip(Messages.IndexOf("--") + 1).ToList()
+        Assert.Contains("Databases built successfully...", Messages)
+        Assert.Equal({"Data deployed successfully...", "Deployment complete.", "100"}, Messages.Skip(Messages.Count - 3).ToArray())
+        Assert.Empty(Messages.Where(Function(m) m.StartsWith("Error")))
+        Assert.Equal({"Clr_Ping P", "CustomerOrders V", "Customers U", "Customers_Delete P", "Customers_Insert P", "Customers_Update P", "FK_Orders_Customers F", "GetCustomerOrders P", _
+                      "OrderTax FN", "Orders U", "PK_Customers PK", "PK_Orders PK", "trOrdersAmount TR"}, Values(_Shop, "SELECT name + ' ' + RTRIM(type) FROM sys.objects").OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
+        Assert.Contains("IX_Orders_CustomerID", Values(_Shop, "SELECT name FROM sys.indexes"))
+        Assert.Equal({"ShopClr"}, Values(_Shop, "SELECT name FROM sys.assemblies").ToArray())
+        Assert.Equal({"Ann", "Bob"}, Values(_Shop, "SELECT Name FROM dbo.Customers ORDER BY CustomerID").ToArray())
+        Assert.Equal({"deployed"}, Values(_Audit, "SELECT Message FROM dbo.Log").ToArray())
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _Driver.Dispose()
         Directory.Delete(_Folder, True)
