@@ -397,7 +397,7 @@ Partial Public Class ProfileEditorDialog
     ''' validated first and the outcome is shown. Returns whether the package was written.
     ''' </summary>
     Private Function PackageProfileForInstall(ByVal unattended As Boolean) As Boolean
-        Dim PackagePath As String = AddBS(DBEProfile.dbe_packagelocation) & DBEProfile.dbe_packagename
+        Dim PackagePath As String = ""
         Dim WorkFolder As String = AddBS(Path.GetTempPath()) & "_DBEPKG" & Environment.TickCount.ToString() & Path.DirectorySeparatorChar
         Dim Tables As New Dictionary(Of String, DataTable)
         Dim Files As New List(Of String)
@@ -414,6 +414,7 @@ Partial Public Class ProfileEditorDialog
             If DBEProfile.dbe_packagelocation.Trim.Length = 0 OrElse DBEProfile.dbe_packagename.Trim.Length = 0 Then
                 Throw New InvalidOperationException("The profile names no package location and file name (Profile Properties).")
             End If
+            PackagePath = AddBS(DBEProfile.dbe_packagelocation) & DBEProfile.dbe_packagename
 
             Using boDatabases As New DBEDatabasesBO, boFileGroups As New DBEFileGroupsBO, boDataFiles As New DBEDataFilesBO, _
                   boTables As New DBETablesBO, boFields As New DBEFieldsBO, boIndexes As New DBEIndexesBO, _

@@ -210,6 +210,31 @@ Public Class PackageAndDeployTests
         Assert.True(Procedures.Select("sp_name <> 'GetCustomerOrders'").All(Function(r) CInt(r("sp_pk")) <= 0))
     End Sub
 
+    ''' <summary>
+    ''' /Build writes the same package with no window and exits with 0 (the SQLCLR procedures
+    ''' listed by the enumerator beside the program); a profile key that doesn't exist, or a package
+    ''' folder that can't be made, exits with -1.
+    ''' </summary>
+    <Fact>
+    Public Sub CommandLineBuildExitCodes()
+        Dim ProfilePK As Integer = CreateProfile(Path.Combine(_Folder, "source"))
+        Dim Errors As String = ""
+
+        Assert.Equal(0, ToolkitTests.RunBuild(ProfilePK, Errors))
+        Assert.Equal(20, PackageFiles().Count)
+        Assert.Single(PackageTable("StoredProcedures.xml").Select("sp_name = 'Clr_Ping'"))
+
+        ' Environment.Exit(-1) reaches the shell as 255.
+        Assert.Equal(255, ToolkitTests.RunBuild(Integer.MaxValue, Errors))
+        Using Profile As New DBEProfileBO()
+            Profile.FillByPrimaryKey(ProfilePK)
+            Profile.dbe_packagelocation = Path.Combine(_Folder, "shop.pkg")
+            Assert.Equal(SaveUndoResult.Success, Profile.Save())
+        End Using
+        Assert.Equal(255, ToolkitTests.RunBuild(ProfilePK, Errors))
+        Assert.Contains("IOException", Errors)
+    End Sub
+
     Private Shared ReadOnly Server As String = "127.0.0.1," & If(Environment.GetEnvironmentVariable("SQL_STANDIN_PORT"), "14330")
 
     Private Shared Sub WaitFor(ByVal Condition As Func(Of Boolean), ByVal What As String)

@@ -230,7 +230,7 @@ Public Class ToolkitTests
     ''' Runs the toolkit with /Build from the tests' folder (where the connection settings are) and
     ''' returns its exit code and what it wrote to standard error.
     ''' </summary>
-    Private Shared Function RunBuild(ByVal ProfilePK As Integer, ByRef Errors As String) As Integer
+    Friend Shared Function RunBuild(ByVal ProfilePK As Integer, ByRef Errors As String) As Integer
         Dim toolkit As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VelmeNexZennoRiaData.exe")
         Dim start As New ProcessStartInfo("mono", """" & toolkit & """ /Build:" & ProfilePK.ToString())
         start.UseShellExecute = False
