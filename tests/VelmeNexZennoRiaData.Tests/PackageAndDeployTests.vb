@@ -161,10 +161,10 @@ Public Class PackageAndDeployTests
     ''' <summary>
     ''' A table of the package, as the import reads it.
     ''' </summary>
-    Private Function PackageTable(ByVal FileName As String) As DataTable
+    Private Function PackageTable(ByVal FileName As String, Optional ByVal PackageName As String = "shop.pkg") As DataTable
         Dim Target As String = Path.Combine(_Folder, "out")
         Dim Table As New DataTable()
-        Using Package As New PackageFile(Path.Combine(_Folder, "shop.pkg"), True, False, "secret", CompressionType.Unknown)
+        Using Package As New PackageFile(Path.Combine(_Folder, PackageName), True, False, "secret", CompressionType.Unknown)
             Package.ExtractAllFiles(PackageExtractionType.SingleFolder, Target, True)
         End Using
         Table.ReadXml(Path.Combine(Target, FileName))
@@ -233,6 +233,71 @@ Public Class PackageAndDeployTests
         End Using
         Assert.Equal(255, ToolkitTests.RunBuild(ProfilePK, Errors))
         Assert.Contains("IOException", Errors)
+    End Sub
+
+    ''' <summary>
+    ''' Package checks the history first: a deleted database whose name a database of the profile
+    ''' has again is an error, a deleted table name still in use in its database a warning; either
+    ''' shows Halt Build, which ends the build before a package is written.
+    ''' </summary>
+    <Fact>
+    Public Sub ValidationHaltsTheBuildOnDeletedNamesStillInUse()
+        Dim DatabasePK As Integer
+        Dim ProfilePK As Integer = ToolkitDriver.CreateProfile(_Folder, DatabasePK)
+
+        ToolkitDriver.CreateTable(DatabasePK, "Orders", False)
+        Using History As New DBEHistoryBO()
+            History.CreateHistoryEntry("Sales", DBEObjectType.Database, ProfilePK, DatabasePK + 1000, ProfilePK, DBEHistoryType.Delete, True)
+            History.CreateHistoryEntry("Orders", DBEObjectType.Table, ProfilePK, 0, DatabasePK, DBEHistoryType.Delete, True)
+            History.CreateHistoryEntry("Invoices", DBEObjectType.Table, ProfilePK, 0, DatabasePK, DBEHistoryType.Delete, True)
+        End Using
+        Using Editor As New ProfileEditorDialog(ProfilePK)
+            Editor.Show()
+            _Driver.Expect(FinishValidation())
+            ClickToolbar(Editor, "cmdPackageForInstall")
+        End Using
+
+        Assert.Contains("Database [Sales] exists as a deletion in the object history and a profile database.  The deletion overrides the creation of a database.", _ValidationLog)
+        Assert.Contains("Table [Orders] exists as a deletion in the object history and belongs to active database [Sales].", _ValidationLog)
+        Assert.Contains("Verification completed: 1 errors, 1 warnings", _ValidationLog)
+        Assert.False(File.Exists(Path.Combine(_Folder, "build.pkg")))
+    End Sub
+
+    ''' <summary>
+    ''' The package's generated procedures follow the flags: a table gets only the procedures it
+    ''' asks for, under their names; an assembly with "create stored procedures" gets one for each
+    ''' SQLCLR procedure method (not its functions), named by the method alone with name type 0, in
+    ''' its procedures' schema; one without gets none.
+    ''' </summary>
+    <Fact>
+    Public Sub GeneratedProceduresFollowTheTableAndAssemblyFlags()
+        Dim DatabasePK As Integer
+        Dim ProfilePK As Integer = ToolkitDriver.CreateProfile(_Folder, DatabasePK)
+        Dim TablePK As Integer = ToolkitDriver.CreateTable(DatabasePK, "Orders", False)
+
+        AddField(TablePK, "OrderID", SqlDbType.Int, 4, 1, Key:=True)
+        Using Tables As New DBETablesBO()
+            Tables.FillByPrimaryKey(TablePK)
+            Tables.tbl_deletesproc = True
+            Tables.tbl_deletesprocname = "Orders_Remove"
+            Tables.tbl_updatesprocname = "Orders_Update"
+            Assert.Equal(SaveUndoResult.Success, Tables.Save())
+        End Using
+        Add(New DBEAssembliesBO(), "as_db_pk", DatabasePK, "as_assemblypath", CompileClrAssembly(Path.Combine(_Folder, "ShopClr.dll")), "as_securitylevel", 1, _
+            "as_createsps", True, "as_spnametype", CInt(AssemblyProcedureNameType.without_schema_name), "as_autosprocschema", "clr", "as_Rank", 1)
+        Add(New DBEAssembliesBO(), "as_db_pk", DatabasePK, "as_assemblypath", CompileClrAssembly(Path.Combine(_Folder, "OtherClr.dll")), "as_securitylevel", 1, _
+            "as_createsps", False, "as_spnametype", 0, "as_autosprocschema", "other", "as_Rank", 2)
+        Using Editor As New ProfileEditorDialog(ProfilePK)
+            Editor.Show()
+            _Driver.Expect(FinishValidation())
+            _Driver.Expect(ClientDriver.Press("OK"))
+            ClickToolbar(Editor, "cmdPackageForInstall")
+        End Using
+
+        Dim Procedures As DataTable = PackageTable("StoredProcedures.xml", "build.pkg")
+        Assert.Equal({"dbo.Orders_Remove", "clr.Ping"}, Procedures.Select("", "sp_name").Select(Function(r) CStr(r("sp_schema")) & "." & CStr(r("sp_name"))).ToArray())
+        Assert.Matches("(?s)CREATE PROCEDURE \[dbo\]\.\[Orders_Remove\]\r\n.*DELETE FROM \[dbo\]\.\[Orders\]", CStr(Procedures.Select("sp_name = 'Orders_Remove'")(0)("sp_procedure")))
+        Assert.Matches("(?s)CREATE PROCEDURE \[clr\]\.\[Ping\]\r\n.*EXTERNAL NAME \[ShopClr\]\.\[Shop\.Clr\]\.\[Ping\]", CStr(Procedures.Select("sp_name = 'Ping'")(0)("sp_procedure")))
     End Sub
 
     Private Shared ReadOnly Server As String = "127.0.0.1," & If(Environment.GetEnvironmentVariable("SQL_STANDIN_PORT"), "14330")
