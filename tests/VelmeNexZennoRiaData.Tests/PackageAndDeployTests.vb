@@ -171,8 +171,15 @@ Public Class PackageAndDeployTests
         Return Table
     End Function
 
-    Private Shared Sub ClickToolbar(ByVal Editor As ProfileEditorDialog, ByVal ButtonName As String)
-        ToolkitDriver.Find(Of ToolStrip)(Editor, "tsProfile").Items(ButtonName).PerformClick()
+    ''' <summary>
+    ''' Presses a toolbar button in the profile's editor; the answers go to the dialogs it opens.
+    ''' </summary>
+    Private Sub ClickToolbar(ByVal ProfilePK As Integer, ByVal ButtonName As String, ByVal ParamArray Answers As Action(Of Form)())
+        Using Editor As New ProfileEditorDialog(ProfilePK)
+            Editor.Show()
+            Array.ForEach(Answers, AddressOf _Driver.Expect)
+            ToolkitDriver.Find(Of ToolStrip)(Editor, "tsProfile").Items(ButtonName).PerformClick()
+        End Using
     End Sub
 
 #End Region
@@ -186,12 +193,7 @@ Public Class PackageAndDeployTests
     Public Sub PackageValidatesThenWritesTheProfilesTablesAndFiles()
         Dim ProfilePK As Integer = CreateProfile(Path.Combine(_Folder, "source"))
 
-        Using Editor As New ProfileEditorDialog(ProfilePK)
-            Editor.Show()
-            _Driver.Expect(FinishValidation())
-            _Driver.Expect(ClientDriver.Press("OK"))
-            ClickToolbar(Editor, "cmdPackageForInstall")
-        End Using
+        ClickToolbar(ProfilePK, "cmdPackageForInstall", FinishValidation(), ClientDriver.Press("OK"))
 
         Assert.Contains("Verification completed: 0 errors, 0 warnings", _ValidationLog)
         Assert.Equal({"Assemblies.xml", "Customers.xml", "DataFiles.xml", "Databases.xml", "DeploymentData.xml", "Fields.xml", "FileGroups.xml", "History.xml", _
@@ -251,11 +253,7 @@ Public Class PackageAndDeployTests
             History.CreateHistoryEntry("Orders", DBEObjectType.Table, ProfilePK, 0, DatabasePK, DBEHistoryType.Delete, True)
             History.CreateHistoryEntry("Invoices", DBEObjectType.Table, ProfilePK, 0, DatabasePK, DBEHistoryType.Delete, True)
         End Using
-        Using Editor As New ProfileEditorDialog(ProfilePK)
-            Editor.Show()
-            _Driver.Expect(FinishValidation())
-            ClickToolbar(Editor, "cmdPackageForInstall")
-        End Using
+        ClickToolbar(ProfilePK, "cmdPackageForInstall", FinishValidation())
 
         Assert.Contains("Database [Sales] exists as a deletion in the object history and a profile database.  The deletion overrides the creation of a database.", _ValidationLog)
         Assert.Contains("Table [Orders] exists as a deletion in the object history and belongs to active database [Sales].", _ValidationLog)
@@ -287,12 +285,7 @@ Public Class PackageAndDeployTests
             "as_createsps", True, "as_spnametype", CInt(AssemblyProcedureNameType.without_schema_name), "as_autosprocschema", "clr", "as_Rank", 1)
         Add(New DBEAssembliesBO(), "as_db_pk", DatabasePK, "as_assemblypath", CompileClrAssembly(Path.Combine(_Folder, "OtherClr.dll")), "as_securitylevel", 1, _
             "as_createsps", False, "as_spnametype", 0, "as_autosprocschema", "other", "as_Rank", 2)
-        Using Editor As New ProfileEditorDialog(ProfilePK)
-            Editor.Show()
-            _Driver.Expect(FinishValidation())
-            _Driver.Expect(ClientDriver.Press("OK"))
-            ClickToolbar(Editor, "cmdPackageForInstall")
-        End Using
+        ClickToolbar(ProfilePK, "cmdPackageForInstall", FinishValidation(), ClientDriver.Press("OK"))
 
         Dim Procedures As DataTable = PackageTable("StoredProcedures.xml", "build.pkg")
         Assert.Equal({"dbo.Orders_Remove", "clr.Ping"}, Procedures.Select("", "sp_name").Select(Function(r) CStr(r("sp_schema")) & "." & CStr(r("sp_name"))).ToArray())
@@ -338,32 +331,26 @@ Public Class PackageAndDeployTests
         Dim ProfilePK As Integer = CreateProfile(Source)
         Dim Messages As New List(Of String)
 
-        Using Editor As New ProfileEditorDialog(ProfilePK)
-            Editor.Show()
-            _Driver.Expect(ClientDriver.Press("Yes"))
-            _Driver.Expect(FinishValidation())
-            _Driver.Expect(ClientDriver.Press("OK"))
-            _Driver.Expect(Sub(dialog)
-                               Dim List As ListBox = ToolkitDriver.Find(Of ListBox)(dialog, "lstMessages")
-                               Dim Deploy As Button = ToolkitDriver.Find(Of Button)(dialog, "cmdDeploy")
-                               Directory.Delete(Source, True)
-                               ToolkitDriver.Find(Of TextBox)(dialog, "txtServer").Text = Server
-                               ToolkitDriver.Find(Of CheckBox)(dialog, "chkWindowsAuth").Checked = True
-                               Deploy.PerformClick()
-                               WaitFor(Function() Deploy.Enabled, "The deployment with a Windows login did not end.")
-                               Messages.AddRange(List.Items.Cast(Of String)())
-                               Messages.Add("--")
-                               ToolkitDriver.Find(Of CheckBox)(dialog, "chkWindowsAuth").Checked = False
-                               ToolkitDriver.Find(Of TextBox)(dialog, "txtUserName").Text = "sa"
-                               ToolkitDriver.Find(Of TextBox)(dialog, "txtPassword").Text = "standin"
-                               Deploy.PerformClick()
-                               WaitFor(Function() Deploy.Enabled, "The deployment did not end.")
-                               Messages.AddRange(List.Items.Cast(Of String)())
-                               Messages.Add(ToolkitDriver.Find(Of ProgressBar)(dialog, "prgDeploy").Value.ToString())
-                               ToolkitDriver.Find(Of Button)(dialog, "cmdClose").PerformClick()
-                           End Sub)
-            ClickToolbar(Editor, "cmdDeployToServer")
-        End Using
+        ClickToolbar(ProfilePK, "cmdDeployToServer", ClientDriver.Press("Yes"), FinishValidation(), ClientDriver.Press("OK"), _
+                     Sub(dialog)
+                         Dim List As ListBox = ToolkitDriver.Find(Of ListBox)(dialog, "lstMessages")
+                         Dim Deploy As Button = ToolkitDriver.Find(Of Button)(dialog, "cmdDeploy")
+                         Directory.Delete(Source, True)
+                         ToolkitDriver.Find(Of TextBox)(dialog, "txtServer").Text = Server
+                         ToolkitDriver.Find(Of CheckBox)(dialog, "chkWindowsAuth").Checked = True
+                         Deploy.PerformClick()
+                         WaitFor(Function() Deploy.Enabled, "The deployment with a Windows login did not end.")
+                         Messages.AddRange(List.Items.Cast(Of String)())
+                         Messages.Add("--")
+                         ToolkitDriver.Find(Of CheckBox)(dialog, "chkWindowsAuth").Checked = False
+                         ToolkitDriver.Find(Of TextBox)(dialog, "txtUserName").Text = "sa"
+                         ToolkitDriver.Find(Of TextBox)(dialog, "txtPassword").Text = "standin"
+                         Deploy.PerformClick()
+                         WaitFor(Function() Deploy.Enabled, "The deployment did not end.")
+                         Messages.AddRange(List.Items.Cast(Of String)())
+                         Messages.Add(ToolkitDriver.Find(Of ProgressBar)(dialog, "prgDeploy").Value.ToString())
+                         ToolkitDriver.Find(Of Button)(dialog, "cmdClose").PerformClick()
+                     End Sub)
 
         Assert.StartsWith("Error: The deployment of shop.pkg stopped: ", Messages(1))
         Messages = Messages.Skip(Messages.IndexOf("--") + 1).ToList()
