@@ -50,7 +50,7 @@ Public Class PackageAndDeployTests
     ''' <summary>
     ''' Shop: Customers (insert, update and delete procedures asked for) and Orders (none), their
     ''' keys, an index, the relationship, a trigger, a view, a procedure, a function and a CLR
-    ''' assembly whose procedures are made; Audit: Log, which a post-deployment script writes to;
+    ''' assembly whose procedures are made and whose script makes a function of it; Audit: Log, which a post-deployment script writes to;
     ''' a static data set of customers. The assembly and the data file are in Source.
     ''' </summary>
     Private Function CreateProfile(ByVal Source As String) As Integer
@@ -89,7 +89,8 @@ Public Class PackageAndDeployTests
         Add(New DBEFunctionsBO(), "udf_db_pk", _ShopPK, "udf_Name", "OrderTax", "udf_Schema", "dbo", "udf_Priority", 1, _
             "udf_Procedure", "(@Amount decimal(18, 2))" & vbCrLf & "RETURNS decimal(18, 2)" & vbCrLf & "AS" & vbCrLf & "BEGIN" & vbCrLf & "RETURN @Amount * 0.2" & vbCrLf & "END")
         Add(New DBEAssembliesBO(), "as_db_pk", _ShopPK, "as_assemblypath", CompileClrAssembly(Path.Combine(Source, "ShopClr.dll")), "as_securitylevel", 1, _
-            "as_createsps", True, "as_spnametype", CInt(AssemblyProcedureNameType.with_schema_name), "as_autosprocschema", "dbo", "as_Rank", 1)
+            "as_createsps", True, "as_spnametype", CInt(AssemblyProcedureNameType.with_schema_name), "as_autosprocschema", "dbo", "as_Rank", 1, _
+            "as_PostDeployScript", "CREATE FUNCTION [dbo].[Twice](@value int) RETURNS int" & vbCrLf & "AS EXTERNAL NAME [ShopClr].[Shop.Clr].[Twice]")
 
         Dim LogPK As Integer = Add(New DBETablesBO(), "tbl_db_pk", AuditPK, "tbl_name", "Log", "tbl_schema", "dbo", "tbl_insertsproc", False)
         AddField(LogPK, "LogID", SqlDbType.Int, 4, 1, Key:=True)
@@ -321,9 +322,10 @@ Public Class PackageAndDeployTests
 
     ''' <summary>
     ''' Deploy to Server asks whether to package first (Yes packages), then deploys through
-    ''' MDDeployMain: a Windows login, which the stand-in refuses, ends in the migrator's error;
-    ''' the SQL login builds both databases with every object of the profile, runs the script and
-    ''' loads the data set, the assembly and the data file coming from the package alone.
+    ''' MDDeployMain: a Windows login, which can't be had here, ends in the migrator's error;
+    ''' the SQL login builds both databases with every object of the profile, runs the scripts (the
+    ''' profile's and the assembly's) and loads the data set, the assembly and the data file coming
+    ''' from the package alone.
     ''' </summary>
     <Fact>
     Public Sub DeployToServerPackagesThenBuildsEveryObject()
@@ -358,7 +360,7 @@ Public Class PackageAndDeployTests
         Assert.Equal({"Data deployed successfully...", "Deployment complete.", "100"}, Messages.Skip(Messages.Count - 3).ToArray())
         Assert.Empty(Messages.Where(Function(m) m.StartsWith("Error")))
         Assert.Equal({"Clr_Ping P", "CustomerOrders V", "Customers U", "Customers_Delete P", "Customers_Insert P", "Customers_Update P", "FK_Orders_Customers F", "GetCustomerOrders P", _
-                      "OrderTax FN", "Orders U", "PK_Customers PK", "PK_Orders PK", "trOrdersAmount TR"}, Values(_Shop, "SELECT name + ' ' + RTRIM(type) FROM sys.objects").OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
+                      "OrderTax FN", "Orders U", "PK_Customers PK", "PK_Orders PK", "Twice FN", "trOrdersAmount TR"}, Values(_Shop, "SELECT name + ' ' + RTRIM(type) FROM sys.objects").OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
         Assert.Contains("IX_Orders_CustomerID", Values(_Shop, "SELECT name FROM sys.indexes"))
         Assert.Equal({"ShopClr"}, Values(_Shop, "SELECT name FROM sys.assemblies").ToArray())
         Assert.Equal({"Ann", "Bob"}, Values(_Shop, "SELECT Name FROM dbo.Customers ORDER BY CustomerID").ToArray())
