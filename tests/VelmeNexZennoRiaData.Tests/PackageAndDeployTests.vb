@@ -1,6 +1,5 @@
 Imports System.CodeDom.Compiler
 Imports System.Data.SqlClient
-Imports System.Diagnostics
 Imports System.IO
 Imports System.Windows.Forms
 Imports VelmeNex.ZennoRia.Business
@@ -20,7 +19,6 @@ Public Class PackageAndDeployTests
     Private ReadOnly _Driver As New ToolkitDriver()
     Private ReadOnly _Shop As String = "Shop" & Guid.NewGuid().ToString("N").Substring(0, 8)
     Private ReadOnly _Audit As String = "Audit" & Guid.NewGuid().ToString("N").Substring(0, 8)
-    Private _ShopPK, _CustomersPK, _OrdersPK As Integer
 
     Public Sub New()
         Directory.CreateDirectory(_Folder)
@@ -50,45 +48,46 @@ Public Class PackageAndDeployTests
     ''' <summary>
     ''' Shop: Customers (insert, update and delete procedures asked for) and Orders (none), their
     ''' keys, an index, the relationship, a trigger, a view, a procedure, a function and a CLR
-    ''' assembly whose procedures are made and whose script makes a function of it; Audit: Log, which a post-deployment script writes to;
-    ''' a static data set of customers. The assembly and the data file are in Source.
+    ''' assembly whose procedures are made and whose script makes a function of it; Audit: Log,
+    ''' which a post-deployment script writes to; a static data set of customers. The assembly and
+    ''' the data file are in Source.
     ''' </summary>
     Private Function CreateProfile(ByVal Source As String) As Integer
         Dim ProfilePK As Integer = Add(New DBEProfileBO(), "dbe_title", "Deploy " & _Shop, "dbe_packagelocation", _Folder, "dbe_packagename", "shop.pkg", "dbe_packagepassword", "secret")
 
         Directory.CreateDirectory(Source)
-        _ShopPK = Add(New DBEDatabasesBO(), "db_dbe_pk", ProfilePK, "db_name", _Shop)
+        Dim ShopPK As Integer = Add(New DBEDatabasesBO(), "db_dbe_pk", ProfilePK, "db_name", _Shop)
         Dim AuditPK As Integer = Add(New DBEDatabasesBO(), "db_dbe_pk", ProfilePK, "db_name", _Audit)
-        For Each DatabasePK As Integer In {_ShopPK, AuditPK}
+        For Each DatabasePK As Integer In {ShopPK, AuditPK}
             Dim Group As Integer = Add(New DBEFileGroupsBO(), "fg_db_pk", DatabasePK, "fg_name", "PRIMARY", "fg_default", True, "fg_readonly", False, "fg_IsFileStream", False)
             Add(New DBEDataFilesBO(), "fil_fg_pk", Group, "fil_name", "$DbName$_Data", "fil_initialfilesize", 3, "fil_growthtype", 1, "fil_growthamt", 10, "fil_maxfilesize", -1)
         Next
 
-        _CustomersPK = Add(New DBETablesBO(), "tbl_db_pk", _ShopPK, "tbl_name", "Customers", "tbl_schema", "dbo", "tbl_insertsproc", True, "tbl_insertsprocname", "Customers_Insert", _
+        Dim CustomersPK As Integer = Add(New DBETablesBO(), "tbl_db_pk", ShopPK, "tbl_name", "Customers", "tbl_schema", "dbo", "tbl_insertsproc", True, "tbl_insertsprocname", "Customers_Insert", _
                            "tbl_updatesproc", True, "tbl_updatesprocname", "Customers_Update", "tbl_deletesproc", True, "tbl_deletesprocname", "Customers_Delete", _
                            "tbl_updateconcurrency", 0, "tbl_deleteconcurrency", 0)
-        Dim CustomerID As Integer = AddField(_CustomersPK, "CustomerID", SqlDbType.Int, 4, 1, Key:=True)
-        AddField(_CustomersPK, "Name", SqlDbType.NVarChar, 50, 2)
-        Dim CustomerKey As Integer = Add(New DBEIndexesBO(), "idx_tbl_pk", _CustomersPK, "idx_name", "PK_Customers", "idx_type", CInt(SQLIndexType.PrimaryKey), "idx_clustered", True, "idx_unique", True)
+        Dim CustomerID As Integer = AddField(CustomersPK, "CustomerID", SqlDbType.Int, 4, 1, Key:=True)
+        AddField(CustomersPK, "Name", SqlDbType.NVarChar, 50, 2)
+        Dim CustomerKey As Integer = Add(New DBEIndexesBO(), "idx_tbl_pk", CustomersPK, "idx_name", "PK_Customers", "idx_type", CInt(SQLIndexType.PrimaryKey), "idx_clustered", True, "idx_unique", True)
         Add(New DBEIndexFieldsBO(), "idf_idx_pk", CustomerKey, "idf_fieldpk", CustomerID, "idf_direction", 0)
 
-        _OrdersPK = Add(New DBETablesBO(), "tbl_db_pk", _ShopPK, "tbl_name", "Orders", "tbl_schema", "dbo", "tbl_insertsproc", False, "tbl_insertsprocname", "Orders_Insert")
-        AddField(_OrdersPK, "OrderID", SqlDbType.Int, 4, 1, Key:=True)
-        Dim OrderCustomer As Integer = AddField(_OrdersPK, "CustomerID", SqlDbType.Int, 4, 2)
-        AddField(_OrdersPK, "Amount", SqlDbType.Decimal, 9, 3)
-        Dim OrderIndex As Integer = Add(New DBEIndexesBO(), "idx_tbl_pk", _OrdersPK, "idx_name", "IX_Orders_CustomerID", "idx_type", CInt(SQLIndexType.NonUnique), "idx_clustered", False, "idx_unique", False)
+        Dim OrdersPK As Integer = Add(New DBETablesBO(), "tbl_db_pk", ShopPK, "tbl_name", "Orders", "tbl_schema", "dbo", "tbl_insertsproc", False, "tbl_insertsprocname", "Orders_Insert")
+        AddField(OrdersPK, "OrderID", SqlDbType.Int, 4, 1, Key:=True)
+        Dim OrderCustomer As Integer = AddField(OrdersPK, "CustomerID", SqlDbType.Int, 4, 2)
+        AddField(OrdersPK, "Amount", SqlDbType.Decimal, 9, 3)
+        Dim OrderIndex As Integer = Add(New DBEIndexesBO(), "idx_tbl_pk", OrdersPK, "idx_name", "IX_Orders_CustomerID", "idx_type", CInt(SQLIndexType.NonUnique), "idx_clustered", False, "idx_unique", False)
         Add(New DBEIndexFieldsBO(), "idf_idx_pk", OrderIndex, "idf_fieldpk", OrderCustomer, "idf_direction", 0)
-        Add(New DBERelationshipsBO(), "rl_tbl_pk", _CustomersPK, "rl_name", "FK_Orders_Customers", "rl_PrimaryKeyTable", _CustomersPK, "rl_PrimaryKeyField", CustomerID, _
-            "rl_ForeignKeyTable", _OrdersPK, "rl_ForeignKeyField", OrderCustomer, "rl_CascadeUpdates", 0, "rl_CascadeDeletes", 0, "rl_checkexistingdata", True, _
+        Add(New DBERelationshipsBO(), "rl_tbl_pk", CustomersPK, "rl_name", "FK_Orders_Customers", "rl_PrimaryKeyTable", CustomersPK, "rl_PrimaryKeyField", CustomerID, _
+            "rl_ForeignKeyTable", OrdersPK, "rl_ForeignKeyField", OrderCustomer, "rl_CascadeUpdates", 0, "rl_CascadeDeletes", 0, "rl_checkexistingdata", True, _
             "rl_EnforceInsertsUpdates", True, "rl_enforcereplication", True)
-        Add(New DBETriggersBO(), "tr_tbl_pk", _OrdersPK, "tr_Name", "trOrdersAmount", "tr_ProcedureCode", "AFTER INSERT" & vbCrLf & "AS" & vbCrLf & "UPDATE [dbo].[Orders] SET Amount = 0 WHERE Amount < 0")
-        Add(New DBEViewsBO(), "vw_db_pk", _ShopPK, "vw_name", "CustomerOrders", "vw_schema", "dbo", "vw_bindtoschema", False, "vw_priority", 1, _
+        Add(New DBETriggersBO(), "tr_tbl_pk", OrdersPK, "tr_Name", "trOrdersAmount", "tr_ProcedureCode", "AFTER INSERT" & vbCrLf & "AS" & vbCrLf & "UPDATE [dbo].[Orders] SET Amount = 0 WHERE Amount < 0")
+        Add(New DBEViewsBO(), "vw_db_pk", ShopPK, "vw_name", "CustomerOrders", "vw_schema", "dbo", "vw_bindtoschema", False, "vw_priority", 1, _
             "vw_sqltext", "SELECT o.OrderID, c.Name, o.Amount FROM dbo.Orders o INNER JOIN dbo.Customers c ON c.CustomerID = o.CustomerID")
-        Add(New DBEProceduresBO(), "sp_db_pk", _ShopPK, "sp_name", "GetCustomerOrders", "sp_schema", "dbo", "sp_priority", 1, "sp_RequireVersion", False, _
+        Add(New DBEProceduresBO(), "sp_db_pk", ShopPK, "sp_name", "GetCustomerOrders", "sp_schema", "dbo", "sp_priority", 1, "sp_RequireVersion", False, _
             "sp_procedure", "@CustomerID int" & vbCrLf & "AS" & vbCrLf & "SELECT OrderID, Amount FROM dbo.Orders WHERE CustomerID = @CustomerID")
-        Add(New DBEFunctionsBO(), "udf_db_pk", _ShopPK, "udf_Name", "OrderTax", "udf_Schema", "dbo", "udf_Priority", 1, _
+        Add(New DBEFunctionsBO(), "udf_db_pk", ShopPK, "udf_Name", "OrderTax", "udf_Schema", "dbo", "udf_Priority", 1, _
             "udf_Procedure", "(@Amount decimal(18, 2))" & vbCrLf & "RETURNS decimal(18, 2)" & vbCrLf & "AS" & vbCrLf & "BEGIN" & vbCrLf & "RETURN @Amount * 0.2" & vbCrLf & "END")
-        Add(New DBEAssembliesBO(), "as_db_pk", _ShopPK, "as_assemblypath", CompileClrAssembly(Path.Combine(Source, "ShopClr.dll")), "as_securitylevel", 1, _
+        Add(New DBEAssembliesBO(), "as_db_pk", ShopPK, "as_assemblypath", CompileClrAssembly(Path.Combine(Source, "ShopClr.dll")), "as_securitylevel", 1, _
             "as_createsps", True, "as_spnametype", CInt(AssemblyProcedureNameType.with_schema_name), "as_autosprocschema", "dbo", "as_Rank", 1, _
             "as_PostDeployScript", "CREATE FUNCTION [dbo].[Twice](@value int) RETURNS int" & vbCrLf & "AS EXTERNAL NAME [ShopClr].[Shop.Clr].[Twice]")
 
@@ -104,7 +103,7 @@ Public Class PackageAndDeployTests
         Data.Tables(0).Rows.Add(1, "Ann")
         Data.Tables(0).Rows.Add(2, "Bob")
         Data.WriteXml(Path.Combine(Source, "Customers.xml"))
-        Add(New DBEDeploymentDataBO(), "dd_dbe_pk", ProfilePK, "dd_database", _ShopPK, "dd_table", _CustomersPK, "dd_name", "Customers", _
+        Add(New DBEDeploymentDataBO(), "dd_dbe_pk", ProfilePK, "dd_database", ShopPK, "dd_table", CustomersPK, "dd_name", "Customers", _
             "dd_type", CInt(DBEDeploymentType.StaticData), "dd_serverorfilename", Path.Combine(Source, "Customers.xml"), "dd_selectioncriteria", "", _
             "dd_mergetype", CInt(DBEDeploymentMergeType.MergeDelete), "dd_fld_IfExistsField", 0, "dd_childlevels", CInt(DBEDeploymentChildrenLevels.None))
         Return ProfilePK
