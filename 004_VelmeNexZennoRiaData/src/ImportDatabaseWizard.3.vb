@@ -451,7 +451,8 @@ Partial Public Class ImportDatabaseWizard
             Case SQL.DatabaseType.VFPDatabase
                 VFPImportDatabase()
             Case SQL.DatabaseType.FDPackage
-                PackageImport("")
+                ' Index 0 is <All Databases>; any other entry imports that database alone.
+                PackageImport(If(cboDatabases.SelectedIndex > 0, cboDatabases.Text.Trim(), ""))
         End Select
     End Sub
 

@@ -389,7 +389,8 @@ Partial Public Class ImportDatabaseWizard : Inherits StandardForm
 				intNewDatabasePK = _ConvertDatabasePks.Item(DBEDatabases.db_pk)
 				BuildTableConversionList(intNewDatabasePK, DBEDatabases.db_pk)
 
-				slTableNames = BuildListOfSelectedTables(DBEDatabases.db_name)
+				' The list names each table's database as the package does, before a _N was added.
+				slTableNames = BuildListOfSelectedTables(CStr(_Databases.Select("db_pk = " & intNewDatabasePK.ToString())(0)("db_name")))
 
 				' Despite its name, intNewDatabasePK now holds the package's original db_pk,
 				' because _ConvertDatabasePks maps new to old. That is the value tbl_db_pk

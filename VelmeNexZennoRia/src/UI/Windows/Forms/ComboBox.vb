@@ -81,6 +81,23 @@ Namespace UI.Windows.Forms
 
 #Region " Population Properties "
 
+        ''' <summary>
+        ''' The value of the selected item. An enum value selects the item of its number, as
+        ''' .NET's list finds it in a table's number column (Mono compares it as given).
+        ''' </summary>
+        <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)> _
+        Public Shadows Property SelectedValue() As Object
+            Get
+                Return MyBase.SelectedValue
+            End Get
+            Set(ByVal value As Object)
+                If TypeOf value Is [Enum] Then
+                    value = Convert.ChangeType(value, [Enum].GetUnderlyingType(value.GetType()))
+                End If
+                MyBase.SelectedValue = value
+            End Set
+        End Property
+
         Public Property PopulationType() As ListPopulationType = ListPopulationType.BusinessObject
 
         ''' <summary>

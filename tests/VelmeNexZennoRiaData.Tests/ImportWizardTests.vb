@@ -1,0 +1,212 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports VelmeNex.ZennoRia
+Imports VelmeNex.ZennoRia.Business
+Imports VelmeNex.ZennoRia.Data
+Imports VelmeNex.ZennoRia.DBEngine.SQL
+Imports Xunit
+
+''' <summary>
+''' The import wizard as the editor opens it (a toolkit package, a SQL Server database through the
+''' SMO stand-in, Access and Visual FoxPro files), the security and messaging tables the editor
+''' imports from the common folder, and the deployment data wizard.
+''' </summary>
+Public Class ImportWizardTests
+    Implements IDisposable
+
+    Private ReadOnly _Folder As String = Path.Combine(Path.GetTempPath(), "import_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _Driver As New ToolkitDriver()
+
+    Public Sub New()
+        Directory.CreateDirectory(_Folder)
+    End Sub
+
+#Region " Package "
+
+    ''' <summary>
+    ''' A package made by the toolkit comes back whole into another profile: every database (a
+    ''' name taken gets _1), tables, fields, the key index and the relationship on the new keys,
+    ''' and the object name history when asked for; then one database alone, without history.
+    ''' A wrong password is refused with the package's message and the wizard stays on step 1.
+    ''' </summary>
+    <Fact>
+    Public Sub PackageImportedThroughTheEditor()
+        Dim sourcePk As Integer = CreateSourceProfile()
+        Dim package As String = BuildPackage(sourcePk)
+        Dim databasePk As Integer
+        Dim targetPk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
+
+        Using editor As New ProfileEditorDialog(targetPk)
+            _Driver.Expect(Sub(wizard)
+                               ChoosePackage(wizard, package, "wrong")
+                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                               Assert.True(ToolkitDriver.Find(Of Control)(wizard, "pnlStep1").Visible)
+                               ChoosePackage(wizard, package, "secret")
+                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                               ToolkitDriver.Find(Of CheckBox)(wizard, "chkPackageIncludeHistory").Checked = True
+                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                           End Sub)
+            _Driver.Expect(ClientDriver.Press("OK"))
+            editor.ImportDatabase()
+        End Using
+
+        Assert.Equal({"Archive", "Sales", "Sales_1"}, DatabaseNames(targetPk))
+        Dim salesPk As Integer = DatabaseKey(targetPk, "Sales_1")
+        Using tables As New DBETablesBO(), fields As New DBEFieldsBO(), fileGroups As New DBEFileGroupsBO(), indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO()
+            tables.GetAll(salesPk)
+            Assert.Equal({"Customers", "Orders"}, tables.CurrentDataTable.Select("", "tbl_name").Select(Function(r) CStr(r("tbl_name"))).ToArray())
+            Assert.True(tables.MoveByTableNameAndSchema(salesPk, "Customers", "dbo"))
+            Dim customersPk As Integer = tables.tbl_pk
+            Assert.Equal(fileGroups.GetDefaultFileGroup(salesPk), tables.tbl_filegroup)
+            Assert.True(tables.MoveByTableNameAndSchema(salesPk, "Orders", "dbo"))
+            Dim ordersPk As Integer = tables.tbl_pk
+            fields.GetAll(customersPk)
+            Assert.True(fields.MoveByFieldName(customersPk, "CustomerID"))
+            Dim customerKey As Integer = fields.fld_pk
+            fields.GetAll(ordersPk)
+            Assert.True(fields.MoveByFieldName(ordersPk, "CustomerID"))
+            Dim orderCustomer As Integer = fields.fld_pk
+
+            indexes.GetAll(customersPk)
+            Assert.Equal("PK_Customers", indexes.idx_name)
+            indexFields.GetAll(indexes.idx_pk)
+            Assert.Equal(customerKey, indexFields.idf_fieldpk)
+            relationships.FillByParentPrimaryKey(ordersPk)
+            Assert.Equal({customersPk, customerKey, ordersPk, orderCustomer}, {relationships.rl_PrimaryKeyTable, relationships.rl_PrimaryKeyField, relationships.rl_ForeignKeyTable, relationships.rl_ForeignKeyField})
+            history.GetAll(targetPk)
+            Assert.Equal(1, history.Count)
+            Assert.Equal({"Clients", customersPk.ToString(), salesPk.ToString()}, {history.dbh_oldname, history.dbh_typepk.ToString(), history.dbh_typeparentpk.ToString()})
+        End Using
+
+        ' One database, without the history: a second copy of Archive, nothing else.
+        Using editor As New ProfileEditorDialog(targetPk)
+            _Driver.Expect(Sub(wizard)
+                               ChoosePackage(wizard, package, "secret")
+                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                               ToolkitDriver.Find(Of ComboBox)(wizard, "cboDatabases").SelectedItem = "Archive"
+                               Assert.Equal({"dbo.OldOrders"}, ToolkitDriver.Find(Of ListView)(wizard, "lvTables").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
+                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                           End Sub)
+            editor.ImportDatabase()
+        End Using
+        Assert.Equal({"Archive", "Archive_1", "Sales", "Sales_1"}, DatabaseNames(targetPk))
+        Using tables As New DBETablesBO(), history As New DBEHistoryBO()
+            tables.GetAll(DatabaseKey(targetPk, "Archive_1"))
+            Assert.Equal("OldOrders", tables.tbl_name)
+            history.GetAll(targetPk)
+            Assert.Equal(1, history.Count)
+        End Using
+    End Sub
+
+    Private Shared Function DatabaseNames(ByVal ProfilePK As Integer) As String()
+        Using databases As New DBEDatabasesBO()
+            databases.GetAll(ProfilePK)
+            Return databases.CurrentDataTable.Select("", "db_name").Select(Function(r) CStr(r("db_name"))).ToArray()
+        End Using
+    End Function
+
+    Private Shared Function DatabaseKey(ByVal ProfilePK As Integer, ByVal Name As String) As Integer
+        Using databases As New DBEDatabasesBO()
+            databases.GetAll(ProfilePK)
+            Return CInt(databases.CurrentDataTable.Select("db_name = '" & Name & "'")(0)("db_pk"))
+        End Using
+    End Function
+
+    Private Shared Sub ChoosePackage(ByVal Wizard As Form, ByVal Package As String, ByVal Password As String)
+        ToolkitDriver.Find(Of UI.Windows.Forms.ComboBox)(Wizard, "cboDatabaseTypes").SelectedValue = DatabaseType.Package
+        ToolkitDriver.Find(Of Control)(Wizard, "txtPackageFile").Text = Package
+        ToolkitDriver.Find(Of Control)(Wizard, "txtPackagePassword").Text = Password
+    End Sub
+
+    ''' <summary>
+    ''' A profile of two databases: Sales with Customers (key CustomerID, its key index) and
+    ''' Orders (CustomerID related to the customer), and Archive with one table; Customers was
+    ''' once named Clients.
+    ''' </summary>
+    Private Function CreateSourceProfile() As Integer
+        Dim salesPk As Integer
+        Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, salesPk)
+        Dim customersPk As Integer = CreateTable(salesPk, "Customers")
+        Dim ordersPk As Integer = CreateTable(salesPk, "Orders")
+        Dim customerKey As Integer = AddField(customersPk, "CustomerID", True)
+        AddField(customersPk, "Name", False)
+        AddField(ordersPk, "OrderID", True)
+        Dim orderCustomer As Integer = AddField(ordersPk, "CustomerID", False)
+
+        Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO(), databases As New DBEDatabasesBO()
+            indexes.NewRow()
+            indexes.idx_tbl_pk = customersPk
+            indexes.idx_name = "PK_Customers"
+            indexes.idx_clustered = True
+            indexes.idx_unique = True
+            Assert.Equal(SaveUndoResult.Success, indexes.Save())
+            indexFields.NewRow()
+            indexFields.idf_idx_pk = indexes.idx_pk
+            indexFields.idf_fieldpk = customerKey
+            Assert.Equal(SaveUndoResult.Success, indexFields.Save())
+            relationships.NewRow()
+            relationships.rl_tbl_pk = ordersPk
+            relationships.rl_name = "FK_Orders_Customers"
+            relationships.rl_PrimaryKeyTable = customersPk
+            relationships.rl_PrimaryKeyField = customerKey
+            relationships.rl_ForeignKeyTable = ordersPk
+            relationships.rl_ForeignKeyField = orderCustomer
+            Assert.Equal(SaveUndoResult.Success, relationships.Save())
+            history.CreateHistoryEntry("Clients", DBEObjectType.Table, profilePk, customersPk, salesPk, DBEHistoryType.ModifyObject, True)
+            databases.NewRow()
+            databases.db_dbe_pk = profilePk
+            databases.db_name = "Archive"
+            Assert.Equal(SaveUndoResult.Success, databases.Save())
+            AddField(CreateTable(databases.db_pk, "OldOrders"), "OrderID", True)
+        End Using
+        Return profilePk
+    End Function
+
+    ''' <summary>
+    ''' A table in the database's default file group, as the table dialog makes it.
+    ''' </summary>
+    Private Shared Function CreateTable(ByVal DatabasePK As Integer, ByVal Name As String) As Integer
+        Dim tablePk As Integer = ToolkitDriver.CreateTable(DatabasePK, Name, False)
+        Using tables As New DBETablesBO(), fileGroups As New DBEFileGroupsBO()
+            tables.FillByPrimaryKey(tablePk)
+            tables.tbl_filegroup = fileGroups.GetDefaultFileGroup(DatabasePK)
+            Assert.Equal(SaveUndoResult.Success, tables.Save())
+        End Using
+        Return tablePk
+    End Function
+
+    Private Shared Function AddField(ByVal TablePK As Integer, ByVal Name As String, ByVal PrimaryKey As Boolean) As Integer
+        Using fields As New DBEFieldsBO()
+            fields.NewRow()
+            fields.fld_tbl_pk = TablePK
+            fields.fld_name = Name
+            fields.fld_type = SqlDbType.Int
+            fields.fld_primarykey = PrimaryKey
+            fields.fld_rank = If(PrimaryKey, 1, 2)
+            Assert.Equal(SaveUndoResult.Success, fields.Save())
+            Return fields.fld_pk
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The profile's package, written by the editor's own packager; returns its path.
+    ''' </summary>
+    Private Shared Function BuildPackage(ByVal ProfilePK As Integer) As String
+        Using editor As New ProfileEditorDialog(ProfilePK)
+            Assert.True(CBool(GetType(ProfileEditorDialog).GetMethod("PackageProfileForInstall", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(editor, New Object() {True})))
+        End Using
+        Using profile As New DBEProfileBO()
+            profile.FillByPrimaryKey(ProfilePK)
+            Return Path.Combine(profile.dbe_packagelocation, profile.dbe_packagename)
+        End Using
+    End Function
+
+#End Region
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _Driver.Dispose()
+        Directory.Delete(_Folder, True)
+    End Sub
+
+End Class
