@@ -204,6 +204,88 @@ Public Class ImportWizardTests
 
 #End Region
 
+#Region " Security and messaging tables "
+
+    Private Shared ReadOnly SecurityTables As String() = {"SFSPermissions", "SFSPreferences", "SFSRestrictionItems", "SFSRestrictions", "SFSRoles", "SFSRolesXPermissions", "SFSUsers", "SFSUsersXPermissions", "SFSUsersXRoles"}
+
+    ''' <summary>
+    ''' The packages that ship with the toolkit, where setup places them (DBEMod.GetCommonFolder).
+    ''' </summary>
+    Friend Shared Sub PlaceFrameworkPackages()
+        Dim source As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "004_VelmeNexZennoRiaData", "src"))
+        For Each name As String In {"Security.pkg", "ZennoRiaMessaging.pkg"}
+            File.Copy(Path.Combine(source, name), DBEMod.GetCommonFolder() & name, True)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Import Security Tables merges Security.pkg into the chosen database: its nine tables in the
+    ''' database's default file group, their relationships on the new keys, and its two views.
+    ''' Asked again, the set that is there stays when the question is answered No and is replaced
+    ''' on Yes; Import Messaging Tables adds MessageItems and MessageLanguages beside them.
+    ''' </summary>
+    <Fact>
+    Public Sub SecurityAndMessagingTablesImportedFromTheCommonFolder()
+        PlaceFrameworkPackages()
+        Dim databasePk As Integer
+        Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
+        CreateTable(databasePk, "Customers")
+
+        Using editor As New ProfileEditorDialog(profilePk)
+            _Driver.Expect(PickDatabase(databasePk))
+            _Driver.Expect(Sub(wizard) Return)
+            editor.ImportSecurity()
+            Dim firstKeys As Integer() = SecurityTableKeys(databasePk)
+            Assert.Equal(9, firstKeys.Length)
+
+            _Driver.Expect(PickDatabase(databasePk))
+            _Driver.Expect(ClientDriver.Press("No"))
+            editor.ImportSecurity()
+            Assert.Equal(firstKeys, SecurityTableKeys(databasePk))
+
+            _Driver.Expect(PickDatabase(databasePk))
+            _Driver.Expect(ClientDriver.Press("Yes"))
+            _Driver.Expect(Sub(wizard) Return)
+            editor.ImportSecurity()
+            Assert.Equal(9, SecurityTableKeys(databasePk).Length)
+            Assert.Empty(SecurityTableKeys(databasePk).Intersect(firstKeys))
+
+            _Driver.Expect(PickDatabase(databasePk))
+            _Driver.Expect(Sub(wizard) Return)
+            editor.ImportMessaging()
+        End Using
+
+        Using tables As New DBETablesBO(), fileGroups As New DBEFileGroupsBO(), views As New DBEViewsBO(), relationships As New DBERelationshipsBO()
+            tables.GetAll(databasePk)
+            Assert.Equal({"Customers", "MessageItems", "MessageLanguages"}.Concat(SecurityTables).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray(), tables.CurrentDataTable.Select("", "tbl_name").Select(Function(r) CStr(r("tbl_name"))).ToArray())
+            Assert.All(tables.CurrentDataTable.Select(), Sub(r) Assert.Equal(fileGroups.GetDefaultFileGroup(databasePk), CInt(r("tbl_filegroup"))))
+            views.GetAll(databasePk)
+            Assert.Equal({"SFSUserPermissionInfo", "SFSUserRolePermissionInfo"}, views.CurrentDataTable.Select("", "vw_name").Select(Function(r) CStr(r("vw_name"))).ToArray())
+            Dim usersPk As Integer = tables.GetTablePK(databasePk, "SFSUsers")
+            relationships.FillByParentPrimaryKey(tables.GetTablePK(databasePk, "SFSUsersXRoles"))
+            Assert.Contains(usersPk, relationships.CurrentDataTable.Select().Select(Function(r) CInt(r("rl_PrimaryKeyTable"))))
+        End Using
+    End Sub
+
+    Private Shared Function SecurityTableKeys(ByVal DatabasePK As Integer) As Integer()
+        Using tables As New DBETablesBO()
+            tables.GetAll(DatabasePK)
+            Return tables.CurrentDataTable.Select("tbl_name LIKE 'SFS%'").Select(Function(r) CInt(r("tbl_pk"))).ToArray()
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Chooses the database in the editor's database picker.
+    ''' </summary>
+    Private Shared Function PickDatabase(ByVal DatabasePK As Integer) As Action(Of Form)
+        Return Sub(dialog)
+                   ToolkitDriver.Find(Of UI.Windows.Forms.ComboBox)(dialog, "cboDatabase").SelectedValue = DatabasePK
+                   ToolkitDriver.Find(Of Button)(dialog, "cmdOK").PerformClick()
+               End Sub
+    End Function
+
+#End Region
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _Driver.Dispose()
         Directory.Delete(_Folder, True)
