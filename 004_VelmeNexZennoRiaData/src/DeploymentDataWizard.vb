@@ -429,6 +429,8 @@ Public Class DeploymentDataWizard
             frmImport.ShowDialog()
             frmImport.Close()
             frmImport.Dispose()
+            ' The imported tables are read again, so that GetTablePK finds them.
+            DbeTables.FillByParentPrimaryKey(DbeDatabases.db_pk)
         End If
 
         Package_MessageItems()
@@ -478,6 +480,8 @@ Public Class DeploymentDataWizard
             frmImport.ShowDialog()
             frmImport.Close()
             frmImport.Dispose()
+            ' The imported tables are read again, so that GetTablePK finds them.
+            DbeTables.FillByParentPrimaryKey(DbeDatabases.db_pk)
         End If
 
         Package_SecurityRoles()

@@ -286,6 +286,96 @@ Public Class ImportWizardTests
 
 #End Region
 
+#Region " Deployment data "
+
+    ''' <summary>
+    ''' The deployment data wizard from the editor's toolbar: security data of two of a source
+    ''' database's projects (a server that is not there refused first) for a destination that
+    ''' lacks the security tables, which Security.pkg brings first; six data sets, each on its
+    ''' imported table, with the projects' selection criteria and the source connection.
+    ''' </summary>
+    <Fact>
+    Public Sub DeploymentDataWizardMakesTheSecurityDataSets()
+        PlaceFrameworkPackages()
+        Dim source As String = "SecuritySource" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim projects As Integer() = CreateSecuritySource(source)
+        Dim databasePk As Integer
+        Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
+        Dim wizard As Form = Nothing
+
+        Using editor As New ProfileEditorDialog(profilePk)
+            _Driver.Expect(Sub(dialog)
+                               wizard = dialog
+                               ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                               ToolkitDriver.Find(Of RadioButton)(dialog, "rbSecurity").Checked = True
+                               ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                               Dim server As String = ToolkitDriver.Find(Of Control)(dialog, "txtServerorFileName").Text
+                               Assert.Equal("127.0.0.1," & Environment.GetEnvironmentVariable("SQL_STANDIN_PORT"), server)
+                               ToolkitDriver.Find(Of Control)(dialog, "txtServerorFileName").Text = "127.0.0.1,1"
+                               ToolkitDriver.Find(Of Control)(dialog, "cboSourceDatabase").Text = source
+                               ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                               Assert.True(ToolkitDriver.Find(Of Control)(dialog, "cboSourceDatabase").Visible)
+                               ToolkitDriver.Find(Of Control)(dialog, "txtServerorFileName").Text = server
+                               ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                               ToolkitDriver.Find(Of UI.Windows.Forms.ComboBox)(dialog, "cboDestinationDB").SelectedValue = databasePk
+                               ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                               Dim list As ListView = ToolkitDriver.Find(Of ListView)(dialog, "lstProjects")
+                               Assert.Equal({"Alpha", "Beta", "Gamma"}, list.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
+                               list.Items(0).Checked = True
+                               list.Items(2).Checked = True
+                               ClientDriver.FindButton(dialog, "Finish").PerformClick()
+                           End Sub)
+            ' The import of Security.pkg runs by itself; the wizard is closed once it is done.
+            _Driver.Expect(Sub(import) AddHandler import.FormClosed, Sub() wizard.BeginInvoke(New Action(AddressOf wizard.Close)))
+            GetType(ProfileEditorDialog).GetProperty("cmdPackageWizard", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(editor).PerformClick()
+        End Using
+
+        Using data As New DBEDeploymentDataBO(), tables As New DBETablesBO()
+            data.GetAll(profilePk)
+            tables.GetAll(databasePk)
+            Dim rows As DataRow() = data.CurrentDataTable.Select("", "dd_name")
+            Assert.Equal({"Security Context Restrictions", "Security Permissions", "Security Preferences", "Security Roles", "Security Users", "Security Users XPermissions"}, rows.Select(Function(r) CStr(r("dd_name"))).ToArray())
+            Dim criteria As String = String.Format("(pm_sproj_pk={0}) OR (pm_sproj_pk={1})", projects(0), projects(2))
+            Assert.Equal(criteria, CStr(rows(1)("dd_selectioncriteria")))
+            Assert.Equal(String.Format("(up_pm_pk IN (SELECT pm_pk FROM sfspermissions WHERE pm_sproj_pk = {0})) OR (up_pm_pk IN (SELECT pm_pk FROM sfspermissions WHERE pm_sproj_pk = {1}))", projects(0), projects(2)), CStr(rows(5)("dd_selectioncriteria")))
+            Assert.Contains("- Gamma (" & projects(2) & ")", CStr(rows(1)("dd_desc")))
+            For Each row As DataRow In rows
+                Assert.Equal(tables.GetTablePK(databasePk, "SFS" & CStr(row("dd_name")).Split(" "c).Last().Replace("XPermissions", "UsersXPermissions").Replace("UsersUsers", "Users")), CInt(row("dd_table")))
+                Assert.Equal({databasePk, CInt(DBEDeploymentMergeType.MergeDelete)}, {CInt(row("dd_database")), CInt(row("dd_mergetype"))})
+                Assert.Equal(source, CStr(row("dd_sourcedatabase")))
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A database on the stand-in with the security projects Alpha, Beta and Gamma; their keys.
+    ''' </summary>
+    Private Shared Function CreateSecuritySource(ByVal Name As String) As Integer()
+        Dim port As String = Environment.GetEnvironmentVariable("SQL_STANDIN_PORT")
+        Using connection As New SqlClient.SqlConnection("Data Source=127.0.0.1," & port & ";User ID=sa;Password=standin")
+            connection.Open()
+            Using command As New SqlClient.SqlCommand("CREATE DATABASE [" & Name & "]", connection)
+                command.ExecuteNonQuery()
+                command.CommandText = "USE [" & Name & "]"
+                command.ExecuteNonQuery()
+                command.CommandText = "CREATE TABLE SFSProjects (sproj_pk int IDENTITY(1,1) NOT NULL PRIMARY KEY, sproj_name nvarchar(100) NOT NULL)"
+                command.ExecuteNonQuery()
+                command.CommandText = "INSERT INTO SFSProjects (sproj_name) VALUES ('Gamma'); INSERT INTO SFSProjects (sproj_name) VALUES ('Alpha'); INSERT INTO SFSProjects (sproj_name) VALUES ('Beta')"
+                command.ExecuteNonQuery()
+                command.CommandText = "SELECT sproj_pk FROM SFSProjects ORDER BY sproj_name"
+                Dim keys As New List(Of Integer)
+                Using reader As SqlClient.SqlDataReader = command.ExecuteReader()
+                    While reader.Read()
+                        keys.Add(reader.GetInt32(0))
+                    End While
+                End Using
+                Return keys.ToArray()
+            End Using
+        End Using
+    End Function
+
+#End Region
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _Driver.Dispose()
         Directory.Delete(_Folder, True)
