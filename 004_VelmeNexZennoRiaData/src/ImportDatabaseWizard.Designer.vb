@@ -996,6 +996,7 @@ Partial Class ImportDatabaseWizard
         Me.Controls.Add(Me.cmdNext)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.ThemedPanel1)
+        Me.AutoShowDeleteConfirmation = False
         Me.Name = "ImportDatabaseWizard"
         Me.PrimaryBusinessObject = Me.DBEDatabases
         Me.Text = Global.Microsoft.VisualBasic.ChrW(160)

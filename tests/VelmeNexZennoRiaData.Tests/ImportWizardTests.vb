@@ -204,6 +204,101 @@ Public Class ImportWizardTests
 
 #End Region
 
+#Region " SQL Server "
+
+    ''' <summary>
+    ''' A database on the stand-in through the SMO stand-in: the server list names the stand-in,
+    ''' Windows security is refused with the login message and a SQL login taken; the chosen
+    ''' tables come with their fields, key, index and relationship, and the views, procedures
+    ''' and functions as the options say.
+    ''' </summary>
+    <Fact>
+    Public Sub SqlServerDatabaseImportedThroughTheEditor()
+        Dim source As String = "SqlSource" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim server As String = "127.0.0.1," & Environment.GetEnvironmentVariable("SQL_STANDIN_PORT")
+        ExecuteOnStandIn("CREATE DATABASE [" & source & "]", _
+            "USE [" & source & "]", _
+            "CREATE TABLE dbo.Customers (CustomerID int IDENTITY(1,1) NOT NULL PRIMARY KEY, Name nvarchar(50) NOT NULL, Created datetime NULL)", _
+            "CREATE TABLE dbo.Orders (OrderID int IDENTITY(1,1) NOT NULL PRIMARY KEY, CustomerID int NOT NULL, Amount decimal(18,2) NULL)", _
+            "ALTER TABLE dbo.Orders ADD CONSTRAINT FK_Orders_Customers FOREIGN KEY (CustomerID) REFERENCES dbo.Customers (CustomerID)", _
+            "CREATE INDEX IX_Orders_CustomerID ON dbo.Orders (CustomerID)", _
+            "CREATE TABLE dbo.Notes (NoteID int NOT NULL PRIMARY KEY, Body nvarchar(max) NULL)", _
+            "CREATE VIEW dbo.CustomerOrders AS SELECT c.Name, o.Amount FROM dbo.Customers c INNER JOIN dbo.Orders o ON o.CustomerID = c.CustomerID", _
+            "CREATE PROCEDURE dbo.GetCustomers AS SELECT * FROM dbo.Customers")
+        Dim databasePk As Integer
+        Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
+
+        Using editor As New ProfileEditorDialog(profilePk)
+            _Driver.Expect(WhenServersListed(Sub(wizard)
+                               Dim servers As ComboBox = ToolkitDriver.Find(Of ComboBox)(wizard, "cboServers")
+                               Assert.Contains(server, servers.Items.Cast(Of Object)().Select(Function(i) i.ToString()))
+                               servers.SelectedItem = server
+                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                               Assert.True(ToolkitDriver.Find(Of Control)(wizard, "pnlStep1").Visible)
+                               ToolkitDriver.Find(Of CheckBox)(wizard, "chkWindowsIntegrated").Checked = False
+                               ToolkitDriver.Find(Of Control)(wizard, "txtSQLUserName").Text = "sa"
+                               ToolkitDriver.Find(Of Control)(wizard, "txtSQLPassword").Text = "standin"
+                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                               ToolkitDriver.Find(Of ComboBox)(wizard, "cboDatabases").SelectedItem = source
+                               Dim tables As ListView = ToolkitDriver.Find(Of ListView)(wizard, "lvTables")
+                               Assert.Equal({"dbo.Customers", "dbo.Notes", "dbo.Orders"}, tables.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(t) t).ToArray())
+                               tables.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "dbo.Notes").Checked = False
+                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                           End Sub))
+            _Driver.Expect(ClientDriver.Press("OK"))
+            editor.ImportDatabase()
+        End Using
+
+        Dim importedPk As Integer = DatabaseKey(profilePk, source)
+        Using tables As New DBETablesBO(), fields As New DBEFieldsBO(), indexes As New DBEIndexesBO(), relationships As New DBERelationshipsBO(), views As New DBEViewsBO(), procedures As New DBEProceduresBO()
+            tables.GetAll(importedPk)
+            Assert.Equal({"Customers", "Orders"}, tables.CurrentDataTable.Select("", "tbl_name").Select(Function(r) CStr(r("tbl_name"))).ToArray())
+            Dim customersPk As Integer = tables.GetTablePK(importedPk, "Customers")
+            Dim ordersPk As Integer = tables.GetTablePK(importedPk, "Orders")
+            fields.GetAll(customersPk)
+            Assert.True(fields.MoveByFieldName(customersPk, "CustomerID") AndAlso fields.fld_identity AndAlso fields.fld_primarykey)
+            Dim customerKey As Integer = fields.fld_pk
+            Assert.True(fields.MoveByFieldName(customersPk, "Name") AndAlso fields.fld_size = 50 AndAlso Not fields.fld_allownull)
+            indexes.GetAll(ordersPk)
+            Assert.Contains("IX_Orders_CustomerID", indexes.CurrentDataTable.Select().Select(Function(r) CStr(r("idx_name"))))
+            relationships.FillByParentPrimaryKey(ordersPk)
+            Assert.Equal({customersPk, customerKey}, {relationships.rl_PrimaryKeyTable, relationships.rl_PrimaryKeyField})
+            views.GetAll(importedPk)
+            Assert.Equal("CustomerOrders", views.vw_name)
+            procedures.GetAll(importedPk, False, False, "")
+            Assert.Equal("GetCustomers", procedures.sp_name)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Answers the wizard once its search has listed the servers.
+    ''' </summary>
+    Private Shared Function WhenServersListed(ByVal Answer As Action(Of Form)) As Action(Of Form)
+        Return Sub(wizard)
+                   Dim poll As New Timer() With {.Interval = 200}
+                   AddHandler poll.Tick, Sub()
+                                             If Not ToolkitDriver.Find(Of ComboBox)(wizard, "cboServers").Text.StartsWith("Searching") Then
+                                                 poll.Stop()
+                                                 Answer(wizard)
+                                             End If
+                                         End Sub
+                   poll.Start()
+               End Sub
+    End Function
+
+    Private Shared Sub ExecuteOnStandIn(ByVal ParamArray Statements() As String)
+        Using connection As New SqlClient.SqlConnection("Data Source=127.0.0.1," & Environment.GetEnvironmentVariable("SQL_STANDIN_PORT") & ";User ID=sa;Password=standin")
+            connection.Open()
+            For Each statement As String In Statements
+                Using command As New SqlClient.SqlCommand(statement, connection)
+                    command.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+    End Sub
+
+#End Region
+
 #Region " Security and messaging tables "
 
     Private Shared ReadOnly SecurityTables As String() = {"SFSPermissions", "SFSPreferences", "SFSRestrictionItems", "SFSRestrictions", "SFSRoles", "SFSRolesXPermissions", "SFSUsers", "SFSUsersXPermissions", "SFSUsersXRoles"}

@@ -280,6 +280,14 @@ Namespace UI.Windows.Forms
             End If
         End Sub
 
+        ''' <summary>
+        ''' A new value member changes the selected value, as .NET reports it (Mono does not).
+        ''' </summary>
+        Protected Overrides Sub OnValueMemberChanged(ByVal e As EventArgs)
+            MyBase.OnValueMemberChanged(e)
+            Me.OnSelectedValueChanged(e)
+        End Sub
+
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             If Not Me._Populating Then
                 MyBase.OnTextChanged(e)
