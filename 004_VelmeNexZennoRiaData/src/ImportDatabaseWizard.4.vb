@@ -78,7 +78,12 @@ Partial Public Class ImportDatabaseWizard : Inherits StandardForm
 
 			File.WriteAllText(strReportFilename, _BrokenRulesHTML.ToString())
 
-			Process.Start(strReportFilename)
+			Try
+				Process.Start(strReportFilename)
+			Catch ex As System.ComponentModel.Win32Exception
+				' No program opens the page (Mono finds none for a file), so its place is shown.
+				Messaging.InfoBox.ErrorBox("Broken Rules", "The broken rules of the import are listed in " & strReportFilename & ".")
+			End Try
 
 		End If
 

@@ -5,6 +5,7 @@ Imports VelmeNex.ZennoRia
 Imports VelmeNex.ZennoRia.Business
 Imports VelmeNex.ZennoRia.Data
 Imports VelmeNex.ZennoRia.DBEngine.SQL
+Imports VelmeNex.ZennoRia.IO.Compression
 Imports Xunit
 
 ''' <summary>
@@ -112,6 +113,51 @@ Public Class ImportWizardTests
             Return CInt(databases.CurrentDataTable.Select("db_name = '" & Name & "'")(0)("db_pk"))
         End Using
     End Function
+
+    ''' <summary>
+    ''' A package whose relationship has lost its name still comes in, and the broken rule is reported
+    ''' in the HTML page the wizard writes to the temporary folder.
+    ''' </summary>
+    <Fact>
+    Public Sub BrokenRulesOfAnImportAreReportedInAPage()
+        Dim sourcePk As Integer = CreateSourceProfile()
+        Dim package As String = BuildPackage(sourcePk)
+        Dim files As String = Path.Combine(_Folder, "files")
+        Using original As New PackageFile(package, True, False, "secret", CompressionType.Unknown)
+            original.ExtractAllFiles(PackageExtractionType.SingleFolder, files, True)
+        End Using
+        Dim relationships As New DataTable()
+        relationships.ReadXml(Path.Combine(files, "Relationships.xml"))
+        relationships.Rows(0)("rl_name") = ""
+        relationships.WriteXml(Path.Combine(files, "Relationships.xml"), XmlWriteMode.WriteSchema)
+        package = Path.Combine(_Folder, "broken.pkg")
+        Using broken As New PackageFile(package, True, True, "secret", CompressionType.Unknown)
+            broken.AddFiles(Directory.GetFiles(files))
+        End Using
+        Dim before As String() = Directory.GetFiles(Path.GetTempPath(), "*.html")
+        Dim databasePk As Integer
+        Dim targetPk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
+
+        Using editor As New ProfileEditorDialog(targetPk)
+            _Driver.Expect(Sub(wizard)
+                               ChoosePackage(wizard, package, "secret")
+                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                           End Sub)
+            editor.ImportDatabase()
+        End Using
+
+        Using imported As New DBETablesBO(), importedRelationships As New DBERelationshipsBO()
+            imported.GetAll(DatabaseKey(targetPk, "Sales_1"))
+            Assert.Equal(2, imported.Count)
+            importedRelationships.FillByParentPrimaryKey(imported.GetTablePK(DatabaseKey(targetPk, "Sales_1"), "Orders"))
+            Assert.Equal("", importedRelationships.rl_name)
+        End Using
+        Dim page As String = File.ReadAllText(Directory.GetFiles(Path.GetTempPath(), "*.html").Except(before).Single())
+        Assert.StartsWith("<html>", page)
+        Assert.Contains("A value is required.", page)
+        Assert.EndsWith("</table></body></html>" & Environment.NewLine, page)
+    End Sub
 
     Private Shared Sub ChoosePackage(ByVal Wizard As Form, ByVal Package As String, ByVal Password As String)
         ToolkitDriver.Find(Of UI.Windows.Forms.ComboBox)(Wizard, "cboDatabaseTypes").SelectedValue = DatabaseType.Package
@@ -294,6 +340,50 @@ Public Class ImportWizardTests
                     command.ExecuteNonQuery()
                 End Using
             Next
+        End Using
+    End Sub
+
+#End Region
+
+#Region " Access and Visual FoxPro "
+
+    ''' <summary>
+    ''' Access and Visual FoxPro files need Windows' OLE DB providers: a file of the wrong kind and
+    ''' a file of the right kind both end in the wizard's own message, on step 1.
+    ''' </summary>
+    <Fact>
+    Public Sub AccessAndFoxProEndInTheWizardsMessage()
+        Dim databasePk As Integer
+        Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
+        Dim shown As New List(Of String)
+
+        Using editor As New ProfileEditorDialog(profilePk)
+            _Driver.Expect(Sub(wizard)
+                               For Each attempt As String() In {New String() {"Access", "txtAccessDatabase", "orders.txt"}, New String() {"Access", "txtAccessDatabase", "orders.mdb"}, New String() {"VisualFoxPro", "txtVFPDatabase", "orders.dbc"}}
+                                   Dim file As String = Path.Combine(_Folder, attempt(2))
+                                   System.IO.File.WriteAllText(file, "")
+                                   ToolkitDriver.Find(Of UI.Windows.Forms.ComboBox)(wizard, "cboDatabaseTypes").SelectedValue = [Enum].Parse(GetType(DatabaseType), attempt(0))
+                                   ToolkitDriver.Find(Of Control)(wizard, attempt(1)).Text = file
+                                   ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                                   Assert.True(ToolkitDriver.Find(Of Control)(wizard, "pnlStep1").Visible)
+                               Next
+                               ToolkitDriver.Find(Of Button)(wizard, "cmdCancel").PerformClick()
+                           End Sub)
+            For i As Integer = 1 To 3
+                _Driver.Expect(Sub(message)
+                                   shown.Add(message.Text)
+                                   ClientDriver.Press("OK")(message)
+                               End Sub)
+            Next
+            editor.ImportDatabase()
+        End Using
+
+        Assert.Equal(3, shown.Count)
+        Assert.Equal(shown(0), shown(1))
+        Assert.NotEqual(shown(1), shown(2))
+        Using databases As New DBEDatabasesBO()
+            databases.GetAll(profilePk)
+            Assert.Equal(1, databases.Count)
         End Using
     End Sub
 
