@@ -1,0 +1,600 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports VelmeNex.ZennoRia.Business
+Imports VelmeNex.ZennoRia.Data
+Imports VelmeNex.ZennoRia.DBEngine.SQL
+Imports Xunit
+
+''' <summary>
+''' The jobs of the profile editor as a user reaches them: a profile opened from the main window,
+''' a tree node chosen, a toolbar button, menu entry, double-click or Delete key, and the dialogs
+''' they open answered with the user's input, each with a mistake the code checks for.
+''' </summary>
+Public Class ProfileEditorJobTests
+    Implements IDisposable
+
+    Private ReadOnly _Folder As String = Path.Combine(Path.GetTempPath(), "editor_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _Driver As New ToolkitDriver()
+    Private _ProfilePK As Integer
+    Private _DatabasePK As Integer
+    Private _Editor As ProfileEditorDialog
+    ''' <summary>
+    ''' What went wrong in a dialog the test expected.
+    ''' </summary>
+    Private _DialogError As String
+
+    Public Sub New()
+        Directory.CreateDirectory(_Folder)
+        _ProfilePK = ToolkitDriver.CreateProfile(_Folder, _DatabasePK)
+    End Sub
+
+#Region " Driving the editor "
+
+    ''' <summary>
+    ''' The test's profile (with the database "Sales"), opened in its editor from the main window.
+    ''' </summary>
+    Private Function Open() As ProfileEditorDialog
+        Dim forms As List(Of Type) = ToolkitDriver.Initialize()
+        _Driver.Expect(ToolkitDriver.OpenProfile(_ProfilePK))
+        _Driver.Start(forms(0))
+        _Editor = _Driver.Editor
+        Return _Editor
+    End Function
+
+    Private ReadOnly Property Tree() As TreeView
+        Get
+            Return ToolkitDriver.Find(Of TreeView)(_Editor, "tvProfile")
+        End Get
+    End Property
+
+    Private ReadOnly Property List() As ListView
+        Get
+            Return ToolkitDriver.Find(Of ListView)(_Editor, "lstDetail")
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Chooses the tree node at the path of node texts, as a click on it does.
+    ''' </summary>
+    Private Sub SelectNode(ByVal ParamArray Texts() As String)
+        Dim nodes As TreeNodeCollection = Me.Tree.Nodes
+        Dim node As TreeNode = Nothing
+        For Each text As String In Texts
+            node = nodes.Cast(Of TreeNode)().First(Function(n) n.Text = text)
+            nodes = node.Nodes
+        Next
+        Me.Tree.SelectedNode = Nothing
+        Me.Tree.SelectedNode = node
+        ClientDriver.Wait(300)
+    End Sub
+
+    ''' <summary>
+    ''' Selects the list rows that show one of these names.
+    ''' </summary>
+    Private Sub SelectRows(ByVal ParamArray Names() As String)
+        For Each item As ListViewItem In Me.List.Items
+            item.Selected = item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Any(Function(cell) Names.Contains(cell.Text))
+        Next
+        ClientDriver.Wait(200)
+    End Sub
+
+    ''' <summary>
+    ''' A column (the second unless told) of every row of the list.
+    ''' </summary>
+    Private Function Rows(Optional ByVal Column As Integer = 1) As String()
+        Return Me.List.Items.Cast(Of ListViewItem)().Select(Function(item) item.SubItems(Column).Text).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' A toolbar button or menu entry of the editor.
+    ''' </summary>
+    Private Function Item(ByVal Name As String) As ToolStripItem
+        Return CType(GetType(ProfileEditorDialog).GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(_Editor), ToolStripItem)
+    End Function
+
+    ''' <summary>
+    ''' Clicks a toolbar button or menu entry, which must be there to be clicked.
+    ''' </summary>
+    Private Sub Click(ByVal Name As String)
+        Dim entry As ToolStripItem = Me.Item(Name)
+        Assert.True(entry.Enabled, Name & " is not enabled")
+        entry.PerformClick()
+        ClientDriver.Wait(300)
+        Assert.Null(_DialogError)
+    End Sub
+
+    ''' <summary>
+    ''' A key released on a control (the tree's or list's Delete).
+    ''' </summary>
+    Private Shared Sub KeyUp(ByVal Target As Control, ByVal Key As Keys)
+        GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Target, New Object() {New KeyEventArgs(Key)})
+        ClientDriver.Wait(300)
+    End Sub
+
+    Private Sub DoubleClickRow(ByVal Name As String)
+        Me.SelectRows(Name)
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Me.List, New Object() {EventArgs.Empty})
+        ClientDriver.Wait(300)
+        Assert.Null(_DialogError)
+    End Sub
+
+    ''' <summary>
+    ''' Expects a message with this title and presses one of its buttons.
+    ''' </summary>
+    Private Sub Answer(ByVal Title As String, ByVal ButtonText As String)
+        _Driver.Expect(Sub(dialog)
+                           Assert.Equal(Title, dialog.Text)
+                           ClientDriver.FindButton(dialog, ButtonText).PerformClick()
+                       End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Expects a property dialog of this type: Fill fills it, then Save is pressed; with
+    ''' Mistake set, Save is first pressed once on what Mistake leaves and must not close it.
+    ''' </summary>
+    Private Sub Dialog(Of T As Form)(ByVal Fill As Action(Of T), Optional ByVal Mistake As Action(Of T) = Nothing, Optional ByVal SaveButton As String = "cmdSave")
+        Me.Expect(Of T)(Sub(dialog)
+                            If Mistake IsNot Nothing Then
+                                Mistake(dialog)
+                                CType(ToolkitDriver.Find(Of Control)(dialog, SaveButton), IButtonControl).PerformClick()
+                                If Not dialog.Visible OrElse dialog.DialogResult <> DialogResult.None Then
+                                    _DialogError = GetType(T).Name & " saved the mistake"
+                                End If
+                            End If
+                            Fill(dialog)
+                            CType(ToolkitDriver.Find(Of Control)(dialog, SaveButton), IButtonControl).PerformClick()
+                        End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Expects a dialog of this type and answers it; what goes wrong is kept for the test.
+    ''' </summary>
+    Private Sub Expect(Of T As Form)(ByVal Answer As Action(Of T))
+        _Driver.Expect(Sub(form)
+                           Try
+                               Answer(CType(form, T))
+                           Catch ex As Exception
+                               _DialogError = form.GetType().Name & ": " & ex.ToString()
+                               form.DialogResult = DialogResult.Cancel
+                           End Try
+                       End Sub)
+    End Sub
+
+    Private Shared Function Text(Of T As Form)(ByVal Name As String, ByVal Value As String) As Action(Of T)
+        Return Sub(dialog) ToolkitDriver.Find(Of Control)(dialog, Name).Text = Value
+    End Function
+
+    Private Function Profile() As DBEProfileBO
+        Dim bo As New DBEProfileBO()
+        bo.FillByPrimaryKey(_ProfilePK)
+        Return bo
+    End Function
+
+    Private Function History() As DataRow()
+        Using bo As New DBEHistoryBO()
+            bo.GetAll(_ProfilePK)
+            Return bo.CurrentDataTable.Select("", "dbh_pk")
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' A saved field of a table; returns its key.
+    ''' </summary>
+    Private Shared Function CreateField(ByVal TablePK As Integer, ByVal Name As String, ByVal PrimaryKey As Boolean) As Integer
+        Using fields As New DBEFieldsBO()
+            fields.NewRow()
+            fields.fld_tbl_pk = TablePK
+            fields.fld_name = Name
+            fields.fld_type = SqlDbType.Int
+            fields.fld_primarykey = PrimaryKey
+            fields.fld_rank = 1
+            Assert.Equal(SaveUndoResult.Success, fields.Save())
+            Return fields.fld_pk
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' A saved relationship: the foreign key field of one table to the primary key of another;
+    ''' as RelationshipProperties makes it, it belongs to the primary key table.
+    ''' </summary>
+    Private Shared Sub CreateRelationship(ByVal PrimaryTable As Integer, ByVal PrimaryField As Integer, ByVal ForeignTable As Integer, ByVal ForeignField As Integer)
+        Using relationships As New DBERelationshipsBO()
+            relationships.NewRow()
+            relationships.rl_tbl_pk = PrimaryTable
+            relationships.rl_name = "FK_" & ForeignTable & "_" & PrimaryTable
+            relationships.rl_PrimaryKeyTable = PrimaryTable
+            relationships.rl_PrimaryKeyField = PrimaryField
+            relationships.rl_ForeignKeyTable = ForeignTable
+            relationships.rl_ForeignKeyField = ForeignField
+            Assert.Equal(SaveUndoResult.Success, relationships.Save())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Holds Ctrl down while the detail list's menu opens, as the user does for the variants it
+    ''' offers then.
+    ''' </summary>
+    Private Sub OpenDetailMenuWithCtrl()
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(_Editor, New Object() {New KeyEventArgs(Keys.Control Or Keys.ControlKey)})
+        Dim menu As ContextMenuStrip = CType(GetType(ProfileEditorDialog).GetProperty("cmsListDetail", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(_Editor), ContextMenuStrip)
+        GetType(ToolStripDropDown).GetMethod("OnOpening", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(menu, New Object() {New System.ComponentModel.CancelEventArgs()})
+    End Sub
+
+    ''' <summary>
+    ''' A saved view of the database; returns its key.
+    ''' </summary>
+    Private Function CreateView(ByVal Name As String, ByVal Sql As String, ByVal BindToSchema As Boolean) As Integer
+        Using views As New DBEViewsBO()
+            views.NewRow()
+            views.vw_db_pk = _DatabasePK
+            views.vw_name = Name
+            views.vw_schema = "dbo"
+            views.vw_sqltext = Sql
+            views.vw_bindtoschema = BindToSchema
+            Assert.Equal(SaveUndoResult.Success, views.Save())
+            Return views.vw_pk
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The text a message shows.
+    ''' </summary>
+    Private Shared Function MessageText(ByVal Message As Form) As String
+        Dim text As String = String.Join(vbLf, Message.Controls.OfType(Of Label)().Select(Function(label) label.Text))
+        ClientDriver.FindButton(Message, "OK").PerformClick()
+        Return text
+    End Function
+
+#End Region
+
+#Region " Databases "
+
+    ''' <summary>
+    ''' A database is added from the tree menu (a nameless one is refused), renamed from the
+    ''' toolbar (an object name history entry and a database version bump) and deleted with the
+    ''' tree's Delete key (No first keeps it).
+    ''' </summary>
+    <Fact>
+    Public Sub DatabasesAddRenameDelete()
+        Me.Open()
+        Dialog(Of DatabaseProperties)(Text(Of DatabaseProperties)("txtName", "Archive"), Text(Of DatabaseProperties)("txtName", ""))
+        Me.Click("cmi_Profile_AddDatabase")
+        Assert.Contains("Archive", Me.Tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+
+        Dim before As Integer = Me.Profile().dbe_databaseversion
+        Me.SelectNode("Archive")
+        Dialog(Of DatabaseProperties)(Text(Of DatabaseProperties)("txtName", "Archive2"))
+        Me.Click("cmdEditDatabase")
+        Assert.Contains("Archive2", Me.Tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+        Assert.Equal(before + 1, Me.Profile().dbe_databaseversion)
+        Dim renamed As DataRow = Me.History().Last()
+        Assert.Equal("Archive", renamed("dbh_oldname"))
+        Assert.Equal(CInt(DBEObjectType.Database), CInt(renamed("dbh_type")))
+        Assert.Equal(CInt(DBEHistoryType.Renamed), CInt(renamed("dbh_historytype")))
+
+        Me.SelectNode("Archive2")
+        Answer("Delete Database", "No")
+        KeyUp(Me.Tree, Keys.Delete)
+        Assert.Contains("Archive2", Me.Tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+        Answer("Delete Database", "Yes")
+        KeyUp(Me.Tree, Keys.Delete)
+        Assert.DoesNotContain("Archive2", Me.Tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+        Assert.Equal(before + 2, Me.Profile().dbe_databaseversion)
+        Assert.Equal(CInt(DBEHistoryType.Deleted), CInt(Me.History().Last()("dbh_historytype")))
+    End Sub
+
+#End Region
+
+#Region " Tables "
+
+    ''' <summary>
+    ''' A table made from the tree menu (a nameless one refused) gets the default file group and
+    ''' the insert procedure's default name; the detail menu's Table Properties renames it (history
+    ''' "schema.name", table version up); a double-click opens its structure, and with Ctrl held
+    ''' the detail menu changes the structure without object history.
+    ''' </summary>
+    <Fact>
+    Public Sub TablesPropertiesAndStructure()
+        Me.Open()
+        Me.SelectNode("Sales")
+        Dim procedureName As String = ""
+        Dim versionFieldEnabled As Boolean
+        Dialog(Of TableProperties)(Sub(dialog)
+                                       ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "Orders"
+                                       ToolkitDriver.Find(Of CheckBox)(dialog, "chkCreateInsertSproc").Checked = True
+                                       procedureName = ToolkitDriver.Find(Of Control)(dialog, "txtInsertSprocName").Text
+                                       ToolkitDriver.Find(Of CheckBox)(dialog, "chkCreateUpdateSproc").Checked = True
+                                       ToolkitDriver.Find(Of ComboBox)(dialog, "cboUpdateConcurrencyType").SelectedValue = CInt(ConcurrencyTypeOptions.UseVersionNumberColumns)
+                                       versionFieldEnabled = ToolkitDriver.Find(Of ComboBox)(dialog, "cboVersionField").Enabled
+                                   End Sub, Text(Of TableProperties)("txtName", ""))
+        Me.Click("cmi_Profile_AddTable")
+        ' The new table is chosen in the tree.
+        Assert.Equal("dbo.Orders", Me.Tree.SelectedNode.Text)
+        Assert.Equal("Orders_Insert", procedureName)
+        Assert.True(versionFieldEnabled, "version field")
+        Dim ordersPk As Integer
+        Using tables As New DBETablesBO(), fileGroups As New DBEFileGroupsBO()
+            tables.GetAll(_DatabasePK)
+            Assert.True(tables.MoveByTableNameAndSchema(_DatabasePK, "Orders", "dbo"))
+            ordersPk = tables.tbl_pk
+            Assert.True(tables.tbl_insertsproc AndAlso tables.tbl_updatesproc, "procedure flags")
+            Assert.Equal("Orders_Insert", tables.tbl_insertsprocname)
+            Assert.Equal(fileGroups.GetDefaultFileGroup(_DatabasePK), tables.tbl_filegroup)
+        End Using
+
+        Dim before As Integer = Me.Profile().dbe_tableversion
+        Me.SelectNode("Sales")
+        Me.SelectRows("dbo.Orders")
+        Dialog(Of TableProperties)(Text(Of TableProperties)("txtName", "SalesOrders"))
+        Me.Click("cmi_Detail_TableProperties")
+        Assert.Equal(before + 1, Me.Profile().dbe_tableversion)
+        Assert.Equal("dbo.Orders", Me.History().Last()("dbh_oldname"))
+        Assert.Equal(CInt(DBEObjectType.Table), CInt(Me.History().Last()("dbh_type")))
+
+        Me.SelectNode("Sales")
+        CreateField(ordersPk, "Old", False)
+        _Driver.Expect(Sub(dialog) Assert.IsType(Of TableStructure)(dialog).Close())
+        Me.DoubleClickRow("dbo.SalesOrders")
+        Me.SelectRows("dbo.SalesOrders")
+        Me.OpenDetailMenuWithCtrl()
+        Assert.True(Me.Item("cmi_Detail_ModifyTable_NoHistory").Available AndAlso Not Me.Item("cmi_Detail_ModifyTable").Available, "ctrl menu")
+        Dim historyBefore As Integer = Me.History().Length
+        _Driver.Expect(Sub(dialog)
+                           ToolkitDriver.Find(Of ListView)(dialog, "lstFields").Items(0).Selected = True
+                           _Driver.Expect(ClientDriver.Press("Yes"))
+                           ToolkitDriver.Find(Of Button)(dialog, "cmdDeleteField").PerformClick()
+                           ToolkitDriver.Find(Of Button)(dialog, "cmdSave").PerformClick()
+                       End Sub)
+        Me.Click("cmi_Detail_ModifyTable_NoHistory")
+        Using fields As New DBEFieldsBO()
+            fields.GetAll(ordersPk)
+            Assert.Equal(0, fields.Count)
+        End Using
+        Assert.Equal(historyBefore, Me.History().Length)
+        Assert.False(DBEHistoryBO.IgnoreHistoryRecordCreation)
+    End Sub
+
+    ''' <summary>
+    ''' A table that holds a foreign key is not deleted (Delete key); the primary key table is, after
+    ''' the warning about the relationships that go with it (toolbar), with a history entry and a
+    ''' table version bump; Delete Selected Tables deletes every selected table.
+    ''' </summary>
+    <Fact>
+    Public Sub TablesDeleteRules()
+        Me.Open()
+        Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
+        Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
+        ToolkitDriver.CreateTable(_DatabasePK, "Notes", False)
+        CreateRelationship(customers, CreateField(customers, "CustomerID", True), orders, CreateField(orders, "CustomerID", False))
+        Me.SelectNode("Sales")
+
+        Me.SelectRows("dbo.Orders")
+        Answer("Delete Table", "OK")
+        KeyUp(Me.List, Keys.Delete)
+        Assert.Contains("dbo.Orders", Me.Rows())
+
+        Dim before As Integer = Me.Profile().dbe_tableversion
+        Me.SelectRows("dbo.Customers")
+        Answer("Delete Table", "Yes")
+        Answer("Delete Table", "Yes")
+        Me.Click("cmdDeleteTable")
+        Me.SelectNode("Sales")
+        Assert.Equal({"dbo.Notes", "dbo.Orders"}, Me.Rows().OrderBy(Function(n) n).ToArray())
+        Assert.Equal(before + 1, Me.Profile().dbe_tableversion)
+        Assert.Equal("dbo.Customers", Me.History().Last()("dbh_oldname"))
+        Assert.Equal(CInt(DBEHistoryType.Deleted), CInt(Me.History().Last()("dbh_historytype")))
+
+        Me.SelectRows("dbo.Orders", "dbo.Notes")
+        Answer("Delete Tables", "Yes")
+        Me.Click("cmi_Detail_DeleteTable")
+        Me.SelectNode("Sales")
+        Assert.Empty(Me.Rows())
+    End Sub
+
+    ''' <summary>
+    ''' Copy to, from a database's table list, copies the selected tables into another database
+    ''' with their fields, indexes and relationships, each under the first free name (_1, _2).
+    ''' </summary>
+    <Fact>
+    Public Sub TablesCopyToAnotherDatabase()
+        Me.Open()
+        Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
+        Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
+        Dim customerId As Integer = CreateField(customers, "CustomerID", True)
+        CreateRelationship(customers, customerId, orders, CreateField(orders, "CustomerID", False))
+        Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO()
+            indexes.NewRow()
+            indexes.idx_tbl_pk = customers
+            indexes.idx_name = "PK_Customers"
+            Assert.Equal(SaveUndoResult.Success, indexes.Save())
+            indexFields.NewRow()
+            indexFields.idf_idx_pk = indexes.idx_pk
+            indexFields.idf_fieldpk = customerId
+            Assert.Equal(SaveUndoResult.Success, indexFields.Save())
+        End Using
+        Dim archive As Integer
+        Using databases As New DBEDatabasesBO()
+            databases.NewRow()
+            databases.db_dbe_pk = _ProfilePK
+            databases.db_name = "Archive"
+            Assert.Equal(SaveUndoResult.Success, databases.Save())
+            archive = databases.db_pk
+        End Using
+        ToolkitDriver.CreateTable(archive, "Customers", False)
+        ToolkitDriver.CreateTable(archive, "Customers_1", False)
+        ToolkitDriver.CreateTable(archive, "Orders", False)
+        Me.SelectNode("Sales")
+
+        Me.SelectRows("dbo.Customers", "dbo.Orders")
+        _Driver.Expect(Sub(dialog)
+                           ToolkitDriver.Find(Of ComboBox)(dialog, "cboProfile").SelectedValue = _ProfilePK
+                           ToolkitDriver.Find(Of ComboBox)(dialog, "cboDatabase").SelectedValue = archive
+                           ToolkitDriver.Find(Of Button)(dialog, "cmdOK").PerformClick()
+                       End Sub)
+        Me.Click("cmi_Detail_CopyTableTo")
+
+        Using tables As New DBETablesBO(), fields As New DBEFieldsBO(), indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO()
+            tables.GetAll(archive)
+            Assert.Equal({"Customers", "Customers_1", "Customers_2", "Orders", "Orders_1"}, tables.CurrentDataTable.Select("", "tbl_name").Select(Function(r) CStr(r("tbl_name"))).ToArray())
+            Assert.True(tables.MoveByTableNameAndSchema(archive, "Customers_2", "dbo"))
+            Dim newCustomers As Integer = tables.tbl_pk
+            Assert.True(tables.MoveByTableNameAndSchema(archive, "Orders_1", "dbo"))
+            Dim newOrders As Integer = tables.tbl_pk
+            fields.GetAll(newCustomers)
+            Assert.True(fields.MoveByFieldName(newCustomers, "CustomerID"))
+            Dim newKey As Integer = fields.fld_pk
+            indexes.GetAll(newCustomers)
+            Assert.Equal("PK_Customers", indexes.idx_name)
+            indexFields.GetAll(indexes.idx_pk)
+            Assert.Equal(newKey, indexFields.idf_fieldpk)
+            relationships.FillByParentPrimaryKey(newCustomers)
+            Assert.Equal(1, relationships.Count)
+            Assert.Equal(newOrders, relationships.rl_ForeignKeyTable)
+            Assert.Equal(newKey, relationships.rl_PrimaryKeyField)
+            fields.GetAll(newOrders)
+            Assert.True(fields.MoveByFieldName(newOrders, "CustomerID"))
+            Assert.Equal(fields.fld_pk, relationships.rl_ForeignKeyField)
+        End Using
+    End Sub
+
+#End Region
+
+#Region " Indexes, relationships, triggers and views "
+
+    ''' <summary>
+    ''' An index made from the toolbar is refused with no field, then takes its field through the
+    ''' field dialog; the Delete key deletes it. A view's index is refused while the view does not
+    ''' bind to its schema.
+    ''' </summary>
+    <Fact>
+    Public Sub IndexesAndViewIndexes()
+        Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
+        CreateField(customers, "CustomerID", True)
+        CreateView("vwCustomers", "SELECT c.CustomerID FROM dbo.Customers c", False)
+        Me.Open()
+        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Indexes")
+
+        Dialog(Of IndexProperties)(Sub(dialog)
+                                       Me.Expect(Of IndexPropertiesFieldDialog)(Sub(fieldDialog)
+                                                          ToolkitDriver.Find(Of ComboBox)(fieldDialog, "cboField").SelectedIndex = 0
+                                                          ToolkitDriver.Find(Of Button)(fieldDialog, "cmdOK").PerformClick()
+                                                      End Sub)
+                                       CType(GetType(IndexProperties).GetProperty("cmdAddField", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ToolStripItem).PerformClick()
+                                   End Sub,
+                                   Sub(dialog)
+                                       ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "IX_Customers"
+                                       Answer("Index", "OK")
+                                   End Sub)
+        Me.Click("cmdAddIndex")
+        Assert.Equal({"IX_Customers"}, Me.Rows())
+        Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO()
+            indexes.GetAll(customers)
+            indexFields.GetAll(indexes.idx_pk)
+            Assert.Equal(1, indexFields.Count)
+        End Using
+        Me.SelectRows("IX_Customers")
+        Answer("Delete Index", "Yes")
+        KeyUp(Me.List, Keys.Delete)
+        Assert.Empty(Me.Rows())
+
+        Me.SelectNode("Sales", "Views", "dbo.vwCustomers", "Indexes")
+        Answer("View Index", "OK")
+        Me.Click("cmdAddIndex")
+        Assert.Empty(Me.Rows())
+    End Sub
+
+    ''' <summary>
+    ''' A relationship made from the toolbar joins the key of the table to a field of another; in
+    ''' that other table's list it shows as inherited and can neither be opened nor deleted there,
+    ''' while in its own table's list the Delete key deletes it.
+    ''' </summary>
+    <Fact>
+    Public Sub RelationshipsOwnAndInherited()
+        Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
+        Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
+        CreateField(customers, "CustomerID", True)
+        Dim foreignField As Integer = CreateField(orders, "CustomerID", False)
+        Me.Open()
+        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Relationships")
+
+        Dialog(Of RelationshipProperties)(Sub(dialog)
+                                              ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "FK_Orders_Customers"
+                                              ToolkitDriver.Find(Of ComboBox)(dialog, "cboPrimaryKeyField").SelectedIndex = 0
+                                              ToolkitDriver.Find(Of ComboBox)(dialog, "cboForeignKeyTable").SelectedValue = orders
+                                              ToolkitDriver.Find(Of ComboBox)(dialog, "cboForeignKeyField").SelectedValue = foreignField
+                                          End Sub)
+        Me.Click("cmdNewRelationship")
+        Assert.Equal({"FK_Orders_Customers"}, Me.Rows())
+
+        Me.SelectNode("Sales", "Tables", "dbo.Orders", "Relationships")
+        Assert.Equal({"FK_Orders_Customers"}, Me.Rows())
+        Assert.Equal("branch_gray.png", Me.List.Items(0).ImageKey)
+        Me.DoubleClickRow("FK_Orders_Customers")
+        Answer("Delete Relationship", "OK")
+        KeyUp(Me.List, Keys.Delete)
+        Assert.Equal({"FK_Orders_Customers"}, Me.Rows())
+
+        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Relationships")
+        Me.SelectRows("FK_Orders_Customers")
+        Answer("Delete Relationship", "Yes")
+        KeyUp(Me.List, Keys.Delete)
+        Assert.Empty(Me.Rows())
+    End Sub
+
+    ''' <summary>
+    ''' A trigger is made from the toolbar (a nameless one refused) and deleted from the detail
+    ''' menu; a view's Show Tables and Show Fields list what its SQL names, and unbinding the
+    ''' schema of a view with indexes deletes them once the user agrees.
+    ''' </summary>
+    <Fact>
+    Public Sub TriggersAndViews()
+        ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
+        Me.Open()
+        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Triggers")
+        Dialog(Of TriggerProperties)(Sub(dialog)
+                                         ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "trCustomers"
+                                         ToolkitDriver.Find(Of Control)(dialog, "syntaxCode").Text = "FOR INSERT AS SET NOCOUNT ON"
+                                     End Sub, Text(Of TriggerProperties)("txtName", ""))
+        Me.Click("cmdTriggerAdd")
+        Assert.Equal({"trCustomers"}, Me.Rows())
+        Me.SelectRows("trCustomers")
+        Answer("Delete Trigger", "Yes")
+        Me.Click("cmi_Detail_DeleteTrigger")
+        Assert.Empty(Me.Rows())
+
+        Dim viewPk As Integer = CreateView("vwOrders", "SELECT o.OrderID, c.Name AS CustomerName FROM dbo.Orders o INNER JOIN dbo.Customers c ON c.CustomerID = o.CustomerID", True)
+        Using indexes As New DBEViewIndexesBO()
+            indexes.NewRow()
+            indexes.vidx_vw_pk = viewPk
+            indexes.vidx_name = "IX_vwOrders"
+            Assert.Equal(SaveUndoResult.Success, indexes.Save())
+        End Using
+        Me.SelectNode("Sales", "Views")
+        Dim tables As String = "", fields As String = ""
+        Dialog(Of ViewProperties)(Sub(dialog)
+                                      _Driver.Expect(Sub(message) tables = MessageText(message))
+                                      ToolkitDriver.Find(Of Button)(dialog, "Button1").PerformClick()
+                                      _Driver.Expect(Sub(message) fields = MessageText(message))
+                                      ToolkitDriver.Find(Of Button)(dialog, "Button2").PerformClick()
+                                      ToolkitDriver.Find(Of CheckBox)(dialog, "CheckBox1").Checked = False
+                                      Answer("View Indexes", "Yes")
+                                  End Sub)
+        Me.DoubleClickRow("dbo.vwOrders")
+        Assert.Contains("dbo.Orders" & vbCrLf & "dbo.Customers", tables.Replace(vbLf, vbCrLf).Replace(vbCr & vbCrLf, vbCrLf))
+        Assert.Contains("Orders.OrderID", fields)
+        Assert.Contains("Customers.CustomerName", fields)
+        Using indexes As New DBEViewIndexesBO()
+            indexes.GetAll(viewPk)
+            Assert.Equal(0, indexes.Count)
+        End Using
+    End Sub
+
+#End Region
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _Driver.Dispose()
+        Directory.Delete(_Folder, True)
+    End Sub
+
+End Class
