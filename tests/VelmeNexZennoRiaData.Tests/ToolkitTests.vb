@@ -36,6 +36,8 @@ Public Class ToolkitTests
         Dim forms As List(Of Type) = ToolkitDriver.Initialize()
 
         Assert.Equal({GetType(DatabaseMain)}, forms.ToArray())
+        ' The editor keeps its Show Auto-Generated toggle in the registry, which outlives a run.
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\VelmeNex\MetaData").SetValue("ViewAutoGenSprocs", "True")
         _Driver.Expect(ToolkitDriver.OpenProfile(profilePk))
         _Driver.Start(forms(0))
 
