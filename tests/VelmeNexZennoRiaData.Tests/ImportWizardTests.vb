@@ -275,7 +275,7 @@ Public Class ImportWizardTests
         Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
 
         Using editor As New ProfileEditorDialog(profilePk)
-            _Driver.Expect(WhenServersListed(Sub(wizard)
+            _Driver.Expect(WhenServersListed("cboServers", Sub(wizard)
                                Dim servers As ComboBox = ToolkitDriver.Find(Of ComboBox)(wizard, "cboServers")
                                Assert.Contains(server, servers.Items.Cast(Of Object)().Select(Function(i) i.ToString()))
                                servers.SelectedItem = server
@@ -317,13 +317,14 @@ Public Class ImportWizardTests
     End Sub
 
     ''' <summary>
-    ''' Answers the wizard once its search has listed the servers.
+    ''' Answers the dialog once its search has listed the servers in the combo box (in place of
+    ''' the "please wait..." or "Loading servers..." entry).
     ''' </summary>
-    Private Shared Function WhenServersListed(ByVal Answer As Action(Of Form)) As Action(Of Form)
+    Private Shared Function WhenServersListed(ByVal ComboName As String, ByVal Answer As Action(Of Form)) As Action(Of Form)
         Return Sub(wizard)
                    Dim poll As New Timer() With {.Interval = 200}
                    AddHandler poll.Tick, Sub()
-                                             If Not ToolkitDriver.Find(Of ComboBox)(wizard, "cboServers").Text.StartsWith("Searching") Then
+                                             If Not ToolkitDriver.Find(Of ComboBox)(wizard, ComboName).Text.EndsWith("...") Then
                                                  poll.Stop()
                                                  Answer(wizard)
                                              End If
@@ -477,7 +478,8 @@ Public Class ImportWizardTests
     ''' The deployment data wizard from the editor's toolbar: security data of two of a source
     ''' database's projects (a server that is not there refused first) for a destination that
     ''' lacks the security tables, which Security.pkg brings first; six data sets, each on its
-    ''' imported table, with the projects' selection criteria and the source connection.
+    ''' imported table, with the projects' selection criteria and the source connection (the
+    ''' server chosen again through the server list), as the editor's properties dialog shows it.
     ''' </summary>
     <Fact>
     Public Sub DeploymentDataWizardMakesTheSecurityDataSets()
@@ -487,6 +489,7 @@ Public Class ImportWizardTests
         Dim databasePk As Integer
         Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
         Dim wizard As Form = Nothing
+        Dim server As String = "127.0.0.1," & Environment.GetEnvironmentVariable("SQL_STANDIN_PORT")
 
         Using editor As New ProfileEditorDialog(profilePk)
             _Driver.Expect(Sub(dialog)
@@ -494,13 +497,13 @@ Public Class ImportWizardTests
                                ClientDriver.FindButton(dialog, "Next >").PerformClick()
                                ToolkitDriver.Find(Of RadioButton)(dialog, "rbSecurity").Checked = True
                                ClientDriver.FindButton(dialog, "Next >").PerformClick()
-                               Dim server As String = ToolkitDriver.Find(Of Control)(dialog, "txtServerorFileName").Text
-                               Assert.Equal("127.0.0.1," & Environment.GetEnvironmentVariable("SQL_STANDIN_PORT"), server)
+                               Assert.Equal(server, ToolkitDriver.Find(Of Control)(dialog, "txtServerorFileName").Text)
                                ToolkitDriver.Find(Of Control)(dialog, "txtServerorFileName").Text = "127.0.0.1,1"
                                ToolkitDriver.Find(Of Control)(dialog, "cboSourceDatabase").Text = source
                                ClientDriver.FindButton(dialog, "Next >").PerformClick()
                                Assert.True(ToolkitDriver.Find(Of Control)(dialog, "cboSourceDatabase").Visible)
-                               ToolkitDriver.Find(Of Control)(dialog, "txtServerorFileName").Text = server
+                               ToolkitDriver.Find(Of Button)(dialog, "cmdServerOrFileName").PerformClick()
+                               Assert.Equal(server, ToolkitDriver.Find(Of Control)(dialog, "txtServerorFileName").Text)
                                ClientDriver.FindButton(dialog, "Next >").PerformClick()
                                ToolkitDriver.Find(Of UI.Windows.Forms.ComboBox)(dialog, "cboDestinationDB").SelectedValue = databasePk
                                ClientDriver.FindButton(dialog, "Next >").PerformClick()
@@ -510,6 +513,10 @@ Public Class ImportWizardTests
                                list.Items(2).Checked = True
                                ClientDriver.FindButton(dialog, "Finish").PerformClick()
                            End Sub)
+            _Driver.Expect(WhenServersListed("cboSQLServers", Sub(browse)
+                                                                  ToolkitDriver.Find(Of ComboBox)(browse, "cboSQLServers").SelectedItem = server
+                                                                  ToolkitDriver.Find(Of Button)(browse, "cmdOK").PerformClick()
+                                                              End Sub))
             ' The import of Security.pkg runs by itself; the wizard is closed once it is done.
             _Driver.Expect(Sub(import) AddHandler import.FormClosed, Sub() wizard.BeginInvoke(New Action(AddressOf wizard.Close)))
             GetType(ProfileEditorDialog).GetProperty("cmdPackageWizard", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(editor).PerformClick()
@@ -529,6 +536,17 @@ Public Class ImportWizardTests
                 Assert.Equal({databasePk, CInt(DBEDeploymentMergeType.MergeDelete)}, {CInt(row("dd_database")), CInt(row("dd_mergetype"))})
                 Assert.Equal(source, CStr(row("dd_sourcedatabase")))
             Next
+
+            ' The editor shows a data set in its properties dialog.
+            _Driver.Expect(Sub(properties)
+                               Assert.Equal("Security Permissions", ToolkitDriver.Find(Of Control)(properties, "txtName").Text)
+                               Assert.Equal(criteria, ToolkitDriver.Find(Of Control)(properties, "txtSelect").Text)
+                               Assert.Equal(CInt(rows(1)("dd_table")), CInt(ToolkitDriver.Find(Of UI.Windows.Forms.ComboBox)(properties, "cboTables").SelectedValue))
+                               ToolkitDriver.Find(Of Button)(properties, "M4ButtonCancel1").PerformClick()
+                           End Sub)
+            Using editor As New ProfileEditorDialog(profilePk)
+                GetType(ProfileEditorDialog).GetMethod("ShowDeploymentPackageProperties", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(editor, New Object() {CInt(rows(1)("dd_pk"))})
+            End Using
         End Using
     End Sub
 
