@@ -78,7 +78,12 @@ Partial Public Class ImportDatabaseWizard : Inherits StandardForm
 
 			File.WriteAllText(strReportFilename, _BrokenRulesHTML.ToString())
 
-			Process.Start(strReportFilename)
+			Try
+				Process.Start(strReportFilename)
+			Catch ex As System.ComponentModel.Win32Exception
+				' No program opens the page (Mono finds none for a file), so its place is shown.
+				Messaging.InfoBox.ErrorBox("Broken Rules", "The broken rules of the import are listed in " & strReportFilename & ".")
+			End Try
 
 		End If
 
@@ -389,7 +394,8 @@ Partial Public Class ImportDatabaseWizard : Inherits StandardForm
 				intNewDatabasePK = _ConvertDatabasePks.Item(DBEDatabases.db_pk)
 				BuildTableConversionList(intNewDatabasePK, DBEDatabases.db_pk)
 
-				slTableNames = BuildListOfSelectedTables(DBEDatabases.db_name)
+				' The list names each table's database as the package does, before a _N was added.
+				slTableNames = BuildListOfSelectedTables(CStr(_Databases.Select("db_pk = " & intNewDatabasePK.ToString())(0)("db_name")))
 
 				' Despite its name, intNewDatabasePK now holds the package's original db_pk,
 				' because _ConvertDatabasePks maps new to old. That is the value tbl_db_pk

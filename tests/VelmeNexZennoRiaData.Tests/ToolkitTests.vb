@@ -36,6 +36,8 @@ Public Class ToolkitTests
         Dim forms As List(Of Type) = ToolkitDriver.Initialize()
 
         Assert.Equal({GetType(DatabaseMain)}, forms.ToArray())
+        ' The editor keeps its Show Auto-Generated toggle in the registry, which outlives a run.
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\VelmeNex\MetaData").SetValue("ViewAutoGenSprocs", "True")
         _Driver.Expect(ToolkitDriver.OpenProfile(profilePk))
         _Driver.Start(forms(0))
 
@@ -230,7 +232,7 @@ Public Class ToolkitTests
     ''' Runs the toolkit with /Build from the tests' folder (where the connection settings are) and
     ''' returns its exit code and what it wrote to standard error.
     ''' </summary>
-    Private Shared Function RunBuild(ByVal ProfilePK As Integer, ByRef Errors As String) As Integer
+    Friend Shared Function RunBuild(ByVal ProfilePK As Integer, ByRef Errors As String) As Integer
         Dim toolkit As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VelmeNexZennoRiaData.exe")
         Dim start As New ProcessStartInfo("mono", """" & toolkit & """ /Build:" & ProfilePK.ToString())
         start.UseShellExecute = False
