@@ -72,7 +72,9 @@ Partial Public Class ProfileEditorDialog
 
     Private Sub ShowDeploymentPackageProperties(Optional ByVal DeploymentPK As Integer = -1)
         Dim properties As New DeploymentPackageProperties(Me._ProfilePK, DeploymentPK)
-        Dim result As System.Windows.Forms.DialogResult = properties.ShowDialog()
+        ' Abort from the constructor (no database or table to deploy to) is not shown.
+        Dim result As System.Windows.Forms.DialogResult = properties.DialogResult
+        If result <> Windows.Forms.DialogResult.Abort Then result = properties.ShowDialog()
 
         If result = Windows.Forms.DialogResult.OK Then
             Me.lstDetail.Requery()

@@ -181,7 +181,7 @@ Public Class ProfileEditorJobTests
     ''' <summary>
     ''' A saved field of a table; returns its key.
     ''' </summary>
-    Private Shared Function CreateField(ByVal TablePK As Integer, ByVal Name As String, ByVal PrimaryKey As Boolean) As Integer
+    Friend Shared Function CreateField(ByVal TablePK As Integer, ByVal Name As String, ByVal PrimaryKey As Boolean) As Integer
         Using fields As New DBEFieldsBO()
             fields.NewRow()
             fields.fld_tbl_pk = TablePK
@@ -198,7 +198,7 @@ Public Class ProfileEditorJobTests
     ''' A saved relationship: the foreign key field of one table to the primary key of another;
     ''' as RelationshipProperties makes it, it belongs to the primary key table.
     ''' </summary>
-    Private Shared Sub CreateRelationship(ByVal PrimaryTable As Integer, ByVal PrimaryField As Integer, ByVal ForeignTable As Integer, ByVal ForeignField As Integer)
+    Friend Shared Sub CreateRelationship(ByVal PrimaryTable As Integer, ByVal PrimaryField As Integer, ByVal ForeignTable As Integer, ByVal ForeignField As Integer)
         Using relationships As New DBERelationshipsBO()
             relationships.NewRow()
             relationships.rl_tbl_pk = PrimaryTable

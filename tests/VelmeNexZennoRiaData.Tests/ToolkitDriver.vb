@@ -133,6 +133,106 @@ Friend Class ToolkitDriver
 
 #End Region
 
+#Region " The profile editor "
+
+    ''' <summary>
+    ''' What went wrong in a dialog answered through ExpectForm.
+    ''' </summary>
+    Public DialogError As String
+
+    ''' <summary>
+    ''' Opens the profile with this key in its editor from the main window.
+    ''' </summary>
+    Public Function OpenEditor(ByVal ProfilePK As Integer) As ProfileEditorDialog
+        Dim forms As List(Of Type) = Initialize()
+        Me.Expect(OpenProfile(ProfilePK))
+        Me.Start(forms(0))
+        Return Me.Editor
+    End Function
+
+    ''' <summary>
+    ''' Chooses the editor's tree node at the path of node texts, as a click on it does.
+    ''' </summary>
+    Public Sub SelectNode(ByVal ParamArray Texts() As String)
+        Dim tree As TreeView = Find(Of TreeView)(Me.Editor, "tvProfile")
+        Dim nodes As TreeNodeCollection = tree.Nodes
+        Dim node As TreeNode = Nothing
+        For Each text As String In Texts
+            node = nodes.Cast(Of TreeNode)().First(Function(n) n.Text = text)
+            nodes = node.Nodes
+        Next
+        tree.SelectedNode = Nothing
+        tree.SelectedNode = node
+        ClientDriver.Wait(300)
+    End Sub
+
+    ''' <summary>
+    ''' The editor's detail list.
+    ''' </summary>
+    Public ReadOnly Property List() As ListView
+        Get
+            Return Find(Of ListView)(Me.Editor, "lstDetail")
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Selects the detail rows that show one of these names.
+    ''' </summary>
+    Public Sub SelectRows(ByVal ParamArray Names() As String)
+        For Each item As ListViewItem In Me.List.Items
+            item.Selected = item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Any(Function(cell) Names.Contains(cell.Text))
+        Next
+        ClientDriver.Wait(200)
+    End Sub
+
+    ''' <summary>
+    ''' A toolbar button or menu entry of the editor.
+    ''' </summary>
+    Public Function Item(ByVal Name As String) As ToolStripItem
+        Return CType(GetType(ProfileEditorDialog).GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Me.Editor), ToolStripItem)
+    End Function
+
+    ''' <summary>
+    ''' Clicks a toolbar button or menu entry, which must be enabled, or double-clicks the
+    ''' detail list (Name Nothing); what went wrong in an expected dialog fails the test.
+    ''' </summary>
+    Public Sub Click(ByVal Name As String)
+        If Name Is Nothing Then
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Me.List, New Object() {EventArgs.Empty})
+        Else
+            Xunit.Assert.True(Me.Item(Name).Enabled, Name & " is not enabled")
+            Me.Item(Name).PerformClick()
+        End If
+        ClientDriver.Wait(300)
+        Xunit.Assert.Null(Me.DialogError)
+    End Sub
+
+    ''' <summary>
+    ''' Expects a message with this title and presses one of its buttons.
+    ''' </summary>
+    Public Sub Answer(ByVal Title As String, ByVal ButtonText As String)
+        Me.ExpectForm(Of Form)(Sub(dialog)
+                                   Xunit.Assert.Equal(Title, dialog.Text)
+                                   ClientDriver.FindButton(dialog, ButtonText).PerformClick()
+                               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Expects a dialog of this type and answers it; what goes wrong is kept in DialogError.
+    ''' </summary>
+    Public Sub ExpectForm(Of T As Form)(ByVal Answer As Action(Of T))
+        Me.Expect(Sub(form)
+                      Try
+                          Answer(CType(form, T))
+                      Catch ex As Exception
+                          Me.DialogError = form.GetType().Name & ": " & ex.ToString()
+                          form.DialogResult = DialogResult.Cancel
+                      End Try
+                  End Sub)
+    End Sub
+
+#End Region
+
     Public Shared Function Find(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
         Return CType(Parent.Controls.Find(Name, True)(0), T)
     End Function
