@@ -130,8 +130,8 @@ Public Class ProfileEditorJobTests
     End Sub
 
     ''' <summary>
-    ''' Expects a property dialog of this type: Fill fills it, then Save is pressed; with
-    ''' Mistake set, Save is first pressed once on what Mistake leaves and must not close it.
+    ''' Expects a property dialog of this type: Fill fills it, then Save is pressed and must close
+    ''' it; with Mistake set, Save is first pressed once on what Mistake leaves and must not.
     ''' </summary>
     Private Sub Dialog(Of T As Form)(ByVal Fill As Action(Of T), Optional ByVal Mistake As Action(Of T) = Nothing, Optional ByVal SaveButton As String = "cmdSave")
         Me.Expect(Of T)(Sub(dialog)
@@ -144,6 +144,11 @@ Public Class ProfileEditorJobTests
                             End If
                             Fill(dialog)
                             CType(ToolkitDriver.Find(Of Control)(dialog, SaveButton), IButtonControl).PerformClick()
+                            ' A dialog left open would stop the test.
+                            If dialog.Visible AndAlso dialog.DialogResult = DialogResult.None Then
+                                _DialogError = GetType(T).Name & " did not save"
+                                dialog.DialogResult = DialogResult.Cancel
+                            End If
                         End Sub)
     End Sub
 
@@ -250,6 +255,26 @@ Public Class ProfileEditorJobTests
             procedures.sp_procedure = "AS SELECT 1"
             Assert.Equal(SaveUndoResult.Success, procedures.Save())
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Adds an index from the toolbar: saving it with no field is refused, then the first entry
+    ''' of the field dialog is chosen and it is saved; the list shows it.
+    ''' </summary>
+    Private Sub AddIndex(ByVal Name As String)
+        Dialog(Of Form)(Sub(dialog)
+                            Me.Expect(Of Form)(Sub(fieldDialog)
+                                                   ToolkitDriver.Find(Of ComboBox)(fieldDialog, "cboField").SelectedIndex = 0
+                                                   ToolkitDriver.Find(Of Button)(fieldDialog, "cmdOK").PerformClick()
+                                               End Sub)
+                            CType(dialog.GetType().GetProperty("cmdAddField", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ToolStripItem).PerformClick()
+                        End Sub,
+                        Sub(dialog)
+                            ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = Name
+                            Answer("Index", "OK")
+                        End Sub)
+        Me.Click("cmdAddIndex")
+        Assert.Equal({Name}, Me.Rows())
     End Sub
 
     ''' <summary>
@@ -490,19 +515,7 @@ Public Class ProfileEditorJobTests
         Me.Open()
         Me.SelectNode("Sales", "Tables", "dbo.Customers", "Indexes")
 
-        Dialog(Of IndexProperties)(Sub(dialog)
-                                       Me.Expect(Of IndexPropertiesFieldDialog)(Sub(fieldDialog)
-                                                          ToolkitDriver.Find(Of ComboBox)(fieldDialog, "cboField").SelectedIndex = 0
-                                                          ToolkitDriver.Find(Of Button)(fieldDialog, "cmdOK").PerformClick()
-                                                      End Sub)
-                                       CType(GetType(IndexProperties).GetProperty("cmdAddField", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ToolStripItem).PerformClick()
-                                   End Sub,
-                                   Sub(dialog)
-                                       ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "IX_Customers"
-                                       Answer("Index", "OK")
-                                   End Sub)
-        Me.Click("cmdAddIndex")
-        Assert.Equal({"IX_Customers"}, Me.Rows())
+        Me.AddIndex("IX_Customers")
         Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO()
             indexes.GetAll(customers)
             indexFields.GetAll(indexes.idx_pk)
@@ -859,6 +872,115 @@ Public Class ProfileEditorJobTests
         GetType(DatabaseMain).GetMethod("mi_Setup_About_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(_Driver.Main, New Object() {Nothing, EventArgs.Empty})
         ClientDriver.Wait(300)
         Assert.Equal(Diagnostics.FileVersionInfo.GetVersionInfo(GetType(DatabaseMain).Assembly.Location).FileVersion, version)
+    End Sub
+
+#End Region
+
+#Region " File groups "
+
+    ''' <summary>
+    ''' A file group made from the toolbar is refused with no data file, then takes one through
+    ''' its New button (name, size and growth) and is saved with it; Edit makes it read-only.
+    ''' </summary>
+    <Fact>
+    Public Sub FileGroupsAddWithDataFileAndEdit()
+        Me.Open()
+        Me.SelectNode("Sales", "File Groups")
+        Dialog(Of FileGroupProperties)(Sub(dialog)
+                                           Me.Expect(Of FileGroupPropertiesDataDialog)(Sub(fileDialog)
+                                                                                           ToolkitDriver.Find(Of Control)(fileDialog, "txtFileName").Text = "$DbName$_Archive.ndf"
+                                                                                           ToolkitDriver.Find(Of NumericUpDown)(fileDialog, "txtInitialSize").Value = 5
+                                                                                           ToolkitDriver.Find(Of ComboBox)(fileDialog, "cboGrowthType").SelectedValue = CInt(DBESQLGrowthType.Megabytes)
+                                                                                           ToolkitDriver.Find(Of NumericUpDown)(fileDialog, "txtGrowthAmount").Value = 2
+                                                                                           ToolkitDriver.Find(Of Button)(fileDialog, "M4ButtonSave1").PerformClick()
+                                                                                       End Sub)
+                                           CType(GetType(FileGroupProperties).GetProperty("tsiNew", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ToolStripItem).PerformClick()
+                                       End Sub,
+                                       Sub(dialog)
+                                           ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "Archive"
+                                           Answer("File Group", "OK")
+                                       End Sub, "M4ButtonSave1")
+        Me.Click("cmdAddFileGroup")
+        Assert.Contains("Archive", Me.Rows())
+        Using fileGroups As New DBEFileGroupsBO(), files As New DBEDataFilesBO()
+            fileGroups.GetAll(_DatabasePK)
+            Dim archive As DataRow = fileGroups.CurrentDataTable.Select("fg_name = 'Archive'").Single()
+            files.GetAll(CInt(archive("fg_pk")))
+            Assert.Equal(1, files.Count)
+            Assert.Equal("$DbName$_Archive.ndf", files.fil_name)
+            Assert.Equal(5, files.fil_initialfilesize)
+            Assert.Equal(DBESQLGrowthType.Megabytes, files.fil_growthtype)
+            Assert.Equal(2, files.fil_growthamt)
+        End Using
+
+        Me.SelectRows("Archive")
+        Dialog(Of FileGroupProperties)(Sub(dialog) ToolkitDriver.Find(Of CheckBox)(dialog, "chkReadOnly").Checked = True, SaveButton:="M4ButtonSave1")
+        Me.Click("cmi_Detail_EditFileGroup")
+        Me.SelectNode("Sales", "File Groups")
+        Assert.Equal("Yes", Me.List.Items.Cast(Of ListViewItem)().Single(Function(item) item.SubItems(1).Text = "Archive").SubItems(3).Text)
+    End Sub
+
+    ''' <summary>
+    ''' Set as Default makes another group the database's default; Delete then refuses that group
+    ''' and a group that holds a table, and deletes the former default once the user agrees.
+    ''' </summary>
+    <Fact>
+    Public Sub FileGroupsDefaultAndDeleteRules()
+        Dim keys As New Dictionary(Of String, Integer)
+        Using fileGroups As New DBEFileGroupsBO(), tables As New DBETablesBO()
+            For Each name As String In {"Archive", "Spare"}
+                fileGroups.NewRow()
+                fileGroups.fg_db_pk = _DatabasePK
+                fileGroups.fg_name = name
+                Assert.Equal(SaveUndoResult.Success, fileGroups.Save())
+                keys(name) = fileGroups.fg_pk
+            Next
+            tables.FillByPrimaryKey(ToolkitDriver.CreateTable(_DatabasePK, "Orders", False))
+            tables.tbl_filegroup = keys("Archive")
+            Assert.Equal(SaveUndoResult.Success, tables.Save())
+        End Using
+        Me.Open()
+        Me.SelectNode("Sales", "File Groups")
+        Me.SelectRows("Spare")
+        Me.Click("cmi_Detail_SetDefaultFileGroup")
+        Using fileGroups As New DBEFileGroupsBO()
+            Assert.Equal(keys("Spare"), fileGroups.GetDefaultFileGroup(_DatabasePK))
+        End Using
+
+        Dim refusals As New List(Of String)
+        For Each name As String In {"Spare", "Archive"}
+            Me.SelectRows(name)
+            _Driver.Expect(Sub(message) refusals.Add(MessageText(message)))
+            Me.Click("cmdDeleteFileGroup")
+        Next
+        Assert.Contains("default file group", refusals(0))
+        Assert.Contains("holds 1 table(s)", refusals(1))
+        Me.SelectRows("PRIMARY")
+        Answer("Delete File Group", "Yes")
+        Me.Click("cmdDeleteFileGroup")
+        Assert.Equal({"Archive", "Spare"}, Me.Rows().OrderBy(Function(n) n).ToArray())
+    End Sub
+
+#End Region
+
+#Region " View indexes "
+
+    ''' <summary>
+    ''' An index of a view that binds to its schema is made from the toolbar: refused with no
+    ''' field, then given the view's first field through the field dialog, and saved with it.
+    ''' </summary>
+    <Fact>
+    Public Sub ViewIndexWithFieldFromItsDialog()
+        Dim viewPk As Integer = CreateView("vwOrders", "SELECT o.OrderID, o.CustomerID FROM dbo.Orders o", True)
+        Me.Open()
+        Me.SelectNode("Sales", "Views", "dbo.vwOrders", "Indexes")
+        Me.AddIndex("IX_vwOrders")
+        Using indexes As New DBEViewIndexesBO(), indexFields As New DBEViewIndexFieldsBO()
+            indexes.GetAll(viewPk)
+            indexFields.FillByParentPrimaryKey(indexes.vidx_pk)
+            Assert.Equal(1, indexFields.Count)
+            Assert.Equal("CustomerID", indexFields.idf_fieldname)
+        End Using
     End Sub
 
 #End Region

@@ -449,6 +449,10 @@ Namespace Business
 #Region "Custom Methods"
 
 		Private Sub DBEDataFilesBO_SetDefaultValues() Handles Me.SetDefaultValues
+			' A new file starts as the data file dialog's fields do: 1 MB, growing by 1, no maximum.
+			Me.fil_initialfilesize = 1
+			Me.fil_growthamt = 1
+			Me.fil_maxfilesize = -1
 			Me.fil_created = DateTime.Now
 		End Sub
 

@@ -251,6 +251,9 @@ Namespace UI.Windows.Forms
                 Return
             End If
             If Me.BindingProperty = "Text" Then
+                ' The item filling selected first stays selected under a text it doesn't show,
+                ' and choosing it would then change nothing: the text's own item is selected.
+                Me.SelectedIndex = Me.FindStringExact(value.ToString())
                 Me.Text = value.ToString()
             Else
                 Dim items As List(Of ComboBoxListItem) = CType(Me.DataSource, List(Of ComboBoxListItem))
@@ -294,9 +297,15 @@ Namespace UI.Windows.Forms
             End If
         End Sub
 
+        ''' <summary>
+        ''' A new selection changes a Text binding's text, as .NET reports it (Mono does not).
+        ''' </summary>
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             If Not Me._Populating Then
                 MyBase.OnSelectedIndexChanged(e)
+                If Me.BindingProperty = "Text" Then
+                    Me.OnTextChanged(e)
+                End If
             End If
         End Sub
 
