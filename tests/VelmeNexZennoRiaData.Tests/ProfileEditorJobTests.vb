@@ -19,10 +19,6 @@ Public Class ProfileEditorJobTests
     Private _ProfilePK As Integer
     Private _DatabasePK As Integer
     Private _Editor As ProfileEditorDialog
-    ''' <summary>
-    ''' What went wrong in a dialog the test expected.
-    ''' </summary>
-    Private _DialogError As String
 
     Public Sub New()
         Directory.CreateDirectory(_Folder)
@@ -35,10 +31,7 @@ Public Class ProfileEditorJobTests
     ''' The test's profile (with the database "Sales"), opened in its editor from the main window.
     ''' </summary>
     Private Function Open() As ProfileEditorDialog
-        Dim forms As List(Of Type) = ToolkitDriver.Initialize()
-        _Driver.Expect(ToolkitDriver.OpenProfile(_ProfilePK))
-        _Driver.Start(forms(0))
-        _Editor = _Driver.Editor
+        _Editor = _Driver.OpenEditor(_ProfilePK)
         Return _Editor
     End Function
 
@@ -48,61 +41,12 @@ Public Class ProfileEditorJobTests
         End Get
     End Property
 
-    Private ReadOnly Property List() As ListView
-        Get
-            Return ToolkitDriver.Find(Of ListView)(_Editor, "lstDetail")
-        End Get
-    End Property
-
-    ''' <summary>
-    ''' Chooses the tree node at the path of node texts, as a click on it does.
-    ''' </summary>
-    Private Sub SelectNode(ByVal ParamArray Texts() As String)
-        Dim nodes As TreeNodeCollection = Me.Tree.Nodes
-        Dim node As TreeNode = Nothing
-        For Each text As String In Texts
-            node = nodes.Cast(Of TreeNode)().First(Function(n) n.Text = text)
-            nodes = node.Nodes
-        Next
-        Me.Tree.SelectedNode = Nothing
-        Me.Tree.SelectedNode = node
-        ClientDriver.Wait(300)
-    End Sub
-
-    ''' <summary>
-    ''' Selects the list rows that show one of these names.
-    ''' </summary>
-    Private Sub SelectRows(ByVal ParamArray Names() As String)
-        For Each item As ListViewItem In Me.List.Items
-            item.Selected = item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Any(Function(cell) Names.Contains(cell.Text))
-        Next
-        ClientDriver.Wait(200)
-    End Sub
-
     ''' <summary>
     ''' A column (the second unless told) of every row of the list.
     ''' </summary>
     Private Function Rows(Optional ByVal Column As Integer = 1) As String()
-        Return Me.List.Items.Cast(Of ListViewItem)().Select(Function(item) item.SubItems(Column).Text).ToArray()
+        Return _Driver.List.Items.Cast(Of ListViewItem)().Select(Function(item) item.SubItems(Column).Text).ToArray()
     End Function
-
-    ''' <summary>
-    ''' A toolbar button or menu entry of the editor.
-    ''' </summary>
-    Private Function Item(ByVal Name As String) As ToolStripItem
-        Return CType(GetType(ProfileEditorDialog).GetProperty(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(_Editor), ToolStripItem)
-    End Function
-
-    ''' <summary>
-    ''' Clicks a toolbar button or menu entry, which must be there to be clicked.
-    ''' </summary>
-    Private Sub Click(ByVal Name As String)
-        Dim entry As ToolStripItem = Me.Item(Name)
-        Assert.True(entry.Enabled, Name & " is not enabled")
-        entry.PerformClick()
-        ClientDriver.Wait(300)
-        Assert.Null(_DialogError)
-    End Sub
 
     ''' <summary>
     ''' A key released on a control (the tree's or list's Delete).
@@ -113,20 +57,8 @@ Public Class ProfileEditorJobTests
     End Sub
 
     Private Sub DoubleClickRow(ByVal Name As String)
-        Me.SelectRows(Name)
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Me.List, New Object() {EventArgs.Empty})
-        ClientDriver.Wait(300)
-        Assert.Null(_DialogError)
-    End Sub
-
-    ''' <summary>
-    ''' Expects a message with this title and presses one of its buttons.
-    ''' </summary>
-    Private Sub Answer(ByVal Title As String, ByVal ButtonText As String)
-        _Driver.Expect(Sub(dialog)
-                           Assert.Equal(Title, dialog.Text)
-                           ClientDriver.FindButton(dialog, ButtonText).PerformClick()
-                       End Sub)
+        _Driver.SelectRows(Name)
+        _Driver.Click(Nothing)
     End Sub
 
     ''' <summary>
@@ -134,36 +66,22 @@ Public Class ProfileEditorJobTests
     ''' it; with Mistake set, Save is first pressed once on what Mistake leaves and must not.
     ''' </summary>
     Private Sub Dialog(Of T As Form)(ByVal Fill As Action(Of T), Optional ByVal Mistake As Action(Of T) = Nothing, Optional ByVal SaveButton As String = "cmdSave")
-        Me.Expect(Of T)(Sub(dialog)
+        _Driver.ExpectForm(Of T)(Sub(dialog)
                             If Mistake IsNot Nothing Then
                                 Mistake(dialog)
                                 CType(ToolkitDriver.Find(Of Control)(dialog, SaveButton), IButtonControl).PerformClick()
                                 If Not dialog.Visible OrElse dialog.DialogResult <> DialogResult.None Then
-                                    _DialogError = GetType(T).Name & " saved the mistake"
+                                    _Driver.DialogError = GetType(T).Name & " saved the mistake"
                                 End If
                             End If
                             Fill(dialog)
                             CType(ToolkitDriver.Find(Of Control)(dialog, SaveButton), IButtonControl).PerformClick()
                             ' A dialog left open would stop the test.
                             If dialog.Visible AndAlso dialog.DialogResult = DialogResult.None Then
-                                _DialogError = GetType(T).Name & " did not save"
+                                _Driver.DialogError = GetType(T).Name & " did not save"
                                 dialog.DialogResult = DialogResult.Cancel
                             End If
                         End Sub)
-    End Sub
-
-    ''' <summary>
-    ''' Expects a dialog of this type and answers it; what goes wrong is kept for the test.
-    ''' </summary>
-    Private Sub Expect(Of T As Form)(ByVal Answer As Action(Of T))
-        _Driver.Expect(Sub(form)
-                           Try
-                               Answer(CType(form, T))
-                           Catch ex As Exception
-                               _DialogError = form.GetType().Name & ": " & ex.ToString()
-                               form.DialogResult = DialogResult.Cancel
-                           End Try
-                       End Sub)
     End Sub
 
     Private Shared Function Text(Of T As Form)(ByVal Name As String, ByVal Value As String) As Action(Of T)
@@ -263,7 +181,7 @@ Public Class ProfileEditorJobTests
     ''' </summary>
     Private Sub AddIndex(ByVal Name As String)
         Dialog(Of Form)(Sub(dialog)
-                            Me.Expect(Of Form)(Sub(fieldDialog)
+                            _Driver.ExpectForm(Of Form)(Sub(fieldDialog)
                                                    ToolkitDriver.Find(Of ComboBox)(fieldDialog, "cboField").SelectedIndex = 0
                                                    ToolkitDriver.Find(Of Button)(fieldDialog, "cmdOK").PerformClick()
                                                End Sub)
@@ -271,9 +189,9 @@ Public Class ProfileEditorJobTests
                         End Sub,
                         Sub(dialog)
                             ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = Name
-                            Answer("Index", "OK")
+                            _Driver.Answer("Index", "OK")
                         End Sub)
-        Me.Click("cmdAddIndex")
+        _Driver.Click("cmdAddIndex")
         Assert.Equal({Name}, Me.Rows())
     End Sub
 
@@ -299,13 +217,13 @@ Public Class ProfileEditorJobTests
     Public Sub DatabasesAddRenameDelete()
         Me.Open()
         Dialog(Of DatabaseProperties)(Text(Of DatabaseProperties)("txtName", "Archive"), Text(Of DatabaseProperties)("txtName", ""))
-        Me.Click("cmi_Profile_AddDatabase")
+        _Driver.Click("cmi_Profile_AddDatabase")
         Assert.Contains("Archive", Me.Tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
 
         Dim before As Integer = Me.Profile().dbe_databaseversion
-        Me.SelectNode("Archive")
+        _Driver.SelectNode("Archive")
         Dialog(Of DatabaseProperties)(Text(Of DatabaseProperties)("txtName", "Archive2"))
-        Me.Click("cmdEditDatabase")
+        _Driver.Click("cmdEditDatabase")
         Assert.Contains("Archive2", Me.Tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
         Assert.Equal(before + 1, Me.Profile().dbe_databaseversion)
         Dim renamed As DataRow = Me.History().Last()
@@ -313,11 +231,11 @@ Public Class ProfileEditorJobTests
         Assert.Equal(CInt(DBEObjectType.Database), CInt(renamed("dbh_type")))
         Assert.Equal(CInt(DBEHistoryType.Renamed), CInt(renamed("dbh_historytype")))
 
-        Me.SelectNode("Archive2")
-        Answer("Delete Database", "No")
+        _Driver.SelectNode("Archive2")
+        _Driver.Answer("Delete Database", "No")
         KeyUp(Me.Tree, Keys.Delete)
         Assert.Contains("Archive2", Me.Tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
-        Answer("Delete Database", "Yes")
+        _Driver.Answer("Delete Database", "Yes")
         KeyUp(Me.Tree, Keys.Delete)
         Assert.DoesNotContain("Archive2", Me.Tree.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
         Assert.Equal(before + 2, Me.Profile().dbe_databaseversion)
@@ -337,7 +255,7 @@ Public Class ProfileEditorJobTests
     <Fact>
     Public Sub TablesPropertiesAndStructure()
         Me.Open()
-        Me.SelectNode("Sales")
+        _Driver.SelectNode("Sales")
         Dim procedureName As String = ""
         Dim versionFieldEnabled As Boolean
         Dialog(Of TableProperties)(Sub(dialog)
@@ -348,7 +266,7 @@ Public Class ProfileEditorJobTests
                                        ToolkitDriver.Find(Of ComboBox)(dialog, "cboUpdateConcurrencyType").SelectedValue = CInt(ConcurrencyTypeOptions.UseVersionNumberColumns)
                                        versionFieldEnabled = ToolkitDriver.Find(Of ComboBox)(dialog, "cboVersionField").Enabled
                                    End Sub, Text(Of TableProperties)("txtName", ""))
-        Me.Click("cmi_Profile_AddTable")
+        _Driver.Click("cmi_Profile_AddTable")
         ' The new table is chosen in the tree.
         Assert.Equal("dbo.Orders", Me.Tree.SelectedNode.Text)
         Assert.Equal("Orders_Insert", procedureName)
@@ -364,21 +282,21 @@ Public Class ProfileEditorJobTests
         End Using
 
         Dim before As Integer = Me.Profile().dbe_tableversion
-        Me.SelectNode("Sales")
-        Me.SelectRows("dbo.Orders")
+        _Driver.SelectNode("Sales")
+        _Driver.SelectRows("dbo.Orders")
         Dialog(Of TableProperties)(Text(Of TableProperties)("txtName", "SalesOrders"))
-        Me.Click("cmi_Detail_TableProperties")
+        _Driver.Click("cmi_Detail_TableProperties")
         Assert.Equal(before + 1, Me.Profile().dbe_tableversion)
         Assert.Equal("dbo.Orders", Me.History().Last()("dbh_oldname"))
         Assert.Equal(CInt(DBEObjectType.Table), CInt(Me.History().Last()("dbh_type")))
 
-        Me.SelectNode("Sales")
+        _Driver.SelectNode("Sales")
         CreateField(ordersPk, "Old", False)
         _Driver.Expect(Sub(dialog) Assert.IsType(Of TableStructure)(dialog).Close())
         Me.DoubleClickRow("dbo.SalesOrders")
-        Me.SelectRows("dbo.SalesOrders")
+        _Driver.SelectRows("dbo.SalesOrders")
         Me.OpenDetailMenuWithCtrl()
-        Assert.True(Me.Item("cmi_Detail_ModifyTable_NoHistory").Available AndAlso Not Me.Item("cmi_Detail_ModifyTable").Available, "ctrl menu")
+        Assert.True(_Driver.Item("cmi_Detail_ModifyTable_NoHistory").Available AndAlso Not _Driver.Item("cmi_Detail_ModifyTable").Available, "ctrl menu")
         Dim historyBefore As Integer = Me.History().Length
         _Driver.Expect(Sub(dialog)
                            ToolkitDriver.Find(Of ListView)(dialog, "lstFields").Items(0).Selected = True
@@ -386,7 +304,7 @@ Public Class ProfileEditorJobTests
                            ToolkitDriver.Find(Of Button)(dialog, "cmdDeleteField").PerformClick()
                            ToolkitDriver.Find(Of Button)(dialog, "cmdSave").PerformClick()
                        End Sub)
-        Me.Click("cmi_Detail_ModifyTable_NoHistory")
+        _Driver.Click("cmi_Detail_ModifyTable_NoHistory")
         Using fields As New DBEFieldsBO()
             fields.GetAll(ordersPk)
             Assert.Equal(0, fields.Count)
@@ -407,28 +325,28 @@ Public Class ProfileEditorJobTests
         Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
         ToolkitDriver.CreateTable(_DatabasePK, "Notes", False)
         CreateRelationship(customers, CreateField(customers, "CustomerID", True), orders, CreateField(orders, "CustomerID", False))
-        Me.SelectNode("Sales")
+        _Driver.SelectNode("Sales")
 
-        Me.SelectRows("dbo.Orders")
-        Answer("Delete Table", "OK")
-        KeyUp(Me.List, Keys.Delete)
+        _Driver.SelectRows("dbo.Orders")
+        _Driver.Answer("Delete Table", "OK")
+        KeyUp(_Driver.List, Keys.Delete)
         Assert.Contains("dbo.Orders", Me.Rows())
 
         Dim before As Integer = Me.Profile().dbe_tableversion
-        Me.SelectRows("dbo.Customers")
-        Answer("Delete Table", "Yes")
-        Answer("Delete Table", "Yes")
-        Me.Click("cmdDeleteTable")
-        Me.SelectNode("Sales")
+        _Driver.SelectRows("dbo.Customers")
+        _Driver.Answer("Delete Table", "Yes")
+        _Driver.Answer("Delete Table", "Yes")
+        _Driver.Click("cmdDeleteTable")
+        _Driver.SelectNode("Sales")
         Assert.Equal({"dbo.Notes", "dbo.Orders"}, Me.Rows().OrderBy(Function(n) n).ToArray())
         Assert.Equal(before + 1, Me.Profile().dbe_tableversion)
         Assert.Equal("dbo.Customers", Me.History().Last()("dbh_oldname"))
         Assert.Equal(CInt(DBEHistoryType.Deleted), CInt(Me.History().Last()("dbh_historytype")))
 
-        Me.SelectRows("dbo.Orders", "dbo.Notes")
-        Answer("Delete Tables", "Yes")
-        Me.Click("cmi_Detail_DeleteTable")
-        Me.SelectNode("Sales")
+        _Driver.SelectRows("dbo.Orders", "dbo.Notes")
+        _Driver.Answer("Delete Tables", "Yes")
+        _Driver.Click("cmi_Detail_DeleteTable")
+        _Driver.SelectNode("Sales")
         Assert.Empty(Me.Rows())
     End Sub
 
@@ -464,15 +382,15 @@ Public Class ProfileEditorJobTests
         ToolkitDriver.CreateTable(archive, "Customers", False)
         ToolkitDriver.CreateTable(archive, "Customers_1", False)
         ToolkitDriver.CreateTable(archive, "Orders", False)
-        Me.SelectNode("Sales")
+        _Driver.SelectNode("Sales")
 
-        Me.SelectRows("dbo.Customers", "dbo.Orders")
+        _Driver.SelectRows("dbo.Customers", "dbo.Orders")
         _Driver.Expect(Sub(dialog)
                            ToolkitDriver.Find(Of ComboBox)(dialog, "cboProfile").SelectedValue = _ProfilePK
                            ToolkitDriver.Find(Of ComboBox)(dialog, "cboDatabase").SelectedValue = archive
                            ToolkitDriver.Find(Of Button)(dialog, "cmdOK").PerformClick()
                        End Sub)
-        Me.Click("cmi_Detail_CopyTableTo")
+        _Driver.Click("cmi_Detail_CopyTableTo")
 
         Using tables As New DBETablesBO(), fields As New DBEFieldsBO(), indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO()
             tables.GetAll(archive)
@@ -513,7 +431,7 @@ Public Class ProfileEditorJobTests
         CreateField(customers, "CustomerID", True)
         CreateView("vwCustomers", "SELECT c.CustomerID FROM dbo.Customers c", False)
         Me.Open()
-        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Indexes")
+        _Driver.SelectNode("Sales", "Tables", "dbo.Customers", "Indexes")
 
         Me.AddIndex("IX_Customers")
         Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO()
@@ -521,14 +439,14 @@ Public Class ProfileEditorJobTests
             indexFields.GetAll(indexes.idx_pk)
             Assert.Equal(1, indexFields.Count)
         End Using
-        Me.SelectRows("IX_Customers")
-        Answer("Delete Index", "Yes")
-        KeyUp(Me.List, Keys.Delete)
+        _Driver.SelectRows("IX_Customers")
+        _Driver.Answer("Delete Index", "Yes")
+        KeyUp(_Driver.List, Keys.Delete)
         Assert.Empty(Me.Rows())
 
-        Me.SelectNode("Sales", "Views", "dbo.vwCustomers", "Indexes")
-        Answer("View Index", "OK")
-        Me.Click("cmdAddIndex")
+        _Driver.SelectNode("Sales", "Views", "dbo.vwCustomers", "Indexes")
+        _Driver.Answer("View Index", "OK")
+        _Driver.Click("cmdAddIndex")
         Assert.Empty(Me.Rows())
     End Sub
 
@@ -544,7 +462,7 @@ Public Class ProfileEditorJobTests
         CreateField(customers, "CustomerID", True)
         Dim foreignField As Integer = CreateField(orders, "CustomerID", False)
         Me.Open()
-        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Relationships")
+        _Driver.SelectNode("Sales", "Tables", "dbo.Customers", "Relationships")
 
         Dialog(Of RelationshipProperties)(Sub(dialog)
                                               ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "FK_Orders_Customers"
@@ -552,21 +470,21 @@ Public Class ProfileEditorJobTests
                                               ToolkitDriver.Find(Of ComboBox)(dialog, "cboForeignKeyTable").SelectedValue = orders
                                               ToolkitDriver.Find(Of ComboBox)(dialog, "cboForeignKeyField").SelectedValue = foreignField
                                           End Sub)
-        Me.Click("cmdNewRelationship")
+        _Driver.Click("cmdNewRelationship")
         Assert.Equal({"FK_Orders_Customers"}, Me.Rows())
 
-        Me.SelectNode("Sales", "Tables", "dbo.Orders", "Relationships")
+        _Driver.SelectNode("Sales", "Tables", "dbo.Orders", "Relationships")
         Assert.Equal({"FK_Orders_Customers"}, Me.Rows())
-        Assert.Equal("branch_gray.png", Me.List.Items(0).ImageKey)
+        Assert.Equal("branch_gray.png", _Driver.List.Items(0).ImageKey)
         Me.DoubleClickRow("FK_Orders_Customers")
-        Answer("Delete Relationship", "OK")
-        KeyUp(Me.List, Keys.Delete)
+        _Driver.Answer("Delete Relationship", "OK")
+        KeyUp(_Driver.List, Keys.Delete)
         Assert.Equal({"FK_Orders_Customers"}, Me.Rows())
 
-        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Relationships")
-        Me.SelectRows("FK_Orders_Customers")
-        Answer("Delete Relationship", "Yes")
-        KeyUp(Me.List, Keys.Delete)
+        _Driver.SelectNode("Sales", "Tables", "dbo.Customers", "Relationships")
+        _Driver.SelectRows("FK_Orders_Customers")
+        _Driver.Answer("Delete Relationship", "Yes")
+        KeyUp(_Driver.List, Keys.Delete)
         Assert.Empty(Me.Rows())
     End Sub
 
@@ -579,16 +497,16 @@ Public Class ProfileEditorJobTests
     Public Sub TriggersAndViews()
         ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
         Me.Open()
-        Me.SelectNode("Sales", "Tables", "dbo.Customers", "Triggers")
+        _Driver.SelectNode("Sales", "Tables", "dbo.Customers", "Triggers")
         Dialog(Of TriggerProperties)(Sub(dialog)
                                          ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "trCustomers"
                                          ToolkitDriver.Find(Of Control)(dialog, "syntaxCode").Text = "FOR INSERT AS SET NOCOUNT ON"
                                      End Sub, Text(Of TriggerProperties)("txtName", ""))
-        Me.Click("cmdTriggerAdd")
+        _Driver.Click("cmdTriggerAdd")
         Assert.Equal({"trCustomers"}, Me.Rows())
-        Me.SelectRows("trCustomers")
-        Answer("Delete Trigger", "Yes")
-        Me.Click("cmi_Detail_DeleteTrigger")
+        _Driver.SelectRows("trCustomers")
+        _Driver.Answer("Delete Trigger", "Yes")
+        _Driver.Click("cmi_Detail_DeleteTrigger")
         Assert.Empty(Me.Rows())
 
         Dim viewPk As Integer = CreateView("vwOrders", "SELECT o.OrderID, c.Name AS CustomerName FROM dbo.Orders o INNER JOIN dbo.Customers c ON c.CustomerID = o.CustomerID", True)
@@ -598,7 +516,7 @@ Public Class ProfileEditorJobTests
             indexes.vidx_name = "IX_vwOrders"
             Assert.Equal(SaveUndoResult.Success, indexes.Save())
         End Using
-        Me.SelectNode("Sales", "Views")
+        _Driver.SelectNode("Sales", "Views")
         Dim tables As String = "", fields As String = ""
         Dialog(Of ViewProperties)(Sub(dialog)
                                       _Driver.Expect(Sub(message) tables = MessageText(message))
@@ -606,7 +524,7 @@ Public Class ProfileEditorJobTests
                                       _Driver.Expect(Sub(message) fields = MessageText(message))
                                       ToolkitDriver.Find(Of Button)(dialog, "Button2").PerformClick()
                                       ToolkitDriver.Find(Of CheckBox)(dialog, "CheckBox1").Checked = False
-                                      Answer("View Indexes", "Yes")
+                                      _Driver.Answer("View Indexes", "Yes")
                                   End Sub)
         Me.DoubleClickRow("dbo.vwOrders")
         Assert.Contains("dbo.Orders" & vbCrLf & "dbo.Customers", tables.Replace(vbLf, vbCrLf).Replace(vbCr & vbCrLf, vbCrLf))
@@ -633,18 +551,18 @@ Public Class ProfileEditorJobTests
         ToolkitDriver.CreateTable(_DatabasePK, "Orders", True)
         Me.CreateProcedure("GetOrders", "Reports")
         Me.Open()
-        Me.SelectNode("Sales", "Stored Procedures", "Reports")
+        _Driver.SelectNode("Sales", "Stored Procedures", "Reports")
         Assert.Equal({"dbo.GetOrders"}, Me.Rows(2))
 
-        Me.SelectNode("Sales", "Stored Procedures")
+        _Driver.SelectNode("Sales", "Stored Procedures")
         ' The toolbar's choice is kept from the last run.
-        If Not CType(Me.Item("cmdShowAutoGenProcedures"), ToolStripButton).Checked Then
-            Me.Click("cmdShowAutoGenProcedures")
+        If Not CType(_Driver.Item("cmdShowAutoGenProcedures"), ToolStripButton).Checked Then
+            _Driver.Click("cmdShowAutoGenProcedures")
         End If
         Assert.Contains("dbo.Orders_Insert", Me.Rows(2))
-        Answer("Generated Procedure", "OK")
+        _Driver.Answer("Generated Procedure", "OK")
         Me.DoubleClickRow("dbo.Orders_Insert")
-        Me.Click("cmdShowAutoGenProcedures")
+        _Driver.Click("cmdShowAutoGenProcedures")
         Assert.DoesNotContain("dbo.Orders_Insert", Me.Rows(2))
 
         Dialog(Of StoredProceduresProperties)(Sub(dialog)
@@ -652,24 +570,24 @@ Public Class ProfileEditorJobTests
                                                   ToolkitDriver.Find(Of Control)(dialog, "cboCategory").Text = "Lists"
                                                   ToolkitDriver.Find(Of Control)(dialog, "syntaxCode").Text = "AS SELECT 2"
                                               End Sub, Text(Of StoredProceduresProperties)("txtName", ""))
-        Me.Click("cmdNewProcedure")
-        Me.SelectNode("Sales", "Stored Procedures", "Lists")
+        _Driver.Click("cmdNewProcedure")
+        _Driver.SelectNode("Sales", "Stored Procedures", "Lists")
         Assert.Equal({"dbo.GetCustomers"}, Me.Rows(2))
-        Me.SelectRows("dbo.GetCustomers")
-        Answer("Delete Stored Procedure", "Yes")
-        KeyUp(Me.List, Keys.Delete)
+        _Driver.SelectRows("dbo.GetCustomers")
+        _Driver.Answer("Delete Stored Procedure", "Yes")
+        KeyUp(_Driver.List, Keys.Delete)
         Assert.Empty(Me.Rows(2))
 
-        Me.SelectNode("Sales", "User-Defined Functions")
+        _Driver.SelectNode("Sales", "User-Defined Functions")
         Dialog(Of UserDefinedFunctionProperties)(Sub(dialog)
                                                      ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "fnTotal"
                                                      ToolkitDriver.Find(Of Control)(dialog, "syntaxCode").Text = "() RETURNS int AS BEGIN RETURN 1 END"
                                                  End Sub, Text(Of UserDefinedFunctionProperties)("txtName", ""))
-        Me.Click("cmdNewFunction")
+        _Driver.Click("cmdNewFunction")
         Assert.Contains("dbo.fnTotal", Me.Rows(2))
-        Me.SelectRows("dbo.fnTotal")
-        Answer("Delete Function", "Yes")
-        Me.Click("cmi_Detail_DeleteFunction")
+        _Driver.SelectRows("dbo.fnTotal")
+        _Driver.Answer("Delete Function", "Yes")
+        _Driver.Click("cmi_Detail_DeleteFunction")
         Assert.Empty(Me.Rows())
     End Sub
 
@@ -689,22 +607,22 @@ Public Class ProfileEditorJobTests
             Assert.Equal(SaveUndoResult.Success, assemblies.Save())
         End Using
         Me.Open()
-        Me.SelectNode("Sales", "Assemblies")
-        Assert.Equal("gear_error.png", Me.List.Items(0).ImageKey)
+        _Driver.SelectNode("Sales", "Assemblies")
+        Assert.Equal("gear_error.png", _Driver.List.Items(0).ImageKey)
 
         Dim details As Object = Nothing
         Dialog(Of AssemblyProperties)(Sub(dialog)
                                           ToolkitDriver.Find(Of Control)(dialog, "txtPath").Text = dll
                                           details = ToolkitDriver.Find(Of PropertyGrid)(dialog, "grdProperty").SelectedObject
                                       End Sub)
-        Me.Click("cmdNewAssembly")
+        _Driver.Click("cmdNewAssembly")
         Assert.Equal({"Sales.Clr", "Gone"}, Me.Rows())
         Assert.Equal(GetType(ProfileEditorJobTests).Assembly.FullName, details.GetType().GetProperty("Name").GetValue(details))
-        Assert.Equal("gear.png", Me.List.Items(0).ImageKey)
+        Assert.Equal("gear.png", _Driver.List.Items(0).ImageKey)
 
-        Me.SelectRows("Gone")
-        Me.Click("cmi_Detail_MoveAssemblyUp")
-        Me.SelectNode("Sales", "Assemblies")
+        _Driver.SelectRows("Gone")
+        _Driver.Click("cmi_Detail_MoveAssemblyUp")
+        _Driver.SelectNode("Sales", "Assemblies")
         Assert.Equal({"Gone", "Sales.Clr"}, Me.Rows())
         Using assemblies As New DBEAssembliesBO()
             assemblies.GetAll(_DatabasePK)
@@ -734,20 +652,20 @@ Public Class ProfileEditorJobTests
             End Using
         Next
         Dim grouped As String() = Nothing
-        Expect(Of ProfileOpen)(Sub(dialog)
+        _Driver.ExpectForm(Of ProfileOpen)(Sub(dialog)
                                    Dim tree As TreeView = ToolkitDriver.Find(Of TreeView)(dialog, "tvProfiles")
                                    Dim group As TreeNode = tree.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = category)
                                    grouped = group.Nodes.Cast(Of TreeNode)().Select(Function(n) CStr(CInt(n.Tag))).ToArray()
                                    tree.SelectedNode = group.Nodes.Cast(Of TreeNode)().First(Function(n) CInt(n.Tag) = other)
-                                   Answer("Delete Data Profile?", "No")
+                                   _Driver.Answer("Delete Data Profile?", "No")
                                    ToolkitDriver.Find(Of Button)(dialog, "cmdDelete").PerformClick()
-                                   Answer("Delete Data Profile?", "Yes")
+                                   _Driver.Answer("Delete Data Profile?", "Yes")
                                    ToolkitDriver.Find(Of Button)(dialog, "cmdDelete").PerformClick()
                                    ToolkitDriver.OpenProfile(_ProfilePK)(dialog)
                                End Sub)
         _Driver.Start(ToolkitDriver.Initialize()(0))
         _Editor = _Driver.Editor
-        Assert.Null(_DialogError)
+        Assert.Null(_Driver.DialogError)
         Assert.Equal({_ProfilePK.ToString(), other.ToString()}.OrderBy(Function(k) k), grouped.OrderBy(Function(k) k))
         Using profile As New DBEProfileBO()
             profile.FillByPrimaryKey(other)
@@ -755,7 +673,7 @@ Public Class ProfileEditorJobTests
         End Using
 
         Dialog(Of ProfileProperties)(Text(Of ProfileProperties)("txtTitle", "Renamed profile"), Text(Of ProfileProperties)("txtTitle", ""))
-        Me.Click("cmdProfileSettings")
+        _Driver.Click("cmdProfileSettings")
         Assert.Equal("Renamed profile", _Editor.Text)
     End Sub
 
@@ -771,26 +689,26 @@ Public Class ProfileEditorJobTests
             history.CreateHistoryEntry("dbo.Before", DBEObjectType.Table, _ProfilePK, 2, _DatabasePK, DBEHistoryType.Renamed, True)
         End Using
         Me.Open()
-        Me.SelectNode("Object Name History")
-        Assert.Equal(3, Me.List.Items.Count)
-        CType(Me.Item("cboHistoryObjectType"), ToolStripComboBox).SelectedIndex = 2
+        _Driver.SelectNode("Object Name History")
+        Assert.Equal(3, _Driver.List.Items.Count)
+        CType(_Driver.Item("cboHistoryObjectType"), ToolStripComboBox).SelectedIndex = 2
         ClientDriver.Wait(300)
-        Assert.Equal(2, Me.List.Items.Count)
-        CType(Me.Item("cboHistoryFilterStatus"), ToolStripComboBox).SelectedIndex = 1
+        Assert.Equal(2, _Driver.List.Items.Count)
+        CType(_Driver.Item("cboHistoryFilterStatus"), ToolStripComboBox).SelectedIndex = 1
         ClientDriver.Wait(300)
-        Assert.Equal(1, Me.List.Items.Count)
-        Assert.Contains("dbo.Gone", Me.List.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(cell) cell.Text))
+        Assert.Equal(1, _Driver.List.Items.Count)
+        Assert.Contains("dbo.Gone", _Driver.List.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(cell) cell.Text))
 
-        Me.List.Items(0).Selected = True
-        Answer("Delete History Entries", "Yes")
-        KeyUp(Me.List, Keys.Delete)
-        CType(Me.Item("cboHistoryObjectType"), ToolStripComboBox).SelectedIndex = 0
-        CType(Me.Item("cboHistoryFilterStatus"), ToolStripComboBox).SelectedIndex = 0
+        _Driver.List.Items(0).Selected = True
+        _Driver.Answer("Delete History Entries", "Yes")
+        KeyUp(_Driver.List, Keys.Delete)
+        CType(_Driver.Item("cboHistoryObjectType"), ToolStripComboBox).SelectedIndex = 0
+        CType(_Driver.Item("cboHistoryFilterStatus"), ToolStripComboBox).SelectedIndex = 0
         ClientDriver.Wait(300)
-        Assert.Equal(2, Me.List.Items.Count)
-        Answer("Clear Object Name History", "Yes")
-        Me.Click("cmdClearHistory")
-        Assert.Equal(0, Me.List.Items.Count)
+        Assert.Equal(2, _Driver.List.Items.Count)
+        _Driver.Answer("Clear Object Name History", "Yes")
+        _Driver.Click("cmdClearHistory")
+        Assert.Equal(0, _Driver.List.Items.Count)
         Assert.Empty(Me.History())
     End Sub
 
@@ -806,21 +724,21 @@ Public Class ProfileEditorJobTests
     Public Sub SearchFindsOpensAndKeepsItsOptions()
         Me.CreateProcedure("FindMeOrders", "")
         Me.Open()
-        Dim options As ToolStripMenuItem = CType(Me.Item("mi_Search_StoredProcedures"), ToolStripMenuItem)
+        Dim options As ToolStripMenuItem = CType(_Driver.Item("mi_Search_StoredProcedures"), ToolStripMenuItem)
         options.Checked = True
-        Me.Click("cmdSearchArea")
-        Me.Item("txtSearchText").Text = "FindMe"
-        Me.Click("cmdFind")
+        _Driver.Click("cmdSearchArea")
+        _Driver.Item("txtSearchText").Text = "FindMe"
+        _Driver.Click("cmdFind")
         Dim results As ListView = ToolkitDriver.Find(Of ListView)(_Editor, "lstSearchResults")
         Assert.Equal(1, results.Items.Count)
         results.Items(0).Selected = True
-        Me.Expect(Of StoredProceduresProperties)(Sub(dialog) ToolkitDriver.Find(Of Button)(dialog, "cmdCancel").PerformClick())
+        _Driver.ExpectForm(Of StoredProceduresProperties)(Sub(dialog) ToolkitDriver.Find(Of Button)(dialog, "cmdCancel").PerformClick())
         GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(results, New Object() {EventArgs.Empty})
         ClientDriver.Wait(300)
-        Assert.Null(_DialogError)
+        Assert.Null(_Driver.DialogError)
 
         options.Checked = False
-        Me.Click("cmdFind")
+        _Driver.Click("cmdFind")
         Assert.Equal(0, results.Items.Count)
         _Editor.Close()
         Using reopened As New ProfileEditorDialog(_ProfilePK)
@@ -885,9 +803,9 @@ Public Class ProfileEditorJobTests
     <Fact>
     Public Sub FileGroupsAddWithDataFileAndEdit()
         Me.Open()
-        Me.SelectNode("Sales", "File Groups")
+        _Driver.SelectNode("Sales", "File Groups")
         Dialog(Of FileGroupProperties)(Sub(dialog)
-                                           Me.Expect(Of FileGroupPropertiesDataDialog)(Sub(fileDialog)
+                                           _Driver.ExpectForm(Of FileGroupPropertiesDataDialog)(Sub(fileDialog)
                                                                                            ToolkitDriver.Find(Of Control)(fileDialog, "txtFileName").Text = "$DbName$_Archive.ndf"
                                                                                            ToolkitDriver.Find(Of NumericUpDown)(fileDialog, "txtInitialSize").Value = 5
                                                                                            ToolkitDriver.Find(Of ComboBox)(fileDialog, "cboGrowthType").SelectedValue = CInt(DBESQLGrowthType.Megabytes)
@@ -898,9 +816,9 @@ Public Class ProfileEditorJobTests
                                        End Sub,
                                        Sub(dialog)
                                            ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "Archive"
-                                           Answer("File Group", "OK")
+                                           _Driver.Answer("File Group", "OK")
                                        End Sub, "M4ButtonSave1")
-        Me.Click("cmdAddFileGroup")
+        _Driver.Click("cmdAddFileGroup")
         Assert.Contains("Archive", Me.Rows())
         Using fileGroups As New DBEFileGroupsBO(), files As New DBEDataFilesBO()
             fileGroups.GetAll(_DatabasePK)
@@ -913,11 +831,11 @@ Public Class ProfileEditorJobTests
             Assert.Equal(2, files.fil_growthamt)
         End Using
 
-        Me.SelectRows("Archive")
+        _Driver.SelectRows("Archive")
         Dialog(Of FileGroupProperties)(Sub(dialog) ToolkitDriver.Find(Of CheckBox)(dialog, "chkReadOnly").Checked = True, SaveButton:="M4ButtonSave1")
-        Me.Click("cmi_Detail_EditFileGroup")
-        Me.SelectNode("Sales", "File Groups")
-        Assert.Equal("Yes", Me.List.Items.Cast(Of ListViewItem)().Single(Function(item) item.SubItems(1).Text = "Archive").SubItems(3).Text)
+        _Driver.Click("cmi_Detail_EditFileGroup")
+        _Driver.SelectNode("Sales", "File Groups")
+        Assert.Equal("Yes", _Driver.List.Items.Cast(Of ListViewItem)().Single(Function(item) item.SubItems(1).Text = "Archive").SubItems(3).Text)
     End Sub
 
     ''' <summary>
@@ -940,24 +858,24 @@ Public Class ProfileEditorJobTests
             Assert.Equal(SaveUndoResult.Success, tables.Save())
         End Using
         Me.Open()
-        Me.SelectNode("Sales", "File Groups")
-        Me.SelectRows("Spare")
-        Me.Click("cmi_Detail_SetDefaultFileGroup")
+        _Driver.SelectNode("Sales", "File Groups")
+        _Driver.SelectRows("Spare")
+        _Driver.Click("cmi_Detail_SetDefaultFileGroup")
         Using fileGroups As New DBEFileGroupsBO()
             Assert.Equal(keys("Spare"), fileGroups.GetDefaultFileGroup(_DatabasePK))
         End Using
 
         Dim refusals As New List(Of String)
         For Each name As String In {"Spare", "Archive"}
-            Me.SelectRows(name)
+            _Driver.SelectRows(name)
             _Driver.Expect(Sub(message) refusals.Add(MessageText(message)))
-            Me.Click("cmdDeleteFileGroup")
+            _Driver.Click("cmdDeleteFileGroup")
         Next
         Assert.Contains("default file group", refusals(0))
         Assert.Contains("holds 1 table(s)", refusals(1))
-        Me.SelectRows("PRIMARY")
-        Answer("Delete File Group", "Yes")
-        Me.Click("cmdDeleteFileGroup")
+        _Driver.SelectRows("PRIMARY")
+        _Driver.Answer("Delete File Group", "Yes")
+        _Driver.Click("cmdDeleteFileGroup")
         Assert.Equal({"Archive", "Spare"}, Me.Rows().OrderBy(Function(n) n).ToArray())
     End Sub
 
@@ -973,7 +891,7 @@ Public Class ProfileEditorJobTests
     Public Sub ViewIndexWithFieldFromItsDialog()
         Dim viewPk As Integer = CreateView("vwOrders", "SELECT o.OrderID, o.CustomerID FROM dbo.Orders o", True)
         Me.Open()
-        Me.SelectNode("Sales", "Views", "dbo.vwOrders", "Indexes")
+        _Driver.SelectNode("Sales", "Views", "dbo.vwOrders", "Indexes")
         Me.AddIndex("IX_vwOrders")
         Using indexes As New DBEViewIndexesBO(), indexFields As New DBEViewIndexFieldsBO()
             indexes.GetAll(viewPk)

@@ -189,7 +189,7 @@ Friend Class ToolkitDriver
     ''' A toolbar button or menu entry of the editor.
     ''' </summary>
     Public Function Item(ByVal Name As String) As ToolStripItem
-        Return CType(GetType(ProfileEditorDialog).GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Me.Editor), ToolStripItem)
+        Return CType(GetType(ProfileEditorDialog).GetProperty(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(Me.Editor), ToolStripItem)
     End Function
 
     ''' <summary>
