@@ -34,7 +34,8 @@ Public Class ProfileEditorDataJobTests
     ''' <summary>
     ''' With no table in the profile, Add refuses deployment data. A set made from the toolbar (a
     ''' nameless one refused) previews the child tables of its table to the levels chosen; a
-    ''' double-click edits it; the toolbar's Delete deletes it.
+    ''' double-click edits it (its server browsed for, a field to skip existing rows by); the
+    ''' toolbar's Delete deletes it.
     ''' </summary>
     <Fact>
     Public Sub DeploymentDataChildrenLevelsEditAndDelete()
@@ -46,7 +47,8 @@ Public Class ProfileEditorDataJobTests
         Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
         Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
         Dim lines As Integer = ToolkitDriver.CreateTable(_DatabasePK, "OrderLines", False)
-        ProfileEditorJobTests.CreateRelationship(customers, ProfileEditorJobTests.CreateField(customers, "CustomerID", True), orders, ProfileEditorJobTests.CreateField(orders, "CustomerID", False))
+        Dim customerID As Integer = ProfileEditorJobTests.CreateField(customers, "CustomerID", True)
+        ProfileEditorJobTests.CreateRelationship(customers, customerID, orders, ProfileEditorJobTests.CreateField(orders, "CustomerID", False))
         ProfileEditorJobTests.CreateRelationship(orders, ProfileEditorJobTests.CreateField(orders, "OrderID", True), lines, ProfileEditorJobTests.CreateField(lines, "OrderID", False))
         Dim twoLevels As String() = Nothing
         _Driver.ExpectForm(Of DeploymentPackageProperties)(Sub(dialog)
@@ -69,6 +71,19 @@ Public Class ProfileEditorDataJobTests
                                                               ToolkitDriver.Find(Of ComboBox)(dialog, "cboLevels").SelectedValue = CInt(DBEDeploymentChildrenLevels.One)
                                                               oneLevel = Preview(dialog)
                                                               ToolkitDriver.Find(Of Control)(dialog, "txtSelect").Text = "CustomerID > 10"
+                                                              ToolkitDriver.Find(Of ComboBox)(dialog, "cboImportType").SelectedValue = CInt(DBEDeploymentDataImportType.FromLiveSQLServer)
+                                                              _Driver.ExpectForm(Of BrowseSQLServers)(Sub(browse)
+                                                                                                          Dim servers As ComboBox = ToolkitDriver.Find(Of ComboBox)(browse, "cboSQLServers")
+                                                                                                          While servers.Text = "Loading servers..."
+                                                                                                              ClientDriver.Wait(100)
+                                                                                                          End While
+                                                                                                          ToolkitDriver.Find(Of Button)(browse, "cmdOK").PerformClick()
+                                                                                                      End Sub)
+                                                              ToolkitDriver.Find(Of Button)(dialog, "cmdServerOrFileName").PerformClick()
+                                                              Dim fields As ComboBox = ToolkitDriver.Find(Of ComboBox)(dialog, "cboFields")
+                                                              ToolkitDriver.Find(Of ComboBox)(dialog, "cboMergeType").SelectedValue = CInt(DBEDeploymentMergeType.IfExistsUseField)
+                                                              Assert.True(fields.Enabled, "the If Exists field stays disabled")
+                                                              fields.SelectedValue = customerID
                                                               ToolkitDriver.Find(Of Button)(dialog, "M4ButtonSave1").PerformClick()
                                                           End Sub)
         _Driver.Click(Nothing)
@@ -80,6 +95,9 @@ Public Class ProfileEditorDataJobTests
             Assert.Equal(customers, data.dd_table)
             Assert.Equal(DBEDeploymentChildrenLevels.One, data.dd_childlevels)
             Assert.Equal("CustomerID > 10", data.dd_selectioncriteria)
+            Assert.Equal(Environment.GetEnvironmentVariable("SMO_SQL_SERVERS"), data.dd_serverorfilename)
+            Assert.Equal(DBEDeploymentMergeType.IfExistsUseField, data.dd_mergetype)
+            Assert.Equal(customerID, data.dd_fld_IfExistsField)
         End Using
 
         _Driver.SelectRows("Customer data")
