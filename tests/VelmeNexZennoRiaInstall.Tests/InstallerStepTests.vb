@@ -95,6 +95,8 @@ Public Class InstallerStepTests
             Assert.EndsWith("<Assembly>" & StringBasicsAddBS(Environment.GetFolderPath(Environment.SpecialFolder.CommonProgramFiles)) & "VelmeNex\ZennoRia\VelmeNex ZennoRia AddIns.dll</Assembly></Addin></Extensibility>", File.ReadAllText(addIn))
             ' The common repository is deployed unless the database holds one already.
             Assert.Equal({"Common Repository"}, SetupDriver.Query("ZennoRia", "SELECT prj_title FROM MessageProjects WHERE prj_type = 1").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
+            ' The security tables beside them; their data sets hold no rows.
+            Assert.Equal({"SFSPermissions", "SFSPreferences", "SFSRestrictionItems", "SFSRestrictions", "SFSRoles", "SFSRolesXPermissions", "SFSUsers", "SFSUsersXPermissions", "SFSUsersXRoles"}, SetupDriver.Query("ZennoRia", "SELECT name FROM sys.objects WHERE type = 'U' AND name LIKE 'SFS%' ORDER BY name").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
             Assert.Equal({"Ada Lindqvist", "Bruno Ferreira", "Chloe Martin"}, SetupDriver.Query("ZennoRiaSample", "SELECT ct_name FROM Contacts ORDER BY ct_pk").Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))))
             Assert.Contains("Databases built successfully...", File.ReadAllText(Path.Combine(folder, "ZennoRia_results2.log")))
             ' Both packages' data sets log to the sample log, the last one opened.
