@@ -817,8 +817,7 @@ Namespace DBEngine.SQL
         ''' <summary>
         ''' Reads each level's rows from the data set's source: a live SQL Server database, or a
         ''' static XML file (from the package when it holds a file of that name), whose tables are
-        ''' named as the package's tables; there the file holds the root's rows as they were chosen
-        ''' (its criteria, written for the server, choose only the destination's rows) and a child's
+        ''' named as the package's tables; there the root's criteria are a row filter and a child's
         ''' rows are those whose foreign key holds a key of the level above.
         ''' </summary>
         Private Sub LoadSourceRows(ByVal DataSet As DataRow, ByVal Levels As List(Of DataLevel))
@@ -836,7 +835,7 @@ Namespace DBEngine.SQL
                     If Table Is Nothing Then
                         Level.Rows = New DataRow() {}
                     ElseIf Level.Parent Is Nothing Then
-                        Level.Rows = Table.Select()
+                        Level.Rows = Table.Select(Level.Condition)
                     Else
                         Dim Keys As New List(Of String)
                         For Each Row As DataRow In Level.Parent.Rows
