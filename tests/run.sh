@@ -17,6 +17,10 @@ fi
 export SQL_STANDIN_PORT=${SQL_STANDIN_PORT:-14330}
 export SMO_SQL_SERVERS=127.0.0.1,$SQL_STANDIN_PORT
 standin=$(mktemp -d)
+# With no sound card, Mono's sound player spins on a thread for each message box's sound; ALSA's
+# null device takes the sounds instead.
+printf 'pcm.!default { type null }\n' > "$standin/asound.conf"
+export ALSA_CONFIG_PATH=$standin/asound.conf
 mono stubs/SqlServerStandIn/bin/Release/net48/SqlServerStandIn.exe -p "$SQL_STANDIN_PORT" -d "$standin/data" -i VelmeNexZennoRia/src/Data/ZennoRia.sql -i VelmeNexZennoRia/src/Data/ZennoRiaMetadata.sql > "$standin/log" 2>&1 &
 standin_pid=$!
 trap 'kill "$standin_pid" 2>/dev/null; wait "$standin_pid" 2>/dev/null; rm -rf "$standin"' EXIT
