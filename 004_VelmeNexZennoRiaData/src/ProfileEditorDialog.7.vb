@@ -385,7 +385,7 @@ Partial Public Class ProfileEditorDialog
 
                             ' save the changes
                             If (dbeFunctions.Save() <> 0) Then
-                                MsgBox("Error saving functino [" & schema & "].[" & name & "].")
+                                MsgBox("Error saving function [" & schema & "].[" & name & "].")
                             End If
                         End Using
                     End If
