@@ -45,7 +45,7 @@ Public Class UserDefinedFunctionProperties
     ''' </summary>
     Private Sub SetCreateHeaderText()
         ' Create Assign Header Text
-        Me.grpProcedure.Text = "CREATE FUNCTION [" & _
+        Me.grpProcedure.Title = "CREATE FUNCTION [" & _
             Me.Textbox1.Text.Trim() & _
             "].[" & Me.txtName.Text.Trim() & "]"
     End Sub

@@ -581,6 +581,7 @@ Public Class ProfileEditorJobTests
         _Driver.SelectNode("Sales", "User-Defined Functions")
         Dialog(Of UserDefinedFunctionProperties)(Sub(dialog)
                                                      ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "fnTotal"
+                                                     Assert.Equal("CREATE FUNCTION [dbo].[fnTotal]", ToolkitDriver.Find(Of VelmeNex.ZennoRia.UI.Windows.Forms.ThemedGroupBox)(dialog, "grpProcedure").Title)
                                                      ToolkitDriver.Find(Of Control)(dialog, "syntaxCode").Text = "() RETURNS int AS BEGIN RETURN 1 END"
                                                  End Sub, Text(Of UserDefinedFunctionProperties)("txtName", ""))
         _Driver.Click("cmdNewFunction")
