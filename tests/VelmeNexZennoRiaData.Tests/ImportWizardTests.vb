@@ -175,10 +175,10 @@ Public Class ImportWizardTests
         Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, salesPk)
         Dim customersPk As Integer = CreateTable(salesPk, "Customers")
         Dim ordersPk As Integer = CreateTable(salesPk, "Orders")
-        Dim customerKey As Integer = AddField(customersPk, "CustomerID", True)
-        AddField(customersPk, "Name", False)
-        AddField(ordersPk, "OrderID", True)
-        Dim orderCustomer As Integer = AddField(ordersPk, "CustomerID", False)
+        Dim customerKey As Integer = ToolkitDriver.CreateField(customersPk, "CustomerID", True)
+        ToolkitDriver.CreateField(customersPk, "Name", False)
+        ToolkitDriver.CreateField(ordersPk, "OrderID", True)
+        Dim orderCustomer As Integer = ToolkitDriver.CreateField(ordersPk, "CustomerID", False)
 
         Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO(), databases As New DBEDatabasesBO()
             indexes.NewRow()
@@ -204,7 +204,7 @@ Public Class ImportWizardTests
             databases.db_dbe_pk = profilePk
             databases.db_name = "Archive"
             Assert.Equal(SaveUndoResult.Success, databases.Save())
-            AddField(CreateTable(databases.db_pk, "OldOrders"), "OrderID", True)
+            ToolkitDriver.CreateField(CreateTable(databases.db_pk, "OldOrders"), "OrderID", True)
         End Using
         Return profilePk
     End Function
@@ -220,19 +220,6 @@ Public Class ImportWizardTests
             Assert.Equal(SaveUndoResult.Success, tables.Save())
         End Using
         Return tablePk
-    End Function
-
-    Private Shared Function AddField(ByVal TablePK As Integer, ByVal Name As String, ByVal PrimaryKey As Boolean) As Integer
-        Using fields As New DBEFieldsBO()
-            fields.NewRow()
-            fields.fld_tbl_pk = TablePK
-            fields.fld_name = Name
-            fields.fld_type = SqlDbType.Int
-            fields.fld_primarykey = PrimaryKey
-            fields.fld_rank = If(PrimaryKey, 1, 2)
-            Assert.Equal(SaveUndoResult.Success, fields.Save())
-            Return fields.fld_pk
-        End Using
     End Function
 
     ''' <summary>

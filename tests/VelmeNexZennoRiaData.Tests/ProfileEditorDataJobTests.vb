@@ -47,9 +47,9 @@ Public Class ProfileEditorDataJobTests
         Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
         Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
         Dim lines As Integer = ToolkitDriver.CreateTable(_DatabasePK, "OrderLines", False)
-        Dim customerID As Integer = ProfileEditorJobTests.CreateField(customers, "CustomerID", True)
-        ProfileEditorJobTests.CreateRelationship(customers, customerID, orders, ProfileEditorJobTests.CreateField(orders, "CustomerID", False))
-        ProfileEditorJobTests.CreateRelationship(orders, ProfileEditorJobTests.CreateField(orders, "OrderID", True), lines, ProfileEditorJobTests.CreateField(lines, "OrderID", False))
+        Dim customerID As Integer = ToolkitDriver.CreateField(customers, "CustomerID", True)
+        ToolkitDriver.CreateRelationship(customers, customerID, orders, ToolkitDriver.CreateField(orders, "CustomerID", False))
+        ToolkitDriver.CreateRelationship(orders, ToolkitDriver.CreateField(orders, "OrderID", True), lines, ToolkitDriver.CreateField(lines, "OrderID", False))
         Dim twoLevels As String() = Nothing
         _Driver.ExpectForm(Of DeploymentPackageProperties)(Sub(dialog)
                                                               ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = ""

@@ -102,39 +102,6 @@ Public Class ProfileEditorJobTests
     End Function
 
     ''' <summary>
-    ''' A saved field of a table; returns its key.
-    ''' </summary>
-    Friend Shared Function CreateField(ByVal TablePK As Integer, ByVal Name As String, ByVal PrimaryKey As Boolean) As Integer
-        Using fields As New DBEFieldsBO()
-            fields.NewRow()
-            fields.fld_tbl_pk = TablePK
-            fields.fld_name = Name
-            fields.fld_type = SqlDbType.Int
-            fields.fld_primarykey = PrimaryKey
-            fields.fld_rank = 1
-            Assert.Equal(SaveUndoResult.Success, fields.Save())
-            Return fields.fld_pk
-        End Using
-    End Function
-
-    ''' <summary>
-    ''' A saved relationship: the foreign key field of one table to the primary key of another;
-    ''' as RelationshipProperties makes it, it belongs to the primary key table.
-    ''' </summary>
-    Friend Shared Sub CreateRelationship(ByVal PrimaryTable As Integer, ByVal PrimaryField As Integer, ByVal ForeignTable As Integer, ByVal ForeignField As Integer)
-        Using relationships As New DBERelationshipsBO()
-            relationships.NewRow()
-            relationships.rl_tbl_pk = PrimaryTable
-            relationships.rl_name = "FK_" & ForeignTable & "_" & PrimaryTable
-            relationships.rl_PrimaryKeyTable = PrimaryTable
-            relationships.rl_PrimaryKeyField = PrimaryField
-            relationships.rl_ForeignKeyTable = ForeignTable
-            relationships.rl_ForeignKeyField = ForeignField
-            Assert.Equal(SaveUndoResult.Success, relationships.Save())
-        End Using
-    End Sub
-
-    ''' <summary>
     ''' Holds Ctrl down while the detail list's menu opens, as the user does for the variants it
     ''' offers then.
     ''' </summary>
@@ -291,7 +258,7 @@ Public Class ProfileEditorJobTests
         Assert.Equal(CInt(DBEObjectType.Table), CInt(Me.History().Last()("dbh_type")))
 
         _Driver.SelectNode("Sales")
-        CreateField(ordersPk, "Old", False)
+        ToolkitDriver.CreateField(ordersPk, "Old", False)
         _Driver.Expect(Sub(dialog) Assert.IsType(Of TableStructure)(dialog).Close())
         Me.DoubleClickRow("dbo.SalesOrders")
         _Driver.SelectRows("dbo.SalesOrders")
@@ -324,7 +291,7 @@ Public Class ProfileEditorJobTests
         Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
         Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
         ToolkitDriver.CreateTable(_DatabasePK, "Notes", False)
-        CreateRelationship(customers, CreateField(customers, "CustomerID", True), orders, CreateField(orders, "CustomerID", False))
+        ToolkitDriver.CreateRelationship(customers, ToolkitDriver.CreateField(customers, "CustomerID", True), orders, ToolkitDriver.CreateField(orders, "CustomerID", False))
         _Driver.SelectNode("Sales")
 
         _Driver.SelectRows("dbo.Orders")
@@ -359,8 +326,8 @@ Public Class ProfileEditorJobTests
         Me.Open()
         Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
         Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
-        Dim customerId As Integer = CreateField(customers, "CustomerID", True)
-        CreateRelationship(customers, customerId, orders, CreateField(orders, "CustomerID", False))
+        Dim customerId As Integer = ToolkitDriver.CreateField(customers, "CustomerID", True)
+        ToolkitDriver.CreateRelationship(customers, customerId, orders, ToolkitDriver.CreateField(orders, "CustomerID", False))
         Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO()
             indexes.NewRow()
             indexes.idx_tbl_pk = customers
@@ -428,7 +395,7 @@ Public Class ProfileEditorJobTests
     <Fact>
     Public Sub IndexesAndViewIndexes()
         Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
-        CreateField(customers, "CustomerID", True)
+        ToolkitDriver.CreateField(customers, "CustomerID", True)
         CreateView("vwCustomers", "SELECT c.CustomerID FROM dbo.Customers c", False)
         Me.Open()
         _Driver.SelectNode("Sales", "Tables", "dbo.Customers", "Indexes")
@@ -459,8 +426,8 @@ Public Class ProfileEditorJobTests
     Public Sub RelationshipsOwnAndInherited()
         Dim customers As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Customers", False)
         Dim orders As Integer = ToolkitDriver.CreateTable(_DatabasePK, "Orders", False)
-        CreateField(customers, "CustomerID", True)
-        Dim foreignField As Integer = CreateField(orders, "CustomerID", False)
+        ToolkitDriver.CreateField(customers, "CustomerID", True)
+        Dim foreignField As Integer = ToolkitDriver.CreateField(orders, "CustomerID", False)
         Me.Open()
         _Driver.SelectNode("Sales", "Tables", "dbo.Customers", "Relationships")
 

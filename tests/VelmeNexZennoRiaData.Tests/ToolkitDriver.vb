@@ -131,6 +131,39 @@ Friend Class ToolkitDriver
         End Using
     End Function
 
+    ''' <summary>
+    ''' A saved field of a table; returns its key.
+    ''' </summary>
+    Public Shared Function CreateField(ByVal TablePK As Integer, ByVal Name As String, ByVal PrimaryKey As Boolean) As Integer
+        Using fields As New DBEFieldsBO()
+            fields.NewRow()
+            fields.fld_tbl_pk = TablePK
+            fields.fld_name = Name
+            fields.fld_type = SqlDbType.Int
+            fields.fld_primarykey = PrimaryKey
+            fields.fld_rank = If(PrimaryKey, 1, 2)
+            Xunit.Assert.Equal(SaveUndoResult.Success, fields.Save())
+            Return fields.fld_pk
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' A saved relationship: the foreign key field of one table to the primary key of another;
+    ''' as RelationshipProperties makes it, it belongs to the primary key table.
+    ''' </summary>
+    Public Shared Sub CreateRelationship(ByVal PrimaryTable As Integer, ByVal PrimaryField As Integer, ByVal ForeignTable As Integer, ByVal ForeignField As Integer)
+        Using relationships As New DBERelationshipsBO()
+            relationships.NewRow()
+            relationships.rl_tbl_pk = PrimaryTable
+            relationships.rl_name = "FK_" & ForeignTable & "_" & PrimaryTable
+            relationships.rl_PrimaryKeyTable = PrimaryTable
+            relationships.rl_PrimaryKeyField = PrimaryField
+            relationships.rl_ForeignKeyTable = ForeignTable
+            relationships.rl_ForeignKeyField = ForeignField
+            Xunit.Assert.Equal(SaveUndoResult.Success, relationships.Save())
+        End Using
+    End Sub
+
 #End Region
 
 #Region " The profile editor "
