@@ -23,9 +23,11 @@ Partial Public Class ProfileEditorDialog
             Exit Sub
         End If
 
-        ' The list item Tag holds the search result key. Only the first selected item is used,
-        ' and result types other than the four below do nothing.
-        If DatabaseProfileSearch.SeekToPrimaryKey(CInt(lstSearchResults.SelectedItems(0).Tag)) Then
+        ' The list shows the search results' rows in their order, and the keys of different
+        ' types overlap, so the row is found by the item's index. Only the first selected item
+        ' is used, and result types other than the four below do nothing.
+        DatabaseProfileSearch.CurrentRowIndex = lstSearchResults.SelectedIndices(0)
+        If DatabaseProfileSearch.CurrentRowIndex = lstSearchResults.SelectedIndices(0) Then
             Select Case DatabaseProfileSearch.search_Type
                 Case ProfileSearchType.StoredProcedure
                     ShowProcedureProperties(DatabaseProfileSearch.search_PrimaryKey)

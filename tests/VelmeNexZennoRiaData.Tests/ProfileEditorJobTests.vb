@@ -128,9 +128,9 @@ Public Class ProfileEditorJobTests
     End Function
 
     ''' <summary>
-    ''' A saved procedure of the database in a category.
+    ''' A saved procedure of the database in a category; returns its key.
     ''' </summary>
-    Private Sub CreateProcedure(ByVal Name As String, ByVal Category As String)
+    Private Function CreateProcedure(ByVal Name As String, ByVal Category As String) As Integer
         Using procedures As New DBEProceduresBO()
             procedures.NewRow()
             procedures.sp_db_pk = _DatabasePK
@@ -139,8 +139,9 @@ Public Class ProfileEditorJobTests
             procedures.sp_Category = Category
             procedures.sp_procedure = "AS SELECT 1"
             Assert.Equal(SaveUndoResult.Success, procedures.Save())
+            Return procedures.sp_pk
         End Using
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Adds an index from the toolbar: saving it with no field is refused, then the first entry
@@ -685,29 +686,44 @@ Public Class ProfileEditorJobTests
 #Region " Search "
 
     ''' <summary>
-    ''' Search finds a procedure by its name and a double-click opens it; with procedures left out
-    ''' of the options it is not found, and the options are kept for the next window.
+    ''' Search finds a procedure and a view by their names, and a double-click opens each row's
+    ''' own, though their keys are the same; with procedures left out of the options the procedure
+    ''' is not found, and the options are kept for the next window.
     ''' </summary>
     <Fact>
     Public Sub SearchFindsOpensAndKeepsItsOptions()
+        ' Keys of different types overlap: procedures and views the search does not find are
+        ' added until both stand at one key, so the next procedure and view share theirs.
+        Dim procedure As Integer = Me.CreateProcedure("Other", "")
+        Dim view As Integer = Me.CreateView("Other", "SELECT 1", False)
+        Do Until procedure = view
+            If procedure < view Then procedure = Me.CreateProcedure("Other", "") Else view = Me.CreateView("Other", "SELECT 1", False)
+        Loop
         Me.CreateProcedure("FindMeOrders", "")
+        Me.CreateView("FindMeView", "SELECT 1", False)
         Me.Open()
         Dim options As ToolStripMenuItem = CType(_Driver.Item("mi_Search_StoredProcedures"), ToolStripMenuItem)
         options.Checked = True
+        CType(_Driver.Item("mi_Search_Views"), ToolStripMenuItem).Checked = True
         _Driver.Click("cmdSearchArea")
         _Driver.Item("txtSearchText").Text = "FindMe"
         _Driver.Click("cmdFind")
         Dim results As ListView = ToolkitDriver.Find(Of ListView)(_Editor, "lstSearchResults")
-        Assert.Equal(1, results.Items.Count)
-        results.Items(0).Selected = True
-        _Driver.ExpectForm(Of StoredProceduresProperties)(Sub(dialog) ToolkitDriver.Find(Of Button)(dialog, "cmdCancel").PerformClick())
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(results, New Object() {EventArgs.Empty})
-        ClientDriver.Wait(300)
-        Assert.Null(_Driver.DialogError)
+        Dim opened As New List(Of String)
+        For Each row As ListViewItem In results.Items
+            row.Selected = True
+            _Driver.Expect(Sub(dialog)
+                               opened.Add(dialog.GetType().Name)
+                               ToolkitDriver.Find(Of Button)(dialog, "cmdCancel").PerformClick()
+                           End Sub)
+            GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(results, New Object() {EventArgs.Empty})
+            ClientDriver.Wait(300)
+        Next
+        Assert.Equal({"StoredProceduresProperties", "ViewProperties"}, opened)
 
         options.Checked = False
         _Driver.Click("cmdFind")
-        Assert.Equal(0, results.Items.Count)
+        Assert.Equal(1, results.Items.Count)
         _Editor.Close()
         Using reopened As New ProfileEditorDialog(_ProfilePK)
             Assert.False(CType(GetType(ProfileEditorDialog).GetProperty("mi_Search_StoredProcedures", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(reopened), ToolStripMenuItem).Checked)
