@@ -561,18 +561,24 @@ Public Class ProfileEditorJobTests
     End Sub
 
     ''' <summary>
-    ''' An assembly chosen by its path shows the details read from the DLL; moving it up keeps the
-    ''' new order as the ranks; an assembly whose DLL is gone shows the missing icon.
+    ''' An assembly chosen by its path shows the details read from the DLL; a new assembly is
+    ''' ranked after the others; moving it up keeps the new order as the ranks; an assembly whose
+    ''' DLL is gone shows the missing icon.
     ''' </summary>
     <Fact>
     Public Sub AssembliesDetailsRankAndMissingFile()
         Dim dll As String = Path.Combine(_Folder, "Sales.Clr.dll")
         File.Copy(GetType(ProfileEditorJobTests).Assembly.Location, dll)
+        Dim saved As Func(Of String()) = Function()
+                                             Using assemblies As New DBEAssembliesBO()
+                                                 assemblies.GetAll(_DatabasePK)
+                                                 Return assemblies.CurrentDataTable.Select("", "as_Rank").Select(Function(r) Path.GetFileName(CStr(r("as_assemblypath"))) & " " & CStr(r("as_Rank"))).ToArray()
+                                             End Using
+                                         End Function
         Using assemblies As New DBEAssembliesBO()
             assemblies.NewRow()
             assemblies.as_db_pk = _DatabasePK
             assemblies.as_assemblypath = Path.Combine(_Folder, "Gone.dll")
-            assemblies.as_Rank = 1
             Assert.Equal(SaveUndoResult.Success, assemblies.Save())
         End Using
         Me.Open()
@@ -585,18 +591,16 @@ Public Class ProfileEditorJobTests
                                           details = ToolkitDriver.Find(Of PropertyGrid)(dialog, "grdProperty").SelectedObject
                                       End Sub)
         _Driver.Click("cmdNewAssembly")
-        Assert.Equal({"Sales.Clr", "Gone"}, Me.Rows())
+        Assert.Equal({"Gone", "Sales.Clr"}, Me.Rows())
+        Assert.Equal({"Gone.dll 1", "Sales.Clr.dll 2"}, saved())
         Assert.Equal(GetType(ProfileEditorJobTests).Assembly.FullName, details.GetType().GetProperty("Name").GetValue(details))
-        Assert.Equal("gear.png", _Driver.List.Items(0).ImageKey)
+        Assert.Equal("gear.png", _Driver.List.Items(1).ImageKey)
 
-        _Driver.SelectRows("Gone")
+        _Driver.SelectRows("Sales.Clr")
         _Driver.Click("cmi_Detail_MoveAssemblyUp")
         _Driver.SelectNode("Sales", "Assemblies")
-        Assert.Equal({"Gone", "Sales.Clr"}, Me.Rows())
-        Using assemblies As New DBEAssembliesBO()
-            assemblies.GetAll(_DatabasePK)
-            Assert.Equal({"Gone.dll", "Sales.Clr.dll"}, assemblies.CurrentDataTable.Select("", "as_Rank").Select(Function(r) Path.GetFileName(CStr(r("as_assemblypath")))).ToArray())
-        End Using
+        Assert.Equal({"Sales.Clr", "Gone"}, Me.Rows())
+        Assert.Equal({"Sales.Clr.dll 1", "Gone.dll 2"}, saved())
     End Sub
 
 #End Region

@@ -498,6 +498,17 @@ Namespace Business
 		End Sub
 
 		''' <summary>
+		''' A new assembly with no rank comes after the others of its database.
+		''' </summary>
+		Private Sub DBEAssembliesBO_BeforeSave(ByVal e As VelmeNex.ZennoRia.Data.BeforeSaveUndoEventArgs) Handles Me.BeforeSave
+			For Each row As DataRow In Me.CurrentDataTable.Select("as_Rank = 0", "", DataViewRowState.Added)
+				Dim command As New SqlCommand("SELECT ISNULL(MAX(as_Rank), 0) + 1 FROM " & TableNameAndSchema & " WHERE as_db_pk = @databasePk")
+				command.Parameters.Add("@databasePk", SqlDbType.Int).Value = row("as_db_pk")
+				row("as_Rank") = CInt(ExecuteScalar(command))
+			Next
+		End Sub
+
+		''' <summary>
 		''' Fills the assemblies of a database, in their deployment order.
 		''' </summary>
 		Public Sub GetAll(ByVal DatabasePK As Int32)
