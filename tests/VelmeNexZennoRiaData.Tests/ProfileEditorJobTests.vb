@@ -128,9 +128,9 @@ Public Class ProfileEditorJobTests
     End Function
 
     ''' <summary>
-    ''' A saved procedure of the database in a category.
+    ''' A saved procedure of the database in a category; returns its key.
     ''' </summary>
-    Private Sub CreateProcedure(ByVal Name As String, ByVal Category As String)
+    Private Function CreateProcedure(ByVal Name As String, ByVal Category As String) As Integer
         Using procedures As New DBEProceduresBO()
             procedures.NewRow()
             procedures.sp_db_pk = _DatabasePK
@@ -139,8 +139,9 @@ Public Class ProfileEditorJobTests
             procedures.sp_Category = Category
             procedures.sp_procedure = "AS SELECT 1"
             Assert.Equal(SaveUndoResult.Success, procedures.Save())
+            Return procedures.sp_pk
         End Using
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Adds an index from the toolbar: saving it with no field is refused, then the first entry
@@ -560,18 +561,24 @@ Public Class ProfileEditorJobTests
     End Sub
 
     ''' <summary>
-    ''' An assembly chosen by its path shows the details read from the DLL; moving it up keeps the
-    ''' new order as the ranks; an assembly whose DLL is gone shows the missing icon.
+    ''' An assembly chosen by its path shows the details read from the DLL; a new assembly is
+    ''' ranked after the others; moving it up keeps the new order as the ranks; an assembly whose
+    ''' DLL is gone shows the missing icon.
     ''' </summary>
     <Fact>
     Public Sub AssembliesDetailsRankAndMissingFile()
         Dim dll As String = Path.Combine(_Folder, "Sales.Clr.dll")
         File.Copy(GetType(ProfileEditorJobTests).Assembly.Location, dll)
+        Dim saved As Func(Of String()) = Function()
+                                             Using assemblies As New DBEAssembliesBO()
+                                                 assemblies.GetAll(_DatabasePK)
+                                                 Return assemblies.CurrentDataTable.Select("", "as_Rank").Select(Function(r) Path.GetFileName(CStr(r("as_assemblypath"))) & " " & CStr(r("as_Rank"))).ToArray()
+                                             End Using
+                                         End Function
         Using assemblies As New DBEAssembliesBO()
             assemblies.NewRow()
             assemblies.as_db_pk = _DatabasePK
             assemblies.as_assemblypath = Path.Combine(_Folder, "Gone.dll")
-            assemblies.as_Rank = 1
             Assert.Equal(SaveUndoResult.Success, assemblies.Save())
         End Using
         Me.Open()
@@ -584,18 +591,16 @@ Public Class ProfileEditorJobTests
                                           details = ToolkitDriver.Find(Of PropertyGrid)(dialog, "grdProperty").SelectedObject
                                       End Sub)
         _Driver.Click("cmdNewAssembly")
-        Assert.Equal({"Sales.Clr", "Gone"}, Me.Rows())
+        Assert.Equal({"Gone", "Sales.Clr"}, Me.Rows())
+        Assert.Equal({"Gone.dll 1", "Sales.Clr.dll 2"}, saved())
         Assert.Equal(GetType(ProfileEditorJobTests).Assembly.FullName, details.GetType().GetProperty("Name").GetValue(details))
-        Assert.Equal("gear.png", _Driver.List.Items(0).ImageKey)
+        Assert.Equal("gear.png", _Driver.List.Items(1).ImageKey)
 
-        _Driver.SelectRows("Gone")
+        _Driver.SelectRows("Sales.Clr")
         _Driver.Click("cmi_Detail_MoveAssemblyUp")
         _Driver.SelectNode("Sales", "Assemblies")
-        Assert.Equal({"Gone", "Sales.Clr"}, Me.Rows())
-        Using assemblies As New DBEAssembliesBO()
-            assemblies.GetAll(_DatabasePK)
-            Assert.Equal({"Gone.dll", "Sales.Clr.dll"}, assemblies.CurrentDataTable.Select("", "as_Rank").Select(Function(r) Path.GetFileName(CStr(r("as_assemblypath")))).ToArray())
-        End Using
+        Assert.Equal({"Sales.Clr", "Gone"}, Me.Rows())
+        Assert.Equal({"Sales.Clr.dll 1", "Gone.dll 2"}, saved())
     End Sub
 
 #End Region
@@ -685,29 +690,44 @@ Public Class ProfileEditorJobTests
 #Region " Search "
 
     ''' <summary>
-    ''' Search finds a procedure by its name and a double-click opens it; with procedures left out
-    ''' of the options it is not found, and the options are kept for the next window.
+    ''' Search finds a procedure and a view by their names, and a double-click opens each row's
+    ''' own, though their keys are the same; with procedures left out of the options the procedure
+    ''' is not found, and the options are kept for the next window.
     ''' </summary>
     <Fact>
     Public Sub SearchFindsOpensAndKeepsItsOptions()
+        ' Keys of different types overlap: procedures and views the search does not find are
+        ' added until both stand at one key, so the next procedure and view share theirs.
+        Dim procedure As Integer = Me.CreateProcedure("Other", "")
+        Dim view As Integer = Me.CreateView("Other", "SELECT 1", False)
+        Do Until procedure = view
+            If procedure < view Then procedure = Me.CreateProcedure("Other", "") Else view = Me.CreateView("Other", "SELECT 1", False)
+        Loop
         Me.CreateProcedure("FindMeOrders", "")
+        Me.CreateView("FindMeView", "SELECT 1", False)
         Me.Open()
         Dim options As ToolStripMenuItem = CType(_Driver.Item("mi_Search_StoredProcedures"), ToolStripMenuItem)
         options.Checked = True
+        CType(_Driver.Item("mi_Search_Views"), ToolStripMenuItem).Checked = True
         _Driver.Click("cmdSearchArea")
         _Driver.Item("txtSearchText").Text = "FindMe"
         _Driver.Click("cmdFind")
         Dim results As ListView = ToolkitDriver.Find(Of ListView)(_Editor, "lstSearchResults")
-        Assert.Equal(1, results.Items.Count)
-        results.Items(0).Selected = True
-        _Driver.ExpectForm(Of StoredProceduresProperties)(Sub(dialog) ToolkitDriver.Find(Of Button)(dialog, "cmdCancel").PerformClick())
-        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(results, New Object() {EventArgs.Empty})
-        ClientDriver.Wait(300)
-        Assert.Null(_Driver.DialogError)
+        Dim opened As New List(Of String)
+        For Each row As ListViewItem In results.Items
+            row.Selected = True
+            _Driver.Expect(Sub(dialog)
+                               opened.Add(dialog.GetType().Name)
+                               ToolkitDriver.Find(Of Button)(dialog, "cmdCancel").PerformClick()
+                           End Sub)
+            GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(results, New Object() {EventArgs.Empty})
+            ClientDriver.Wait(300)
+        Next
+        Assert.Equal({"StoredProceduresProperties", "ViewProperties"}, opened)
 
         options.Checked = False
         _Driver.Click("cmdFind")
-        Assert.Equal(0, results.Items.Count)
+        Assert.Equal(1, results.Items.Count)
         _Editor.Close()
         Using reopened As New ProfileEditorDialog(_ProfilePK)
             Assert.False(CType(GetType(ProfileEditorDialog).GetProperty("mi_Search_StoredProcedures", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(reopened), ToolStripMenuItem).Checked)
