@@ -23,6 +23,9 @@ Namespace UI.Windows.Forms
             MyBase.New()
             Me._Items = New ThemedLinkMenuItemCollection(Me)
             Me.SetStyle(ControlStyles.OptimizedDoubleBuffer Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or ControlStyles.ResizeRedraw, True)
+            ' A click leaves the focus where it was, as on Windows: under Mono a link menu that took it
+            ' from the active MDI child kept that child from being deactivated when another is activated.
+            Me.SetStyle(ControlStyles.Selectable, False)
         End Sub
 
 #Region " Properties "
