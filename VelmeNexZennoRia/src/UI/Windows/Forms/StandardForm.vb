@@ -344,6 +344,17 @@ Namespace UI.Windows.Forms
             MyBase.OnLoad(e)
         End Sub
 
+        ''' <summary>
+        ''' A window of its own is active once shown, as Windows reports it before Shown: Mono
+        ''' raises Activated only when a window manager gives the window the focus.
+        ''' </summary>
+        Protected Overrides Sub OnShown(ByVal e As EventArgs)
+            If Me.TopLevel AndAlso Form.ActiveForm IsNot Me Then
+                Me.OnActivated(EventArgs.Empty)
+            End If
+            MyBase.OnShown(e)
+        End Sub
+
         Private Function GetAllControls(ByVal Parent As Control) As IEnumerable(Of Control)
             Dim found As New List(Of Control)
             For Each child As Control In Parent.Controls
