@@ -179,7 +179,14 @@ Namespace UI.Windows.Forms
                 Me._Populating = False
             End Try
             Me._Populated = True
+            Dim filled As Integer = Me.SelectedIndex
             Me.ShowBoundValue(previous)
+            ' The filling's selection changed quietly: when the value shown keeps it, its change is
+            ' raised now, as when the bound value selects another item.
+            If filled >= 0 AndAlso Me.SelectedIndex = filled AndAlso Not Object.Equals(If(Me.BindingProperty = "Text", CObj(Me.Text), Me.SelectedValue), previous) Then
+                Me.OnSelectedValueChanged(EventArgs.Empty)
+                Me.OnSelectedIndexChanged(EventArgs.Empty)
+            End If
         End Sub
 
 #End Region
