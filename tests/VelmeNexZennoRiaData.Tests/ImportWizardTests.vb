@@ -28,7 +28,8 @@ Public Class ImportWizardTests
     ''' <summary>
     ''' A package made by the toolkit comes back whole into another profile: every database (a
     ''' name taken gets _1), tables, fields, the key index and the relationship on the new keys,
-    ''' and the object name history when asked for; then one database alone, without history.
+    ''' and the object name history when asked for; then one database alone, without history,
+    ''' through the main window's Import into the profile window in front of another.
     ''' A wrong password is refused with the package's message and the wizard stays on step 1.
     ''' </summary>
     <Fact>
@@ -80,17 +81,23 @@ Public Class ImportWizardTests
             Assert.Equal({"Clients", customersPk.ToString(), salesPk.ToString()}, {history.dbh_oldname, history.dbh_typepk.ToString(), history.dbh_typeparentpk.ToString()})
         End Using
 
-        ' One database, without the history: a second copy of Archive, nothing else.
-        Using editor As New ProfileEditorDialog(targetPk)
-            _Driver.Expect(Sub(wizard)
-                               ChoosePackage(wizard, package, "secret")
-                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
-                               ToolkitDriver.Find(Of ComboBox)(wizard, "cboDatabases").SelectedItem = "Archive"
-                               Assert.Equal({"dbo.OldOrders"}, ToolkitDriver.Find(Of ListView)(wizard, "lvTables").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
-                               ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
-                           End Sub)
-            editor.ImportDatabase()
-        End Using
+        ' One database, without the history, through the main window's Import with the source
+        ' profile's window opened first and both chosen in turn from the open windows' links: a
+        ' second copy of Archive, nothing else.
+        _Driver.OpenEditor(sourcePk)
+        _Driver.Expect(ToolkitDriver.OpenProfile(targetPk))
+        _Driver.ClickLink("tlmActions", "OpenProfile")
+        _Driver.ClickLink("tlmOpenProfiles", sourcePk.ToString())
+        _Driver.ClickLink("tlmOpenProfiles", targetPk.ToString())
+        Assert.True(ToolkitDriver.Find(Of UI.Windows.Forms.ThemedLinkMenu)(_Driver.Main, "tlmActions").ItemCollection.Item("ProfileOptions").Visible)
+        _Driver.Expect(Sub(wizard)
+                           ChoosePackage(wizard, package, "secret")
+                           ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                           ToolkitDriver.Find(Of ComboBox)(wizard, "cboDatabases").SelectedItem = "Archive"
+                           Assert.Equal({"dbo.OldOrders"}, ToolkitDriver.Find(Of ListView)(wizard, "lvTables").Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
+                           ToolkitDriver.Find(Of Button)(wizard, "cmdNext").PerformClick()
+                       End Sub)
+        CType(GetType(DatabaseMain).GetProperty("mi_Profile_ImportDatabase", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(_Driver.Main), ToolStripItem).PerformClick()
         Assert.Equal({"Archive", "Archive_1", "Sales", "Sales_1"}, DatabaseNames(targetPk))
         Using tables As New DBETablesBO(), history As New DBEHistoryBO()
             tables.GetAll(DatabaseKey(targetPk, "Archive_1"))

@@ -34,8 +34,8 @@ Public Class ProfileEditorDataJobTests
     ''' <summary>
     ''' With no table in the profile, Add refuses deployment data. A set made from the toolbar (a
     ''' nameless one refused) previews the child tables of its table to the levels chosen; a
-    ''' double-click edits it (its server browsed for, a field to skip existing rows by); the
-    ''' toolbar's Delete deletes it.
+    ''' double-click edits it (its server browsed for, a field to skip existing rows by) and opens
+    ''' it again with its preview and statement; the toolbar's Delete deletes it.
     ''' </summary>
     <Fact>
     Public Sub DeploymentDataChildrenLevelsEditAndDelete()
@@ -99,6 +99,16 @@ Public Class ProfileEditorDataJobTests
             Assert.Equal(DBEDeploymentMergeType.IfExistsUseField, data.dd_mergetype)
             Assert.Equal(customerID, data.dd_fld_IfExistsField)
         End Using
+        ' Opened again on its first table and first level, it shows them as it loads.
+        Dim statement As String = Nothing
+        _Driver.SelectRows("Customer data")
+        _Driver.ExpectForm(Of DeploymentPackageProperties)(Sub(dialog)
+                                                              shown = Preview(dialog)
+                                                              statement = ToolkitDriver.Find(Of VelmeNex.ZennoRia.UI.Windows.Forms.ThemedGroupBox)(dialog, "grpSELECT").Title
+                                                              dialog.DialogResult = DialogResult.Cancel
+                                                          End Sub)
+        _Driver.Click(Nothing)
+        Assert.Equal({"SELECT * FROM Customers WHERE", String.Join("|", oneLevel)}, {statement, String.Join("|", shown)})
 
         _Driver.SelectRows("Customer data")
         _Driver.Answer("Delete Deployment Data", "Yes")

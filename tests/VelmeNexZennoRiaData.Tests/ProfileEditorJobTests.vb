@@ -418,9 +418,10 @@ Public Class ProfileEditorJobTests
     End Sub
 
     ''' <summary>
-    ''' A relationship made from the toolbar joins the key of the table to a field of another; in
-    ''' that other table's list it shows as inherited and can neither be opened nor deleted there,
-    ''' while in its own table's list the Delete key deletes it.
+    ''' A relationship made from the toolbar joins the key of the table to a field of another and,
+    ''' opened for edit, keeps that field when saved; in that other table's list it shows as
+    ''' inherited and can neither be opened nor deleted there, while in its own table's list the
+    ''' Delete key deletes it.
     ''' </summary>
     <Fact>
     Public Sub RelationshipsOwnAndInherited()
@@ -439,6 +440,12 @@ Public Class ProfileEditorJobTests
                                           End Sub)
         _Driver.Click("cmdNewRelationship")
         Assert.Equal({"FK_Orders_Customers"}, Me.Rows())
+        Dialog(Of RelationshipProperties)(Text(Of RelationshipProperties)("txtDescription", "Orders of a customer"))
+        Me.DoubleClickRow("FK_Orders_Customers")
+        Using relationships As New DBERelationshipsBO()
+            relationships.FillByParentPrimaryKey(customers)
+            Assert.Equal({"Orders of a customer", foreignField.ToString()}, {relationships.rl_desc, relationships.rl_ForeignKeyField.ToString()})
+        End Using
 
         _Driver.SelectNode("Sales", "Tables", "dbo.Orders", "Relationships")
         Assert.Equal({"FK_Orders_Customers"}, Me.Rows())

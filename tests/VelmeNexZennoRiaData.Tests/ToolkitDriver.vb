@@ -54,6 +54,19 @@ Friend Class ToolkitDriver
         End Get
     End Property
 
+    ''' <summary>
+    ''' Clicks the item with this key of one of the main window's link menus, with the mouse
+    ''' messages a click sends.
+    ''' </summary>
+    Public Sub ClickLink(ByVal MenuName As String, ByVal Key As String)
+        Dim menu As VelmeNex.ZennoRia.UI.Windows.Forms.ThemedLinkMenu = Find(Of VelmeNex.ZennoRia.UI.Windows.Forms.ThemedLinkMenu)(Me.Main, MenuName)
+        Dim bounds = menu.ItemCollection.Item(Key).Bounds
+        For Each mouse As Integer In {&H201, &H202}
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(menu, New Object() {Message.Create(menu.Handle, mouse, New IntPtr(1), New IntPtr((bounds.Top + 5) << 16 Or (bounds.Left + 30)))})
+        Next
+        ClientDriver.Wait(300)
+    End Sub
+
 #End Region
 
 #Region " Dialogs "
