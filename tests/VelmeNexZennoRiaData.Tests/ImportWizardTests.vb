@@ -28,7 +28,8 @@ Public Class ImportWizardTests
     ''' <summary>
     ''' A package made by the toolkit comes back whole into another profile: every database (a
     ''' name taken gets _1), tables, fields, the key index and the relationship on the new keys,
-    ''' and the object name history when asked for; then one database alone, without history.
+    ''' the procedure, and the object name history when asked for; then one database alone,
+    ''' without history.
     ''' A wrong password is refused with the package's message and the wizard stays on step 1.
     ''' </summary>
     <Fact>
@@ -54,7 +55,7 @@ Public Class ImportWizardTests
 
         Assert.Equal({"Archive", "Sales", "Sales_1"}, DatabaseNames(targetPk))
         Dim salesPk As Integer = DatabaseKey(targetPk, "Sales_1")
-        Using tables As New DBETablesBO(), fields As New DBEFieldsBO(), fileGroups As New DBEFileGroupsBO(), indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO()
+        Using tables As New DBETablesBO(), fields As New DBEFieldsBO(), fileGroups As New DBEFileGroupsBO(), indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO(), procedures As New DBEProceduresBO()
             tables.GetAll(salesPk)
             Assert.Equal({"Customers", "Orders"}, tables.CurrentDataTable.Select("", "tbl_name").Select(Function(r) CStr(r("tbl_name"))).ToArray())
             Assert.True(tables.MoveByTableNameAndSchema(salesPk, "Customers", "dbo"))
@@ -78,6 +79,8 @@ Public Class ImportWizardTests
             history.GetAll(targetPk)
             Assert.Equal(1, history.Count)
             Assert.Equal({"Clients", customersPk.ToString(), salesPk.ToString()}, {history.dbh_oldname, history.dbh_typepk.ToString(), history.dbh_typeparentpk.ToString()})
+            procedures.FillByParentPrimaryKey(salesPk)
+            Assert.Equal({"GetCustomers", "AS" & vbCrLf & "SELECT Name FROM dbo.Customers"}, {procedures.sp_name, procedures.sp_procedure})
         End Using
 
         ' One database, without the history: a second copy of Archive, nothing else.
@@ -166,9 +169,9 @@ Public Class ImportWizardTests
     End Sub
 
     ''' <summary>
-    ''' A profile of two databases: Sales with Customers (key CustomerID, its key index) and
-    ''' Orders (CustomerID related to the customer), and Archive with one table; Customers was
-    ''' once named Clients.
+    ''' A profile of two databases: Sales with Customers (key CustomerID, its key index),
+    ''' Orders (CustomerID related to the customer) and a procedure, and Archive with one table;
+    ''' Customers was once named Clients.
     ''' </summary>
     Private Function CreateSourceProfile() As Integer
         Dim salesPk As Integer
@@ -180,7 +183,7 @@ Public Class ImportWizardTests
         ToolkitDriver.CreateField(ordersPk, "OrderID", True)
         Dim orderCustomer As Integer = ToolkitDriver.CreateField(ordersPk, "CustomerID", False)
 
-        Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO(), databases As New DBEDatabasesBO()
+        Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO(), databases As New DBEDatabasesBO(), procedures As New DBEProceduresBO()
             indexes.NewRow()
             indexes.idx_tbl_pk = customersPk
             indexes.idx_name = "PK_Customers"
@@ -200,6 +203,11 @@ Public Class ImportWizardTests
             relationships.rl_ForeignKeyField = orderCustomer
             Assert.Equal(SaveUndoResult.Success, relationships.Save())
             history.CreateHistoryEntry("Clients", DBEObjectType.Table, profilePk, customersPk, salesPk, DBEHistoryType.ModifyObject, True)
+            procedures.NewRow()
+            procedures.sp_db_pk = salesPk
+            procedures.sp_name = "GetCustomers"
+            procedures.sp_procedure = "AS" & vbCrLf & "SELECT Name FROM dbo.Customers"
+            Assert.Equal(SaveUndoResult.Success, procedures.Save())
             databases.NewRow()
             databases.db_dbe_pk = profilePk
             databases.db_name = "Archive"
