@@ -61,7 +61,7 @@ Namespace UI.Windows.Forms
 
         Private Sub Button_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
             Dim button As RadioButton = CType(sender, RadioButton)
-            If button.Checked AndAlso button.MyValue <> Me._Value Then
+            If button.Checked AndAlso button.MyValueInitialized AndAlso button.MyValue <> Me._Value Then
                 Me._Value = button.MyValue
                 RaiseEvent ValueChanged(Me, EventArgs.Empty)
             End If
