@@ -546,6 +546,74 @@ Public Class ImportWizardTests
     End Sub
 
     ''' <summary>
+    ''' The deployment data wizard run with the data type it offers lists the source database's
+    ''' message projects; its two data sets read the chosen project's rows from that live source,
+    ''' so Deploy to Server (the package built first) deploys them to the destination database.
+    ''' </summary>
+    <Fact>
+    Public Sub DeploymentDataWizardMessagingDataSetsDeployToTheServer()
+        PlaceFrameworkPackages()
+        Dim source As String = "MessagingSource" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim destination As String = "Messaging" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        ExecuteOnStandIn("CREATE DATABASE [" & source & "]", "USE [" & source & "]", _
+            "CREATE TABLE MessageProjects (prj_pk int IDENTITY(1,1) NOT NULL PRIMARY KEY, prj_title nvarchar(255) NOT NULL, prj_type int NOT NULL)", _
+            "CREATE TABLE MessageLanguages (lng_pk int IDENTITY(1,1) NOT NULL PRIMARY KEY, lng_prj_pk int NOT NULL, lng_codepage int NOT NULL, lng_isolanguage varchar(3) NULL)", _
+            "CREATE TABLE MessageItems (msg_pk int IDENTITY(1,1) NOT NULL PRIMARY KEY, msg_prj_pk int NOT NULL, msg_type int NOT NULL, msg_key nvarchar(255) NOT NULL, msg_language int NOT NULL)", _
+            "INSERT INTO MessageProjects (prj_title, prj_type) VALUES ('Shop', 2); INSERT INTO MessageProjects (prj_title, prj_type) VALUES ('Common', 1)", _
+            "INSERT INTO MessageLanguages (lng_prj_pk, lng_codepage, lng_isolanguage) VALUES (1, 1031, 'deu')", _
+            "INSERT INTO MessageItems (msg_prj_pk, msg_type, msg_key, msg_language) VALUES (1, 2, 'Shop_Hello', 1031); INSERT INTO MessageItems (msg_prj_pk, msg_type, msg_key, msg_language) VALUES (2, 2, 'Common_Yes', 1033)")
+        Dim databasePk As Integer
+        Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
+        Dim wizard As Form = Nothing
+        Using databases As New DBEDatabasesBO()
+            databases.FillByPrimaryKey(databasePk)
+            databases.db_name = destination
+            Assert.Equal(SaveUndoResult.Success, databases.Save())
+        End Using
+
+        Using editor As New ProfileEditorDialog(profilePk)
+            _Driver.ExpectForm(Of Form)(Sub(dialog)
+                                            wizard = dialog
+                                            ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                                            ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                                            ToolkitDriver.Find(Of Control)(dialog, "cboSourceDatabase").Text = source
+                                            ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                                            ToolkitDriver.Find(Of UI.Windows.Forms.ComboBox)(dialog, "cboDestinationDB").SelectedValue = databasePk
+                                            ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                                            Dim list As ListView = ToolkitDriver.Find(Of ListView)(dialog, "lstProjects")
+                                            Assert.Equal({"Common", "Shop"}, list.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
+                                            list.Items(1).Checked = True
+                                            ClientDriver.FindButton(dialog, "Finish").PerformClick()
+                                        End Sub)
+            _Driver.Expect(Sub(import) AddHandler import.FormClosed, Sub() wizard.BeginInvoke(New Action(AddressOf wizard.Close)))
+            GetType(ProfileEditorDialog).GetProperty("cmdPackageWizard", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(editor).PerformClick()
+        End Using
+        Assert.Null(_Driver.DialogError)
+        Using data As New DBEDeploymentDataBO()
+            data.GetAll(profilePk)
+            Dim live As Integer = DBEDeploymentDataImportType.FromLiveSQLServer
+            Assert.Equal({live, live}, data.CurrentDataTable.Select().Select(Function(r) CInt(r("dd_type"))).ToArray())
+        End Using
+
+        BuildPackage(profilePk)
+        Using editor As New ProfileEditorDialog(profilePk)
+            _Driver.Expect(ClientDriver.Press("No"))
+            _Driver.Expect(Sub(dialog)
+                               Dim deploy As Button = ToolkitDriver.Find(Of Button)(dialog, "cmdDeploy")
+                               ToolkitDriver.Find(Of TextBox)(dialog, "txtServer").Text = "127.0.0.1," & Environment.GetEnvironmentVariable("SQL_STANDIN_PORT")
+                               ToolkitDriver.Find(Of TextBox)(dialog, "txtUserName").Text = "sa"
+                               ToolkitDriver.Find(Of TextBox)(dialog, "txtPassword").Text = "standin"
+                               deploy.PerformClick()
+                               PackageAndDeployTests.WaitFor(Function() deploy.Enabled, "The deployment did not end.")
+                               ToolkitDriver.Find(Of Button)(dialog, "cmdClose").PerformClick()
+                           End Sub)
+            ToolkitDriver.Find(Of ToolStrip)(editor, "tsProfile").Items("cmdDeployToServer").PerformClick()
+        End Using
+        Assert.Equal({"Shop_Hello"}, PackageAndDeployTests.Values(destination, "SELECT msg_key FROM dbo.MessageItems").ToArray())
+        Assert.Equal({"deu"}, PackageAndDeployTests.Values(destination, "SELECT lng_isolanguage FROM dbo.MessageLanguages").ToArray())
+    End Sub
+
+    ''' <summary>
     ''' A database on the stand-in with the security projects Alpha, Beta and Gamma; their keys.
     ''' </summary>
     Private Shared Function CreateSecuritySource(ByVal Name As String) As Integer()

@@ -295,7 +295,7 @@ Public Class PackageAndDeployTests
 
     Private Shared ReadOnly Server As String = "127.0.0.1," & If(Environment.GetEnvironmentVariable("SQL_STANDIN_PORT"), "14330")
 
-    Private Shared Sub WaitFor(ByVal Condition As Func(Of Boolean), ByVal What As String)
+    Friend Shared Sub WaitFor(ByVal Condition As Func(Of Boolean), ByVal What As String)
         Dim Started As Date = Date.Now
         Do Until Condition()
             Assert.True(Date.Now - Started < TimeSpan.FromMinutes(2), What)
@@ -306,7 +306,7 @@ Public Class PackageAndDeployTests
     ''' <summary>
     ''' The first column of a query's rows on a database of the stand-in.
     ''' </summary>
-    Private Shared Function Values(ByVal Database As String, ByVal Sql As String) As List(Of String)
+    Friend Shared Function Values(ByVal Database As String, ByVal Sql As String) As List(Of String)
         Dim Result As New List(Of String)
         Using Connection As New SqlConnection("Data Source=" & Server & ";Initial Catalog=" & Database & ";User ID=sa;Password=standin;Pooling=False")
             Connection.Open()

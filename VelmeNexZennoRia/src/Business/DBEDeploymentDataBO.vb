@@ -647,6 +647,7 @@ Namespace Business
 #Region "Custom Methods"
 
 		Private Sub DBEDeploymentDataBO_SetDefaultValues() Handles Me.SetDefaultValues
+			Me.dd_type = VelmeNex.ZennoRia.DBEngine.SQL.DBEDeploymentDataImportType.FromLiveSQLServer
 			Me.dd_windowsauth = True
 			Me.dd_created = DateTime.Now
 		End Sub
