@@ -28,8 +28,8 @@ Public Class ImportWizardTests
     ''' <summary>
     ''' A package made by the toolkit comes back whole into another profile: every database (a
     ''' name taken gets _1), tables, fields, the key index and the relationship on the new keys,
-    ''' and the object name history when asked for; then one database alone, without history,
-    ''' through the main window's Import into the profile window in front of another.
+    ''' the procedure, and the object name history when asked for; then one database alone,
+    ''' without history, through the main window's Import into the profile window in front of another.
     ''' A wrong password is refused with the package's message and the wizard stays on step 1.
     ''' </summary>
     <Fact>
@@ -55,7 +55,7 @@ Public Class ImportWizardTests
 
         Assert.Equal({"Archive", "Sales", "Sales_1"}, DatabaseNames(targetPk))
         Dim salesPk As Integer = DatabaseKey(targetPk, "Sales_1")
-        Using tables As New DBETablesBO(), fields As New DBEFieldsBO(), fileGroups As New DBEFileGroupsBO(), indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO()
+        Using tables As New DBETablesBO(), fields As New DBEFieldsBO(), fileGroups As New DBEFileGroupsBO(), indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO(), procedures As New DBEProceduresBO()
             tables.GetAll(salesPk)
             Assert.Equal({"Customers", "Orders"}, tables.CurrentDataTable.Select("", "tbl_name").Select(Function(r) CStr(r("tbl_name"))).ToArray())
             Assert.True(tables.MoveByTableNameAndSchema(salesPk, "Customers", "dbo"))
@@ -79,6 +79,8 @@ Public Class ImportWizardTests
             history.GetAll(targetPk)
             Assert.Equal(1, history.Count)
             Assert.Equal({"Clients", customersPk.ToString(), salesPk.ToString()}, {history.dbh_oldname, history.dbh_typepk.ToString(), history.dbh_typeparentpk.ToString()})
+            procedures.FillByParentPrimaryKey(salesPk)
+            Assert.Equal({"GetCustomers", "AS" & vbCrLf & "SELECT Name FROM dbo.Customers"}, {procedures.sp_name, procedures.sp_procedure})
         End Using
 
         ' One database, without the history, through the main window's Import with the source
@@ -173,9 +175,9 @@ Public Class ImportWizardTests
     End Sub
 
     ''' <summary>
-    ''' A profile of two databases: Sales with Customers (key CustomerID, its key index) and
-    ''' Orders (CustomerID related to the customer), and Archive with one table; Customers was
-    ''' once named Clients.
+    ''' A profile of two databases: Sales with Customers (key CustomerID, its key index),
+    ''' Orders (CustomerID related to the customer) and a procedure, and Archive with one table;
+    ''' Customers was once named Clients.
     ''' </summary>
     Private Function CreateSourceProfile() As Integer
         Dim salesPk As Integer
@@ -187,7 +189,7 @@ Public Class ImportWizardTests
         ToolkitDriver.CreateField(ordersPk, "OrderID", True)
         Dim orderCustomer As Integer = ToolkitDriver.CreateField(ordersPk, "CustomerID", False)
 
-        Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO(), databases As New DBEDatabasesBO()
+        Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO(), databases As New DBEDatabasesBO(), procedures As New DBEProceduresBO()
             indexes.NewRow()
             indexes.idx_tbl_pk = customersPk
             indexes.idx_name = "PK_Customers"
@@ -207,6 +209,11 @@ Public Class ImportWizardTests
             relationships.rl_ForeignKeyField = orderCustomer
             Assert.Equal(SaveUndoResult.Success, relationships.Save())
             history.CreateHistoryEntry("Clients", DBEObjectType.Table, profilePk, customersPk, salesPk, DBEHistoryType.ModifyObject, True)
+            procedures.NewRow()
+            procedures.sp_db_pk = salesPk
+            procedures.sp_name = "GetCustomers"
+            procedures.sp_procedure = "AS" & vbCrLf & "SELECT Name FROM dbo.Customers"
+            Assert.Equal(SaveUndoResult.Success, procedures.Save())
             databases.NewRow()
             databases.db_dbe_pk = profilePk
             databases.db_name = "Archive"
@@ -542,6 +549,74 @@ Public Class ImportWizardTests
                 GetType(ProfileEditorDialog).GetMethod("ShowDeploymentPackageProperties", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(editor, New Object() {CInt(rows(1)("dd_pk"))})
             End Using
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' The deployment data wizard run with the data type it offers lists the source database's
+    ''' message projects; its two data sets read the chosen project's rows from that live source,
+    ''' so Deploy to Server (the package built first) deploys them to the destination database.
+    ''' </summary>
+    <Fact>
+    Public Sub DeploymentDataWizardMessagingDataSetsDeployToTheServer()
+        PlaceFrameworkPackages()
+        Dim source As String = "MessagingSource" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim destination As String = "Messaging" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        ExecuteOnStandIn("CREATE DATABASE [" & source & "]", "USE [" & source & "]", _
+            "CREATE TABLE MessageProjects (prj_pk int IDENTITY(1,1) NOT NULL PRIMARY KEY, prj_title nvarchar(255) NOT NULL, prj_type int NOT NULL)", _
+            "CREATE TABLE MessageLanguages (lng_pk int IDENTITY(1,1) NOT NULL PRIMARY KEY, lng_prj_pk int NOT NULL, lng_codepage int NOT NULL, lng_isolanguage varchar(3) NULL)", _
+            "CREATE TABLE MessageItems (msg_pk int IDENTITY(1,1) NOT NULL PRIMARY KEY, msg_prj_pk int NOT NULL, msg_type int NOT NULL, msg_key nvarchar(255) NOT NULL, msg_language int NOT NULL)", _
+            "INSERT INTO MessageProjects (prj_title, prj_type) VALUES ('Shop', 2); INSERT INTO MessageProjects (prj_title, prj_type) VALUES ('Common', 1)", _
+            "INSERT INTO MessageLanguages (lng_prj_pk, lng_codepage, lng_isolanguage) VALUES (1, 1031, 'deu')", _
+            "INSERT INTO MessageItems (msg_prj_pk, msg_type, msg_key, msg_language) VALUES (1, 2, 'Shop_Hello', 1031); INSERT INTO MessageItems (msg_prj_pk, msg_type, msg_key, msg_language) VALUES (2, 2, 'Common_Yes', 1033)")
+        Dim databasePk As Integer
+        Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
+        Dim wizard As Form = Nothing
+        Using databases As New DBEDatabasesBO()
+            databases.FillByPrimaryKey(databasePk)
+            databases.db_name = destination
+            Assert.Equal(SaveUndoResult.Success, databases.Save())
+        End Using
+
+        Using editor As New ProfileEditorDialog(profilePk)
+            _Driver.ExpectForm(Of Form)(Sub(dialog)
+                                            wizard = dialog
+                                            ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                                            ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                                            ToolkitDriver.Find(Of Control)(dialog, "cboSourceDatabase").Text = source
+                                            ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                                            ToolkitDriver.Find(Of UI.Windows.Forms.ComboBox)(dialog, "cboDestinationDB").SelectedValue = databasePk
+                                            ClientDriver.FindButton(dialog, "Next >").PerformClick()
+                                            Dim list As ListView = ToolkitDriver.Find(Of ListView)(dialog, "lstProjects")
+                                            Assert.Equal({"Common", "Shop"}, list.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
+                                            list.Items(1).Checked = True
+                                            ClientDriver.FindButton(dialog, "Finish").PerformClick()
+                                        End Sub)
+            _Driver.Expect(Sub(import) AddHandler import.FormClosed, Sub() wizard.BeginInvoke(New Action(AddressOf wizard.Close)))
+            GetType(ProfileEditorDialog).GetProperty("cmdPackageWizard", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(editor).PerformClick()
+        End Using
+        Assert.Null(_Driver.DialogError)
+        Using data As New DBEDeploymentDataBO()
+            data.GetAll(profilePk)
+            Dim live As Integer = DBEDeploymentDataImportType.FromLiveSQLServer
+            Assert.Equal({live, live}, data.CurrentDataTable.Select().Select(Function(r) CInt(r("dd_type"))).ToArray())
+        End Using
+
+        BuildPackage(profilePk)
+        Using editor As New ProfileEditorDialog(profilePk)
+            _Driver.Expect(ClientDriver.Press("No"))
+            _Driver.Expect(Sub(dialog)
+                               Dim deploy As Button = ToolkitDriver.Find(Of Button)(dialog, "cmdDeploy")
+                               ToolkitDriver.Find(Of TextBox)(dialog, "txtServer").Text = "127.0.0.1," & Environment.GetEnvironmentVariable("SQL_STANDIN_PORT")
+                               ToolkitDriver.Find(Of TextBox)(dialog, "txtUserName").Text = "sa"
+                               ToolkitDriver.Find(Of TextBox)(dialog, "txtPassword").Text = "standin"
+                               deploy.PerformClick()
+                               PackageAndDeployTests.WaitFor(Function() deploy.Enabled, "The deployment did not end.")
+                               ToolkitDriver.Find(Of Button)(dialog, "cmdClose").PerformClick()
+                           End Sub)
+            ToolkitDriver.Find(Of ToolStrip)(editor, "tsProfile").Items("cmdDeployToServer").PerformClick()
+        End Using
+        Assert.Equal({"Shop_Hello"}, PackageAndDeployTests.Values(destination, "SELECT msg_key FROM dbo.MessageItems").ToArray())
+        Assert.Equal({"deu"}, PackageAndDeployTests.Values(destination, "SELECT lng_isolanguage FROM dbo.MessageLanguages").ToArray())
     End Sub
 
     ''' <summary>
