@@ -50,6 +50,8 @@ Public Class ProfileOpen
     If DbeProfile.SeekToPrimaryKey(CInt(tvProfiles.SelectedNode.Tag)) Then
       If DbeProfile.DeleteCurrentRow(False) > 0 Then
         LoadTreeView()
+        _ReturnValue = 0
+        SetButtons()
       End If
     End If
   End Sub
@@ -92,9 +94,10 @@ Public Class ProfileOpen
     Dim CurrentCategory As String = ""
     tvProfiles.BeginUpdate()
     tvProfiles.SuspendLayout()
-    ' Clearing the nodes drops the current selection, so callers that need it restored must
-    ' reselect afterwards.
+    ' Clearing the nodes drops the current selection (Mono's tree view keeps it unless told), so
+    ' callers that need it restored must reselect afterwards.
     tvProfiles.Nodes.Clear()
+    tvProfiles.SelectedNode = Nothing
 
     If DbeProfile.MoveFirst() Then
       Do

@@ -604,8 +604,8 @@ Public Class ProfileEditorJobTests
 
     ''' <summary>
     ''' The profile list groups the profiles by category; Delete takes one away after the
-    ''' confirmation (No keeps it); the editor's Profile button edits the opened profile and its
-    ''' title follows.
+    ''' confirmation (No keeps it) and leaves nothing chosen; the editor's Profile button edits the
+    ''' opened profile and its title follows.
     ''' </summary>
     <Fact>
     Public Sub ProfilesListDeleteAndProperties()
@@ -620,6 +620,7 @@ Public Class ProfileEditorJobTests
             End Using
         Next
         Dim grouped As String() = Nothing
+        Dim afterDelete As Boolean() = Nothing
         _Driver.ExpectForm(Of ProfileOpen)(Sub(dialog)
                                    Dim tree As TreeView = ToolkitDriver.Find(Of TreeView)(dialog, "tvProfiles")
                                    Dim group As TreeNode = tree.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = category)
@@ -629,12 +630,15 @@ Public Class ProfileEditorJobTests
                                    ToolkitDriver.Find(Of Button)(dialog, "cmdDelete").PerformClick()
                                    _Driver.Answer("Delete Data Profile?", "Yes")
                                    ToolkitDriver.Find(Of Button)(dialog, "cmdDelete").PerformClick()
+                                   afterDelete = {"cmdOpen", "cmdDelete", "cmdEdit"}.Select(Function(n) ToolkitDriver.Find(Of Button)(dialog, n).Enabled).Concat({dialog.ReturnValue <> 0}).ToArray()
                                    ToolkitDriver.OpenProfile(_ProfilePK)(dialog)
                                End Sub)
         _Driver.Start(ToolkitDriver.Initialize()(0))
         _Editor = _Driver.Editor
         Assert.Null(_Driver.DialogError)
         Assert.Equal({_ProfilePK.ToString(), other.ToString()}.OrderBy(Function(k) k), grouped.OrderBy(Function(k) k))
+        ' Nothing is chosen after a Delete: Open, Delete and Properties... are off, no key returned.
+        Assert.Equal({False, False, False, False}, afterDelete)
         Using profile As New DBEProfileBO()
             profile.FillByPrimaryKey(other)
             Assert.Equal(0, profile.Count)
