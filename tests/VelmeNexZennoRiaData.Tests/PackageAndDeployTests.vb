@@ -239,8 +239,9 @@ Public Class PackageAndDeployTests
 
     ''' <summary>
     ''' Package checks the history first: a deleted database whose name a database of the profile
-    ''' has again is an error, a deleted table name still in use in its database a warning; either
-    ''' shows Halt Build, which ends the build before a package is written.
+    ''' has again is an error, a deleted table name still in use in its database a warning (recorded
+    ''' bare or as "schema.name"); either shows Halt Build, which ends the build before a package is
+    ''' written.
     ''' </summary>
     <Fact>
     Public Sub ValidationHaltsTheBuildOnDeletedNamesStillInUse()
@@ -251,13 +252,15 @@ Public Class PackageAndDeployTests
         Using History As New DBEHistoryBO()
             History.CreateHistoryEntry("Sales", DBEObjectType.Database, ProfilePK, DatabasePK + 1000, ProfilePK, DBEHistoryType.Delete, True)
             History.CreateHistoryEntry("Orders", DBEObjectType.Table, ProfilePK, 0, DatabasePK, DBEHistoryType.Delete, True)
+            History.CreateHistoryEntry("dbo.Orders", DBEObjectType.Table, ProfilePK, 0, DatabasePK, DBEHistoryType.Delete, True)
             History.CreateHistoryEntry("Invoices", DBEObjectType.Table, ProfilePK, 0, DatabasePK, DBEHistoryType.Delete, True)
         End Using
         ClickToolbar(ProfilePK, "cmdPackageForInstall", FinishValidation())
 
         Assert.Contains("Database [Sales] exists as a deletion in the object history and a profile database.  The deletion overrides the creation of a database.", _ValidationLog)
         Assert.Contains("Table [Orders] exists as a deletion in the object history and belongs to active database [Sales].", _ValidationLog)
-        Assert.Contains("Verification completed: 1 errors, 1 warnings", _ValidationLog)
+        Assert.Contains("Table [dbo.Orders] exists as a deletion in the object history and belongs to active database [Sales].", _ValidationLog)
+        Assert.Contains("Verification completed: 1 errors, 2 warnings", _ValidationLog)
         Assert.False(File.Exists(Path.Combine(_Folder, "build.pkg")))
     End Sub
 

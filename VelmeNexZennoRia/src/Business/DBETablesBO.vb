@@ -745,10 +745,10 @@ Namespace Business
 		End Function
 
 		''' <summary>
-		''' True when the database has a table with the name (any schema, any case).
+		''' True when the database has a table with the name, bare (any schema) or "schema.name" (any case).
 		''' </summary>
 		Public Function HasTable(ByVal DatabasePK As Integer, ByVal TableName As String) As Boolean
-			Dim command As New SqlCommand("SELECT COUNT(*) FROM " & TableNameAndSchema & " WHERE tbl_db_pk = @databasePk AND UPPER(tbl_name) = UPPER(@name)")
+			Dim command As New SqlCommand("SELECT COUNT(*) FROM " & TableNameAndSchema & " WHERE tbl_db_pk = @databasePk AND (UPPER(tbl_name) = UPPER(@name) OR UPPER(tbl_schema + '.' + tbl_name) = UPPER(@name))")
 			command.Parameters.Add("@databasePk", SqlDbType.Int).Value = DatabasePK
 			command.Parameters.Add("@name", SqlDbType.NVarChar, 128).Value = TableName
 			Return CInt(ExecuteScalar(command)) > 0
