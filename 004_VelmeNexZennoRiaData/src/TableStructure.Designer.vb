@@ -228,7 +228,7 @@ Partial Class TableStructure
         'nudPrecision
         '
         Me.nudPrecision.Location = New System.Drawing.Point(86, 100)
-        Me.nudPrecision.Maximum = New Decimal(New Integer() {38, 0, 0, 0})
+        Me.nudPrecision.Maximum = New Decimal(New Integer() {53, 0, 0, 0})
         Me.nudPrecision.Minimum = New Decimal(New Integer() {0, 0, 0, 0})
         Me.nudPrecision.Name = "nudPrecision"
         Me.nudPrecision.Size = New System.Drawing.Size(90, 20)

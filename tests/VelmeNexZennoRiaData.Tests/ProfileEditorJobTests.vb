@@ -216,8 +216,9 @@ Public Class ProfileEditorJobTests
     ''' <summary>
     ''' A table made from the tree menu (a nameless one refused) gets the default file group and
     ''' the insert procedure's default name; the detail menu's Table Properties renames it (history
-    ''' "schema.name", table version up); a double-click opens its structure, and with Ctrl held
-    ''' the detail menu changes the structure without object history.
+    ''' "schema.name", table version up); a double-click opens its structure, where a new Float
+    ''' field gets its default precision 53, and with Ctrl held the detail menu changes the structure
+    ''' without object history.
     ''' </summary>
     <Fact>
     Public Sub TablesPropertiesAndStructure()
@@ -259,8 +260,16 @@ Public Class ProfileEditorJobTests
 
         _Driver.SelectNode("Sales")
         ToolkitDriver.CreateField(ordersPk, "Old", False)
-        _Driver.Expect(Sub(dialog) Assert.IsType(Of TableStructure)(dialog).Close())
+        Dialog(Of TableStructure)(Sub(dialog)
+                                      ToolkitDriver.Find(Of Button)(dialog, "cmdNewField").PerformClick()
+                                      ToolkitDriver.Find(Of ComboBox)(dialog, "cboType").SelectedItem = "Float"
+                                  End Sub)
         Me.DoubleClickRow("dbo.SalesOrders")
+        Using fields As New DBEFieldsBO()
+            fields.GetAll(ordersPk)
+            Assert.True(fields.Seek("fld_type = " & CInt(SqlDbType.Float)), "Float field")
+            Assert.Equal(53, fields.fld_precision)
+        End Using
         _Driver.SelectRows("dbo.SalesOrders")
         Me.OpenDetailMenuWithCtrl()
         Assert.True(_Driver.Item("cmi_Detail_ModifyTable_NoHistory").Available AndAlso Not _Driver.Item("cmi_Detail_ModifyTable").Available, "ctrl menu")
@@ -274,7 +283,7 @@ Public Class ProfileEditorJobTests
         _Driver.Click("cmi_Detail_ModifyTable_NoHistory")
         Using fields As New DBEFieldsBO()
             fields.GetAll(ordersPk)
-            Assert.Equal(0, fields.Count)
+            Assert.Equal(1, fields.Count)
         End Using
         Assert.Equal(historyBefore, Me.History().Length)
         Assert.False(DBEHistoryBO.IgnoreHistoryRecordCreation)
