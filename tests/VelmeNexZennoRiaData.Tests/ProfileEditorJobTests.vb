@@ -217,8 +217,9 @@ Public Class ProfileEditorJobTests
     ''' <summary>
     ''' A table made from the tree menu (a nameless one refused) gets the default file group and
     ''' the insert procedure's default name; the detail menu's Table Properties renames it (history
-    ''' "schema.name", table version up); a double-click opens its structure, and with Ctrl held
-    ''' the detail menu changes the structure without object history.
+    ''' "schema.name", table version up); a double-click opens its structure, where a new Float
+    ''' field gets its default precision 53, and with Ctrl held the detail menu changes the structure
+    ''' without object history.
     ''' </summary>
     <Fact>
     Public Sub TablesPropertiesAndStructure()
@@ -260,8 +261,16 @@ Public Class ProfileEditorJobTests
 
         _Driver.SelectNode("Sales")
         ToolkitDriver.CreateField(ordersPk, "Old", False)
-        _Driver.Expect(Sub(dialog) Assert.IsType(Of TableStructure)(dialog).Close())
+        Dialog(Of TableStructure)(Sub(dialog)
+                                      ToolkitDriver.Find(Of Button)(dialog, "cmdNewField").PerformClick()
+                                      ToolkitDriver.Find(Of ComboBox)(dialog, "cboType").SelectedItem = "Float"
+                                  End Sub)
         Me.DoubleClickRow("dbo.SalesOrders")
+        Using fields As New DBEFieldsBO()
+            fields.GetAll(ordersPk)
+            Assert.True(fields.Seek("fld_type = " & CInt(SqlDbType.Float)), "Float field")
+            Assert.Equal(53, fields.fld_precision)
+        End Using
         _Driver.SelectRows("dbo.SalesOrders")
         Me.OpenDetailMenuWithCtrl()
         Assert.True(_Driver.Item("cmi_Detail_ModifyTable_NoHistory").Available AndAlso Not _Driver.Item("cmi_Detail_ModifyTable").Available, "ctrl menu")
@@ -275,7 +284,7 @@ Public Class ProfileEditorJobTests
         _Driver.Click("cmi_Detail_ModifyTable_NoHistory")
         Using fields As New DBEFieldsBO()
             fields.GetAll(ordersPk)
-            Assert.Equal(0, fields.Count)
+            Assert.Equal(1, fields.Count)
         End Using
         Assert.Equal(historyBefore, Me.History().Length)
         Assert.False(DBEHistoryBO.IgnoreHistoryRecordCreation)
@@ -616,8 +625,8 @@ Public Class ProfileEditorJobTests
 
     ''' <summary>
     ''' The profile list groups the profiles by category; Delete takes one away after the
-    ''' confirmation (No keeps it); the editor's Profile button edits the opened profile and its
-    ''' title follows.
+    ''' confirmation (No keeps it) and leaves nothing chosen; the editor's Profile button edits the
+    ''' opened profile and its title follows.
     ''' </summary>
     <Fact>
     Public Sub ProfilesListDeleteAndProperties()
@@ -632,6 +641,7 @@ Public Class ProfileEditorJobTests
             End Using
         Next
         Dim grouped As String() = Nothing
+        Dim afterDelete As Boolean() = Nothing
         _Driver.ExpectForm(Of ProfileOpen)(Sub(dialog)
                                    Dim tree As TreeView = ToolkitDriver.Find(Of TreeView)(dialog, "tvProfiles")
                                    Dim group As TreeNode = tree.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = category)
@@ -641,12 +651,15 @@ Public Class ProfileEditorJobTests
                                    ToolkitDriver.Find(Of Button)(dialog, "cmdDelete").PerformClick()
                                    _Driver.Answer("Delete Data Profile?", "Yes")
                                    ToolkitDriver.Find(Of Button)(dialog, "cmdDelete").PerformClick()
+                                   afterDelete = {"cmdOpen", "cmdDelete", "cmdEdit"}.Select(Function(n) ToolkitDriver.Find(Of Button)(dialog, n).Enabled).Concat({dialog.ReturnValue <> 0}).ToArray()
                                    ToolkitDriver.OpenProfile(_ProfilePK)(dialog)
                                End Sub)
         _Driver.Start(ToolkitDriver.Initialize()(0))
         _Editor = _Driver.Editor
         Assert.Null(_Driver.DialogError)
         Assert.Equal({_ProfilePK.ToString(), other.ToString()}.OrderBy(Function(k) k), grouped.OrderBy(Function(k) k))
+        ' Nothing is chosen after a Delete: Open, Delete and Properties... are off, no key returned.
+        Assert.Equal({False, False, False, False}, afterDelete)
         Using profile As New DBEProfileBO()
             profile.FillByPrimaryKey(other)
             Assert.Equal(0, profile.Count)
