@@ -43,6 +43,13 @@ passed=0
 failed=0
 for dll in tests/*/bin/Release/net48/*.Tests.dll; do
     out=$(xvfb-run -a mono "$runner" "$dll" 2>&1)
+    # Mono 6.8 now and then crashes in its own native code under Xvfb (SIGSEGV, seen once in
+    # some twenty runs of an assembly): such a run is run once more.
+    if echo "$out" | grep -q "Native Crash Reporting"; then
+        echo "$out"
+        echo "$dll: Mono crashed in native code; running it once more"
+        out=$(xvfb-run -a mono "$runner" "$dll" 2>&1)
+    fi
     echo "$out"
     summary=$(echo "$out" | grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" | tail -n 1)
     if [ -z "$summary" ]; then
