@@ -149,7 +149,7 @@ Namespace UI.Windows.Forms
         ''' </summary>
         Public Sub Requery()
             Dim items As New List(Of ComboBoxListItem)
-            Dim previous As Object = If(Me.BindingProperty = "Text", CObj(Me.Text), Me.SelectedValue)
+            Dim previous As Object = Me.ShownValue
 
             If If(Me.PopulationType = ListPopulationType.Enumeration, Me.PopulationEnumName, Me.PopulationDataSourceSettings.BusinessObjectType).Length = 0 Then
                 Return
@@ -183,7 +183,7 @@ Namespace UI.Windows.Forms
             Me.ShowBoundValue(previous)
             ' The filling's selection changed quietly: when the value shown keeps it, its change is
             ' raised now, as when the bound value selects another item.
-            If filled >= 0 AndAlso Me.SelectedIndex = filled AndAlso Not Object.Equals(If(Me.BindingProperty = "Text", CObj(Me.Text), Me.SelectedValue), previous) Then
+            If filled >= 0 AndAlso Me.SelectedIndex = filled AndAlso Not Object.Equals(Me.ShownValue, previous) Then
                 Me.OnSelectedValueChanged(EventArgs.Empty)
                 Me.OnSelectedIndexChanged(EventArgs.Empty)
             End If
@@ -245,6 +245,15 @@ Namespace UI.Windows.Forms
             End If
             Return BusinessLayerBase.ConvertForBinding(Value, Items(0).Value.GetType())
         End Function
+
+        ''' <summary>
+        ''' The value shown: the selected value, or the Text when BindingProperty says so.
+        ''' </summary>
+        Private ReadOnly Property ShownValue() As Object
+            Get
+                Return If(Me.BindingProperty = "Text", CObj(Me.Text), Me.SelectedValue)
+            End Get
+        End Property
 
         ''' <summary>
         ''' Selects the bound field's value of the current row, or else the value shown before.
