@@ -224,9 +224,17 @@ namespace ClrAssemblyEnumerator
             {
                 return "FLOAT";
             }
-            else if (type == typeof(Single) || type == typeof(SqlMoney))
+            else if (type == typeof(Single))
+            {
+                return "REAL";
+            }
+            else if (type == typeof(SqlMoney))
             {
                 return "MONEY";
+            }
+            else if (type.IsByRef)
+            {
+                return GetSqlTypeFromDotNetType(type.GetElementType()) + " OUTPUT";
             }
             else if (IsUserDefinedType(type, out ret))
             {
