@@ -18,7 +18,7 @@ namespace Sample
 {
     public class Procs
     {
-        [SqlProcedure] public static void Store(SqlString name, int count) { }
+        [SqlProcedure] public static void Store(SqlString name, int count, out int id, float ratio) { id = 0; }
         [SqlFunction] public static SqlInt32 Twice(int value) { return value * 2; }
         [SqlFunction(TableDefinition = ""id INT"")] public static IEnumerable Rows(long n) { return null; }
         public static void NotForSql(int value) { }
@@ -78,7 +78,7 @@ namespace Sample
             AssemblyInfo info = ReadOutput()["SampleClr.dll"];
             string nl = Environment.NewLine;
             Assert.Equal(new[] { "Store" }, info.Sprocs.Keys);
-            Assert.Equal("@name NVARCHAR(MAX)," + nl + "@count INT" + nl + "AS" + nl +
+            Assert.Equal("@name NVARCHAR(MAX)," + nl + "@count INT," + nl + "@id INT OUTPUT," + nl + "@ratio REAL" + nl + "AS" + nl +
                 "EXTERNAL NAME [SampleClr].[Sample.Procs].[Store]" + nl, info.Sprocs["Store"]);
             Assert.Equal("(@value INT" + nl + ")RETURNS INT WITH EXECUTE AS CALLER AS" + nl +
                 "EXTERNAL NAME [SampleClr].[Sample.Procs].[Twice]" + nl, info.Functions["Twice"]);
