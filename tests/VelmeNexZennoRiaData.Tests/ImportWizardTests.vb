@@ -399,7 +399,7 @@ Public Class ImportWizardTests
     ''' The packages that ship with the toolkit, where setup places them (DBEMod.GetCommonFolder).
     ''' </summary>
     Friend Shared Sub PlaceFrameworkPackages()
-        Dim source As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "004_VelmeNexZennoRiaData", "src"))
+        Dim source As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "VelmeNexZennoRiaData", "src"))
         For Each name As String In {"Security.pkg", "ZennoRiaMessaging.pkg"}
             File.Copy(Path.Combine(source, name), DBEMod.GetCommonFolder() & name, True)
         Next

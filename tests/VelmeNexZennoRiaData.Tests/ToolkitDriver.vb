@@ -22,7 +22,7 @@ Friend Class ToolkitDriver
     Public Sub New()
         StandIn.Connect()
         ' The toolkit's own messages, not those of the other programs built beside the tests.
-        Localization.MessageXmlPath = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "004_VelmeNexZennoRiaData", "src")) & Path.DirectorySeparatorChar
+        Localization.MessageXmlPath = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "VelmeNexZennoRiaData", "src")) & Path.DirectorySeparatorChar
     End Sub
 
 #Region " Start "
