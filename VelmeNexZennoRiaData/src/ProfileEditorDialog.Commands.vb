@@ -16,7 +16,7 @@ Partial Public Class ProfileEditorDialog : Inherits StandardForm
     Private _AllowSort As Boolean = True
     Private _CtrlDown As Boolean = False
     Private _CurrentDatabaseName As String = ""
-    Private _CurrentObjectType As DBEObjectType = CType(6, DBEObjectType)
+    Private _CurrentObjectType As DBEObjectType = DBEObjectType.None
     Private _CurrentTableName As String = ""
     Private _CurrentViewName As String = ""
     Private _DatabasePK As Integer = 0
@@ -117,7 +117,7 @@ Partial Public Class ProfileEditorDialog : Inherits StandardForm
     ''' </summary>
     Private Sub lstSearchResults_ListPopulating(ByVal e As ListPopulatingEventArgs) Handles lstSearchResults.ListPopulating
         e.Parameters(0).Value = DatabaseProfileSearch
-        e.Parameters(1).Value = CType(2, BusinessCloneDataType)
+        e.Parameters(1).Value = BusinessCloneDataType.All
     End Sub
 
     Private Sub cmdSearchArea_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSearchArea.CheckedChanged
