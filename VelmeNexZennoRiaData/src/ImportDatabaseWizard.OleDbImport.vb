@@ -33,11 +33,11 @@ Partial Public Class ImportDatabaseWizard
             ' other index.
             Select Case Index.IndexKeyType
                 Case Microsoft.SqlServer.Management.Smo.IndexKeyType.DriPrimaryKey
-                    DBEIndexes.idx_type = 0
+                    DBEIndexes.idx_type = DBEngine.SQL.SQLIndexType.PrimaryKey
                 Case Microsoft.SqlServer.Management.Smo.IndexKeyType.DriUniqueKey
-                    DBEIndexes.idx_type = 1
+                    DBEIndexes.idx_type = DBEngine.SQL.SQLIndexType.Unique
                 Case Else  'Microsoft.SqlServer.Management.Smo.IndexKeyType.None
-                    DBEIndexes.idx_type = 2
+                    DBEIndexes.idx_type = DBEngine.SQL.SQLIndexType.NonUnique
             End Select
 
             For Each IndexColumn In Index.IndexedColumns
@@ -47,16 +47,16 @@ Partial Public Class ImportDatabaseWizard
                     DBEIndexFields.NewRow()
                     DBEIndexFields.idf_fieldpk = DBEFields.fld_pk
                     If IndexColumn.Descending = True Then
-                        DBEIndexFields.idf_direction = 1
+                        DBEIndexFields.idf_direction = DBEngine.SQL.IndexOrder.Descending
                     Else
-                        DBEIndexFields.idf_direction = 0
+                        DBEIndexFields.idf_direction = DBEngine.SQL.IndexOrder.Ascending
                     End If
 
                     ' Promotion needs both a unique index and an identity column in it. It
                     ' overrides the idx_type chosen from IndexKeyType above.
                     If chkUniqueIndexAsPrimary.Checked Then
                         If DBEFields.fld_identity AndAlso Index.IsUnique Then
-                            DBEIndexes.idx_type = 0 ' make it a primary key
+                            DBEIndexes.idx_type = DBEngine.SQL.SQLIndexType.PrimaryKey
                         End If
                     End If
                 End If
@@ -262,9 +262,9 @@ Partial Public Class ImportDatabaseWizard
             ' "PK_Orders".
             .idx_name = "PK_" & TableName.Trim
             .idx_desc = "Primary Key - Automatically Generated"
-            .idx_type = 0
+            .idx_type = DBEngine.SQL.SQLIndexType.PrimaryKey
             .idx_unique = True
-            .idx_uniquetype = 0
+            .idx_uniquetype = DBEngine.SQL.SQLIndexUniqueType.Unique
             ' See if there are any clustered indexes
             If .GetClusteredCount(.idx_pk, TablePK) = 0 Then
                 .idx_clustered = True
@@ -284,7 +284,7 @@ Partial Public Class ImportDatabaseWizard
             ' Only the first returned key field is added, so a table with several flagged key
             ' fields gets a single-column index.
             .idf_fieldpk = CInt(PrimaryKeyInfo("fld_pk"))
-            .idf_direction = 0
+            .idf_direction = DBEngine.SQL.IndexOrder.Ascending
             .Save()
         End With
 
@@ -406,10 +406,9 @@ Partial Public Class ImportDatabaseWizard
                             If CInt(AccessColumn("character_maximum_length")) > 255 Then
                                 ' Convert the current settings, such as allownull to the new data structure
                                 DefaultFieldInfo = DBEMod.GetDefaultSQLFieldInformation(System.Data.SqlDbType.Text)
-                                ' 18 is the SqlDbType value for Text. DefaultFieldInfo is replaced
-                                ' too, so the default size and the precision check below follow
-                                ' Text rather than the character type.
-                                .fld_type = 18 ' Text
+                                ' DefaultFieldInfo is replaced too, so the default size and the
+                                ' precision check below follow Text rather than the character type.
+                                .fld_type = System.Data.SqlDbType.Text
                                 .fld_size = DefaultFieldInfo.DefaultSize
                             End If
                         Else
@@ -419,10 +418,9 @@ Partial Public Class ImportDatabaseWizard
                         ' This runs after the over-255 conversion, so a 300-character Char column
                         ' becomes Text above and then VarChar(MAX) here when the box is checked.
                         If Me.chkTextToVarChar.Checked = True Then
-                            If .fld_type = 18 Then ' Text
-                                ' 22 is the SqlDbType value for VarChar; a size of -1 marks it as
-                                ' VarChar(MAX).
-                                .fld_type = 22 ' VarChar(MAX)
+                            If .fld_type = System.Data.SqlDbType.Text Then
+                                ' A size of -1 marks it as VarChar(MAX).
+                                .fld_type = System.Data.SqlDbType.VarChar
                                 .fld_size = -1
                             End If
                         End If
@@ -438,10 +436,9 @@ Partial Public Class ImportDatabaseWizard
                         ' IsFirstColumn follows the order of the rows in AccessColumns, not
                         ' ordinal_position.
                         If IsFirstColumn = True AndAlso Me.chkFirstColumn.Checked = True Then
-                            ' 0, 8, 16 and 20 are the SqlDbType values for BigInt, Int, SmallInt
-                            ' and TinyInt. A first column of any other type gets no identity and
-                            ' no primary key flag.
-                            If .fld_type = 0 OrElse .fld_type = 8 OrElse .fld_type = 16 OrElse .fld_type = 20 Then ' Bigint, Int, SmallInt, TinyInt
+                            ' A first column of any other type gets no identity and no primary key
+                            ' flag.
+                            If .fld_type = System.Data.SqlDbType.BigInt OrElse .fld_type = System.Data.SqlDbType.Int OrElse .fld_type = System.Data.SqlDbType.SmallInt OrElse .fld_type = System.Data.SqlDbType.TinyInt Then
                                 .fld_identityseed = 1
                                 .fld_identityincrement = 1
                                 .fld_primarykey = True
