@@ -172,7 +172,7 @@ Partial Public Class ImportDatabaseWizard
 
             If _
                LVI.SubItems(1).Text.Equals(DatabaseName, StringComparison.OrdinalIgnoreCase) AndAlso
-           CType(LVI, ListViewItem).Checked Then
+           LVI.Checked Then
 
                 BuildListOfSelectedTables.Add(LVI.SubItems(0).Text.Trim)
 

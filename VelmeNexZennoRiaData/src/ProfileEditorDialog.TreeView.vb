@@ -722,7 +722,7 @@ Partial Public Class ProfileEditorDialog
             NodeCount += 1
 
             For Each node In CurrentNode.Nodes
-                If (Me.tv_SynchronizeTreeNode(NodeCount, LastKnownTVIndex, CType(node, TreeNode))) Then
+                If (Me.tv_SynchronizeTreeNode(NodeCount, LastKnownTVIndex, node)) Then
                     found = True
                     Exit For
                 End If
