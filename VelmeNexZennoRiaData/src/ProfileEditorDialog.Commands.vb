@@ -319,43 +319,43 @@ Partial Public Class ProfileEditorDialog : Inherits StandardForm
         DeleteView(lstDetail.SelectedItems.Item(0).SubItems(1).Text, CInt(lstDetail.SelectedItems.Item(0).Tag))
     End Sub
 
-    Private Sub cmdNewAssembly_Click(ByVal sin_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdNewAssembly.Click
+    Private Sub cmdNewAssembly_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNewAssembly.Click
         ShowAssemblyProperties(-1)
     End Sub
 
-    Private Sub cmdDeleteAssembly_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdDeleteAssembly.Click
+    Private Sub cmdDeleteAssembly_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteAssembly.Click
         DeleteAssembly()
     End Sub
 
-    Private Sub cmdPackageForInstall_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdPackageForInstall.Click
+    Private Sub cmdPackageForInstall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPackageForInstall.Click
         PackageProfileForInstall(False)
     End Sub
 
-    Private Sub cmdDeleteFileGroup_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdDeleteFileGroup.Click
+    Private Sub cmdDeleteFileGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteFileGroup.Click
         DeleteSelectedItem()
     End Sub
 
-    Private Sub cmdModifyTable_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdModifyTable.Click
+    Private Sub cmdModifyTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdModifyTable.Click
         ShowTableStructureDialog(_TablePK, -1)
     End Sub
 
-    Private Sub cmdDeleteTable_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdDeleteTable.Click
+    Private Sub cmdDeleteTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteTable.Click
         DeleteTable(False, False)
     End Sub
 
-    Private Sub cmdAddTable_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdAddTable.Click
+    Private Sub cmdAddTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddTable.Click
         ShowTableProperties(-1)
     End Sub
 
-    Private Sub cmdDeleteDatabase_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdDeleteDatabase.Click
+    Private Sub cmdDeleteDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteDatabase.Click
         DeleteSelectedItem()
     End Sub
 
-    Private Sub cmdEditDatabase_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdEditDatabase.Click
+    Private Sub cmdEditDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEditDatabase.Click
         ShowDatabaseProperties(_DatabasePK)
     End Sub
 
-    Private Sub cmdProfileSettings_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdProfileSettings.Click
+    Private Sub cmdProfileSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdProfileSettings.Click
         ' Once the properties dialog closes, the profile is refilled so the header shows any
         ' changes made in it.
         DatabaseMain.ShowProfilePropertiesDialog(_ProfilePK)
@@ -363,23 +363,23 @@ Partial Public Class ProfileEditorDialog : Inherits StandardForm
         SetFormHeader()
     End Sub
 
-    Private Sub cmdAddDatabase_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdAddDatabase.Click
+    Private Sub cmdAddDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddDatabase.Click
         ShowDatabaseProperties(-1)
     End Sub
 
-    Private Sub cmdAddIndex_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdAddIndex.Click
+    Private Sub cmdAddIndex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddIndex.Click
         ShowIndexProperties(-1)
     End Sub
 
-    Private Sub cmdNewProcedure_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdNewProcedure.Click
+    Private Sub cmdNewProcedure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNewProcedure.Click
         ShowProcedureProperties(-1)
     End Sub
 
-    Private Sub cmdDeleteProcedure_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdDeleteProcedure.Click
+    Private Sub cmdDeleteProcedure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteProcedure.Click
         DeleteStoredProcedure()
     End Sub
 
-    Private Sub cmdShowAutoGenProcedures_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdShowAutoGenProcedures.Click
+    Private Sub cmdShowAutoGenProcedures_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdShowAutoGenProcedures.Click
         SetProceduresAutoGenDisplay(cmdShowAutoGenProcedures.Checked)
     End Sub
 
@@ -441,27 +441,27 @@ Partial Public Class ProfileEditorDialog : Inherits StandardForm
 
 #Region "Function"
 
-    Private Sub cmdNewFunction_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdNewFunction.Click
+    Private Sub cmdNewFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNewFunction.Click
         ShowFunctionProperties(-1)
     End Sub
 
-    Private Sub cmdDeleteFunction_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmdDeleteFunction.Click
+    Private Sub cmdDeleteFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteFunction.Click
         DeleteUserDefinedFunction()
     End Sub
 
-    Private Sub cmi_Detail_DeleteFunction_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmi_Detail_DeleteFunction.Click
+    Private Sub cmi_Detail_DeleteFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmi_Detail_DeleteFunction.Click
         DeleteUserDefinedFunction()
     End Sub
 
-    Private Sub cmi_Detail_EditFunction_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmi_Detail_EditFunction.Click
+    Private Sub cmi_Detail_EditFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmi_Detail_EditFunction.Click
         ShowFunctionProperties(CInt(lstDetail.SelectedItems.Item(0).Tag))
     End Sub
 
 
-    Private Sub cmi_Detail_NewFunction_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmi_Detail_NewFunction.Click
+    Private Sub cmi_Detail_NewFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmi_Detail_NewFunction.Click
         ShowFunctionProperties(-1)
     End Sub
-    Private Sub cmi_Profile_NewFunction_Click(ByVal in_event As System.Object, ByVal in_e As System.EventArgs) Handles cmi_Profile_NewFunction.Click
+    Private Sub cmi_Profile_NewFunction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmi_Profile_NewFunction.Click
         ShowFunctionProperties(-1)
     End Sub
 
