@@ -132,7 +132,7 @@ Partial Public Class ImportDatabaseWizard
             'Add the FG pk to the conversion List, to set the table FG pk to equal
             '   what it need report to the matching FG here;
 
-            _FileGroupPksOldByNew.Add(CType(FGDR("fg_pk"), Integer), DBEFileGroups.fg_pk)
+            _FileGroupPksNewByOld.Add(CType(FGDR("fg_pk"), Integer), DBEFileGroups.fg_pk)
 
             ' Insert the files attached to this FG
             _DataFiles.DefaultView.RowFilter = "fil_fg_pk='" & CType(FGDR("fg_pk"), Integer).ToString & "'"
@@ -327,7 +327,7 @@ Partial Public Class ImportDatabaseWizard
 
                 If _DatabasePKToImportInto = 0 Then
                     ' When creating new DB's, set the FG pk to the new one
-                    DBETables.tbl_filegroup = _FileGroupPksOldByNew(CType(DR("tbl_filegroup"), Integer))
+                    DBETables.tbl_filegroup = _FileGroupPksNewByOld(CType(DR("tbl_filegroup"), Integer))
                 Else
                     ' When Importing to an exisitng DB, set the Tables default FG;
                     DBETables.tbl_filegroup = DBEFileGroups.GetDefaultFileGroup(NewDatabasePK)

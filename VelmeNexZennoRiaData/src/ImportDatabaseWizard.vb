@@ -159,10 +159,10 @@ Partial Public Class ImportDatabaseWizard
     Private _FieldPksAfterSaveNewByOld As New Dictionary(Of Integer, Integer)
 
     ''' <summary>
-    ''' The name reads OldByNew, the reverse of the NewByOld maps above, so check which side is
-    ''' the key before adding or looking up.
+    ''' Like the NewByOld maps above, the key is the package's file group key and the value the
+    ''' key of the file group saved from it.
     ''' </summary>
-    Private _FileGroupPksOldByNew As New Dictionary(Of Integer, Integer)
+    Private _FileGroupPksNewByOld As New Dictionary(Of Integer, Integer)
 
     ''' <summary>
     ''' Each table is created empty with only a name, and holds no columns until something fills
