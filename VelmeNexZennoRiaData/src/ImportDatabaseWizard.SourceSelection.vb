@@ -183,7 +183,7 @@ Partial Public Class ImportDatabaseWizard
     '*******************************************************************************
     Private Function VerifyTablesSelected() As Boolean
         Dim TableCount As Integer = 0
-        Dim Failed As Boolean = False
+        Dim AnySelected As Boolean = False
         Dim Item As ListViewItem
 
         _TableNames = New System.Collections.Generic.List(Of String)
@@ -194,12 +194,11 @@ Partial Public Class ImportDatabaseWizard
                 _TableNames.Add(Item.Text.Trim)
             End If
         Next
-        ' Despite the variable name, this returns True when at least one table is checked, which
-        ' lets ManageBackAndNext advance. With nothing checked it returns False and the wizard
-        ' stays on step 2.
-        If (TableCount > 0) Then Failed = True
+        ' This returns True when at least one table is checked, which lets ManageBackAndNext
+        ' advance. With nothing checked it returns False and the wizard stays on step 2.
+        If (TableCount > 0) Then AnySelected = True
 
-        Return Failed
+        Return AnySelected
     End Function
 
     '*******************************************************************************
@@ -252,7 +251,7 @@ Partial Public Class ImportDatabaseWizard
         ) As Boolean
         ' True here means the source opened and its tables or databases were listed. Each branch
         ' sets it to False on failure, and the caller treats the result as permission to move on.
-        Dim Failed As Boolean = True
+        Dim Verified As Boolean = True
 
         cmdSelectAll.Enabled = False
         cmdSelectNone.Enabled = False
@@ -292,7 +291,7 @@ Partial Public Class ImportDatabaseWizard
                     LoadSQLDatabases()
                 Else
                     MessageForm.ShowMessageByKey("DMTInvalidLogin")
-                    Failed = False
+                    Verified = False
                 End If
 
             Case SQL.DatabaseType.AccessDatabase
@@ -304,16 +303,16 @@ Partial Public Class ImportDatabaseWizard
                 If Not File.Exists(txtAccessDatabase.Text) OrElse _
                     Path.GetExtension(txtAccessDatabase.Text).ToUpper <> ".MDB" _
                 Then
-                    Failed = False
+                    Verified = False
                 Else
                     ' _DataSource must be set before GetAccessDatabaseConnectionString runs,
                     ' because that string is built from _DataSource rather than from the text box.
                     _DataSource = txtAccessDatabase.Text.Trim()
-                    Failed = LoadOLEDBTables( _
+                    Verified = LoadOLEDBTables( _
                         txtAccessDatabase.Text.Trim(), GetAccessDatabaseConnectionString() _
                     )
                 End If
-                If Not Failed Then MessageForm.ShowMessageByKey("DMTInvalidAccessDatabase")
+                If Not Verified Then MessageForm.ShowMessageByKey("DMTInvalidAccessDatabase")
 
             Case SQL.DatabaseType.VFPDatabase
                 MyWaitWindow.ShowWaitWindow( _
@@ -324,14 +323,14 @@ Partial Public Class ImportDatabaseWizard
                 If Not File.Exists(txtVFPDatabase.Text) OrElse _
                     Path.GetExtension(txtVFPDatabase.Text).ToUpper <> ".DBC" _
                 Then
-                    Failed = False
+                    Verified = False
                 Else
                     ' Must precede GetVFPDatabaseConnectionString for the same reason: the
                     ' connection string reads _DataSource.
                     _DataSource = txtVFPDatabase.Text.Trim
-                    Failed = LoadOLEDBTables(txtVFPDatabase.Text.Trim(), GetVFPDatabaseConnectionString())
+                    Verified = LoadOLEDBTables(txtVFPDatabase.Text.Trim(), GetVFPDatabaseConnectionString())
                 End If
-                If Not Failed Then MessageForm.ShowMessageByKey("DMTInvalidVFPDatabase")
+                If Not Verified Then MessageForm.ShowMessageByKey("DMTInvalidVFPDatabase")
 
             Case SQL.DatabaseType.FDPackage
                 MyWaitWindow.ShowWaitWindow( _
@@ -342,9 +341,9 @@ Partial Public Class ImportDatabaseWizard
                 ' corrupt package surfaces inside LoadPackageDatabases.
                 If File.Exists(txtPackageFile.Text) Then
                     _DataSource = txtPackageFile.Text.Trim
-                    Failed = LoadPackageDatabases()
+                    Verified = LoadPackageDatabases()
                 Else
-                    Failed = False
+                    Verified = False
                     MessageForm.ShowMessageByKey( _
                         "DMTInvalidPackageFile", _
                         txtPackageFile.Text, "Specified package file could not be found." _
@@ -356,7 +355,7 @@ Partial Public Class ImportDatabaseWizard
         ' before the result returns.
         MyWaitWindow.HideWaitWindow()
 
-        Return Failed
+        Return Verified
 
     End Function
 
