@@ -482,24 +482,24 @@ Partial Public Class ProfileEditorDialog
 
         'Set vars
         Dim Vars As New List(Of Object)
-        Dim _FileGroupPK As Integer = lstDetail.SelectedItems(0).Tag
+        Dim FileGroupPK As Integer = lstDetail.SelectedItems(0).Tag
 
         'Add Object Name
         Vars.Add(lstDetail.SelectedItems(0).SubItems(1).Text)
 
         'Check to make sure that the filegroup is not the default filegroup
         DBEFileGroups.FillDefaultFileGroup(_DatabasePK)
-        If DBEFileGroups.fg_pk = _FileGroupPK Then
+        If DBEFileGroups.fg_pk = FileGroupPK Then
             'Show error message
             VelmeNex.ZennoRia.Messaging.MessageForm.ShowMessageByKey("DMTCannotDeleteDefaultFileGroup", Vars.ToArray)
             Exit Sub
         End If
 
         'Check for dependent tables
-        If DBEFileGroups.GetCountOfDependentTables(_FileGroupPK) > 0 Then
+        If DBEFileGroups.GetCountOfDependentTables(FileGroupPK) > 0 Then
             ' Vars now holds the name and the dependent table count for the message. The confirm
             ' prompt below only ever receives the name, because this branch exits.
-            Vars.Add(DBEFileGroups.GetCountOfDependentTables(_FileGroupPK))
+            Vars.Add(DBEFileGroups.GetCountOfDependentTables(FileGroupPK))
             VelmeNex.ZennoRia.Messaging.MessageForm.ShowMessageByKey("DMTFileGroupHasDependentTables", Vars.ToArray)
             Exit Sub
         End If
@@ -508,7 +508,7 @@ Partial Public Class ProfileEditorDialog
         If VelmeNex.ZennoRia.Messaging.MessageForm.ShowMessageByKey("DMTDeleteFileGroup", Vars.ToArray) = VelmeNex.ZennoRia.Messaging.MessageFunctionType.Yes Then
 
             'Delete the filegroup and reload the listview
-            DBEFileGroups.DeleteByPrimaryKey(_FileGroupPK)
+            DBEFileGroups.DeleteByPrimaryKey(FileGroupPK)
             lstDetail.Requery()
         End If
 
