@@ -102,7 +102,7 @@ Partial Public Class ProfileEditorDialog
 
     Private Sub tbr_SetFileGroup(ByVal EnableItems As Boolean)
         Dim FC As Boolean = lstDetail.SelectedItems.Count > 0
-        Dim DB As Integer
+        Dim DefaultFileGroupPK As Integer
 
         cmi_Detail_EditFileGroup.Visible = EnableItems
         cmi_Detail_DeleteFileGroup.Visible = EnableItems
@@ -127,13 +127,13 @@ Partial Public Class ProfileEditorDialog
 
         If EnableItems Then
             If FC Then
-                DB = DBEFileGroups.GetDefaultFileGroup(_DatabasePK)
+                DefaultFileGroupPK = DBEFileGroups.GetDefaultFileGroup(_DatabasePK)
 
                 ' Only the first selected item is checked, and its Tag must convert to an Integer
                 ' file group key. The entry is enabled only when that key differs from the
                 ' database's current default, so an item that is already the default cannot be set
                 ' again.
-                If DB <> CInt(lstDetail.SelectedItems(0).Tag) Then
+                If DefaultFileGroupPK <> CInt(lstDetail.SelectedItems(0).Tag) Then
                     cmi_Detail_SetDefaultFileGroup.Enabled = True
                 End If
 
@@ -366,24 +366,24 @@ Partial Public Class ProfileEditorDialog
     End Sub
 
     Private Sub CopyFunctionsToDatabase(ByVal functions() As Integer, ByVal CopyToProfilePK As Integer, ByVal CopyToDatabasePK As Integer)
-        Dim DBEProfile As New DBEProfileBO
-        Dim Functioncount As Integer
+        Dim TargetProfile As New DBEProfileBO
+        Dim FunctionPK As Integer
         Dim ProfileDatabases As New DBEDatabasesBO
         Dim udfFunctions As New DBEFunctionsBO
         Dim strUdfName As String = ""
         Dim Count As Integer = 0
         Dim NameCount As Integer = 0
         MyWaitWindow.ShowWaitWindow("Copying functions...", "Generating script, please wait...")
-        DBEProfile.FillByPrimaryKey(CopyToProfilePK)
+        TargetProfile.FillByPrimaryKey(CopyToProfilePK)
         ProfileDatabases.FillByPrimaryKey(CopyToDatabasePK)
         udfFunctions.ParentBusinessObject = ProfileDatabases
         ' NameCount is the 1-based position shown in the progress message. For example, the second
         ' of five functions shows "Copying 2 of 5".
-        For Each Functioncount In functions
+        For Each FunctionPK In functions
             NameCount += 1
             ' The form's own function business object is refilled with each source function, so it
             ' no longer holds what it held before the copy.
-            DBEFunctions.FillByPrimaryKey(Functioncount)
+            DBEFunctions.FillByPrimaryKey(FunctionPK)
             MyWaitWindow.Message = "Copying " & NameCount.ToString() & " of " & functions.Length.ToString() & ", please wait..."
             Count = 0
             ' Tries the bare name first, then name_1, name_2 and so on, until the target database
