@@ -395,8 +395,7 @@ Partial Public Class ProfileEditorDialog
                 Else
                     strUdfName = DBEFunctions.udf_Name & "_" & Count.ToString()
                 End If
-                Dim count2 As Integer = udfFunctions.GetFunctionNameCount(CopyToDatabasePK, strUdfName)
-                If count2 = 0 Then
+                If udfFunctions.GetFunctionNameCount(CopyToDatabasePK, strUdfName) = 0 Then
                     Exit Do
                 End If
                 Count += 1
