@@ -17,7 +17,6 @@ Partial Public Class ImportDatabaseWizard
         Dim i As Integer
         Dim DR As DataRow
         Dim NewPk As Integer
-        Dim Sc As StringCollection
 
         ' Always clear the conversion lists before starting to import a new database.
 
@@ -197,7 +196,6 @@ Partial Public Class ImportDatabaseWizard
         Dim SqlCol As DataColumn
 
         Dim i, j, k As Integer
-        Dim NewPk As Integer
 
         _Views.DefaultView.RowFilter = "vw_db_pk='" & OriginalDatabasePK.ToString & "'"
 
@@ -280,7 +278,6 @@ Partial Public Class ImportDatabaseWizard
         Dim SqlCol As DataColumn
 
         Dim i, j As Integer
-        Dim NewPk As Integer
 
         ' The same ProgressInfo object is passed to every ReportProgress call. A handler that runs
         ' after later changes may see the newer Type, Message or MaxValue.

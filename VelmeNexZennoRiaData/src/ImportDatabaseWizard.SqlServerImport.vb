@@ -388,8 +388,6 @@ Partial Public Class ImportDatabaseWizard
                     .tbl_schema = CurrentTable.Schema
 
 
-                    Dim tablepk As Integer = .tbl_pk
-
                     'Add Columns
                     colNumber = 0
                     Dim pg As ProgressInfo = New ProgressInfo

@@ -17,8 +17,6 @@ Partial Public Class ProfileEditorDialog
 #Region "Detail Methods"
 
     Private Sub ModifySelectedSearchItem()
-        Dim dicList As List(Of Object)
-
         If lstSearchResults.SelectedItems.Count = 0 Then
             Exit Sub
         End If
@@ -42,8 +40,6 @@ Partial Public Class ProfileEditorDialog
     End Sub
 
     Private Sub DeleteSelectedItem()
-        Dim dicList As New List(Of Object)
-
         Select Case _CurrentObjectType
             Case DBEObjectType.DBEDatabase
                 DeleteDatabase()

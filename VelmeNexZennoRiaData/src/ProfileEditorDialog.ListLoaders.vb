@@ -18,7 +18,6 @@ Partial Public Class ProfileEditorDialog
     Private Sub Load_DatabaseDetails()
         Dim DBETVItemTag As DBETVItem
         Dim ListViewPopulationSettings As New ListViewPopulationSettings
-        Dim ListViewPopulationColumn As New ListViewPopulationColumn
         Dim DBETVItemParentTag As DBETVItem
 
         DBETVItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
@@ -92,7 +91,6 @@ Partial Public Class ProfileEditorDialog
     Private Sub Load_ViewDetails()
         Dim DBETVItemTag As DBETVItem
         Dim ListViewPopulationSettings As New ListViewPopulationSettings
-        Dim ListViewPopulationColumn As New ListViewPopulationColumn
 
         DBETVItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
 
@@ -140,7 +138,6 @@ Partial Public Class ProfileEditorDialog
     Private Sub Load_ViewFolderDetails()
         Dim DBETVItemTag As DBETVItem
         Dim ListViewPopulationSettings As New ListViewPopulationSettings
-        Dim ListViewPopulationColumn As New ListViewPopulationColumn
         Dim DBETVItemParentTag As DBETVItem
 
         ' As with the tables folder, the parent must be a top-level node, or the IndexOf
@@ -191,7 +188,6 @@ Partial Public Class ProfileEditorDialog
     Private Sub Load_TableDetails()
         Dim DBETVItemTag As DBETVItem
         Dim ListViewPopulationSettings As New ListViewPopulationSettings
-        Dim ListViewPopulationColumn As New ListViewPopulationColumn
 
         DBETVItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
 
@@ -240,7 +236,6 @@ Partial Public Class ProfileEditorDialog
     Private Sub Load_IndexDetails()
         Dim DBETVItemTag As DBETVItem
         Dim ListViewPopulationSettings As New ListViewPopulationSettings
-        Dim ListViewPopulationColumn As New ListViewPopulationColumn
 
         DBETVItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
 
@@ -282,7 +277,6 @@ Partial Public Class ProfileEditorDialog
     Private Sub Load_ViewIndexDetails()
         Dim DBETVItemTag As DBETVItem
         Dim ListViewPopulationSettings As New ListViewPopulationSettings
-        Dim ListViewPopulationColumn As New ListViewPopulationColumn
 
         DBETVItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
 
@@ -327,7 +321,6 @@ Partial Public Class ProfileEditorDialog
     Private Sub Load_ProfileScriptDetails()
         Dim DBSCItemTag As DBETVItem
         Dim ListViewPopulationSettings As New ListViewPopulationSettings
-        Dim ListViewPopulationColumn As New ListViewPopulationColumn
 
         DBSCItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
 
@@ -366,7 +359,6 @@ Partial Public Class ProfileEditorDialog
     Private Sub Load_RelationshipDetails()
         Dim DBETVItemTag As DBETVItem
         Dim ListViewPopulationSettings As New ListViewPopulationSettings
-        Dim ListViewPopulationColumn As New ListViewPopulationColumn
         Dim parentTablePK As Integer
 
         DBETVItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
@@ -550,7 +542,6 @@ Partial Public Class ProfileEditorDialog
     Private Sub Load_HistoryDetails()
         Dim DBETVItemTag As DBETVItem
         Dim ListViewPopulationSettings As New ListViewPopulationSettings
-        Dim ListViewPopulationColumn As New ListViewPopulationColumn
 
         DBETVItemTag = CType(tvProfile.SelectedNode.Tag, DBETVItem)
 

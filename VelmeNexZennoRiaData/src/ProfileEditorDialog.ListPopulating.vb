@@ -90,7 +90,6 @@ Partial Public Class ProfileEditorDialog
             Case DBEObjectType.DBEHistory
                 ' Load_HistoryItemDetail runs once for every history row populated.
                 Dim HistoryInfo As DBEHistoryDetail = Load_HistoryItemDetail(CType(e.BusinessObject, DBEHistoryBO))
-                Dim hst_bo As DBEHistoryBO = CType(e.BusinessObject, DBEHistoryBO)
                 e.Values(1).DisplayValue = HistoryInfo.ObjectType.ToString
                 If HistoryInfo.HistoryType = DBEHistoryType.Deleted Then
                     e.Values(2).DisplayValue = "Deleted"
