@@ -17,7 +17,6 @@ Partial Public Class ImportDatabaseWizard
         Dim i As Integer
         Dim DR As DataRow
         Dim NewPk As Integer
-        Dim Sc As StringCollection
 
         ' Always clear the conversion lists before starting to import a new database.
 
@@ -132,7 +131,7 @@ Partial Public Class ImportDatabaseWizard
             'Add the FG pk to the conversion List, to set the table FG pk to equal
             '   what it need report to the matching FG here;
 
-            _FileGroupPksOldByNew.Add(CType(FGDR("fg_pk"), Integer), DBEFileGroups.fg_pk)
+            _FileGroupPksNewByOld.Add(CType(FGDR("fg_pk"), Integer), DBEFileGroups.fg_pk)
 
             ' Insert the files attached to this FG
             _DataFiles.DefaultView.RowFilter = "fil_fg_pk='" & CType(FGDR("fg_pk"), Integer).ToString & "'"
@@ -172,7 +171,7 @@ Partial Public Class ImportDatabaseWizard
 
             If _
                LVI.SubItems(1).Text.Equals(DatabaseName, StringComparison.OrdinalIgnoreCase) AndAlso
-           CType(LVI, ListViewItem).Checked Then
+           LVI.Checked Then
 
                 BuildListOfSelectedTables.Add(LVI.SubItems(0).Text.Trim)
 
@@ -197,7 +196,6 @@ Partial Public Class ImportDatabaseWizard
         Dim SqlCol As DataColumn
 
         Dim i, j, k As Integer
-        Dim NewPk As Integer
 
         _Views.DefaultView.RowFilter = "vw_db_pk='" & OriginalDatabasePK.ToString & "'"
 
@@ -280,7 +278,6 @@ Partial Public Class ImportDatabaseWizard
         Dim SqlCol As DataColumn
 
         Dim i, j As Integer
-        Dim NewPk As Integer
 
         ' The same ProgressInfo object is passed to every ReportProgress call. A handler that runs
         ' after later changes may see the newer Type, Message or MaxValue.
@@ -327,7 +324,7 @@ Partial Public Class ImportDatabaseWizard
 
                 If _DatabasePKToImportInto = 0 Then
                     ' When creating new DB's, set the FG pk to the new one
-                    DBETables.tbl_filegroup = _FileGroupPksOldByNew(CType(DR("tbl_filegroup"), Integer))
+                    DBETables.tbl_filegroup = _FileGroupPksNewByOld(CType(DR("tbl_filegroup"), Integer))
                 Else
                     ' When Importing to an exisitng DB, set the Tables default FG;
                     DBETables.tbl_filegroup = DBEFileGroups.GetDefaultFileGroup(NewDatabasePK)
