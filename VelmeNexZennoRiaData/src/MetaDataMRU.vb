@@ -27,9 +27,9 @@ Public NotInheritable Class MetaDataMRU
         ' One row per recent profile holds its key, title and rank, with 0, an empty string and 0
         ' as the column defaults.
         Return New System.Collections.Generic.List(Of System.Data.DataColumn) From {
-            CreateXmlDataColumn("mru_profilepk", Type.GetType("System.Int32"), CType(0, Object)),
-            CreateXmlDataColumn("mru_title", Type.GetType("System.String"), CType("", Object)),
-            CreateXmlDataColumn("mru_rank", Type.GetType("System.Int32"), CType(0, Object))}
+            CreateXmlDataColumn("mru_profilepk", Type.GetType("System.Int32"), 0),
+            CreateXmlDataColumn("mru_title", Type.GetType("System.String"), ""),
+            CreateXmlDataColumn("mru_rank", Type.GetType("System.Int32"), 0)}
     End Function
 
     ''' <summary>
