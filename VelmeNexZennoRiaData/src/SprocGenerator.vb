@@ -25,9 +25,9 @@ Public Class SprocGenerator
 		sb.Append(ParamName)
 		sb.Append(" ")
 
-		' SqlDbType 23 is Variant, and its enum name is not the T-SQL type name, so the name
-		' is written out by hand.
-		If Fields.fld_type = 23 Then
+		' The enum name of Variant is not the T-SQL type name, so the name is written out by
+		' hand.
+		If Fields.fld_type = SqlDbType.Variant Then
 			sb.Append("Sql_Variant")
 		Else
 			sb.Append(CType(Fields.fld_type, SqlDbType).ToString)
