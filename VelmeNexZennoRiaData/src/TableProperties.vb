@@ -159,17 +159,18 @@ Public Class TableProperties
         Dim ShouldBeEnabled As Boolean = False
 
         If chkCreateUpdateSproc.Checked Then
-            ' Either sproc with option 2 or 4 enables the version field. Unchecking both sprocs
-            ' disables it whatever the concurrency values.
-            If DBETables.tbl_updateconcurrency = CType(4, ConcurrencyTypeOptions) OrElse _
-                DBETables.tbl_updateconcurrency = CType(2, ConcurrencyTypeOptions) Then
+            ' Either sproc using a version column (UseVersionColumns or UseVersionNumberColumns)
+            ' enables the version field. Unchecking both sprocs disables it whatever the
+            ' concurrency values.
+            If DBETables.tbl_updateconcurrency = ConcurrencyTypeOptions.UseVersionColumns OrElse _
+                DBETables.tbl_updateconcurrency = ConcurrencyTypeOptions.UseVersionNumberColumns Then
                 ShouldBeEnabled = True
             End If
         End If
 
         If chkCreateDeleteSproc.Checked Then
-            If DBETables.tbl_deleteconcurrency = CType(4, ConcurrencyTypeOptions) OrElse _
-                DBETables.tbl_deleteconcurrency = CType(2, ConcurrencyTypeOptions) Then
+            If DBETables.tbl_deleteconcurrency = ConcurrencyTypeOptions.UseVersionColumns OrElse _
+                DBETables.tbl_deleteconcurrency = ConcurrencyTypeOptions.UseVersionNumberColumns Then
                 ShouldBeEnabled = True
             End If
         End If
