@@ -129,8 +129,8 @@ Public Class DeploymentPackageProperties
 
 
     Private Sub cmdServerOrFileName_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdServerOrFileName.Click
-        ' Any import type other than 1 browses for an XML file instead of a server.
-        If CInt(cboImportType.SelectedValue) = 1 Then
+        ' Any import type other than FromLiveSQLServer browses for an XML file instead of a server.
+        If CInt(cboImportType.SelectedValue) = DBEDeploymentDataImportType.FromLiveSQLServer Then
             Dim bs As New BrowseSQLServers
             If bs.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 txtServerorFileName.Text = bs.SelectedSQLServer.Trim()
