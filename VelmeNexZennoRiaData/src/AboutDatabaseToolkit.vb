@@ -3,7 +3,7 @@ Imports System.Reflection
 
 Public Class AboutDatabaseToolkit
 
-    Private Sub AboutMessaging_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub AboutDatabaseToolkit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim fvi As FileVersionInfo
         ' Shows the file version resource, which can differ from the assembly version; a missing

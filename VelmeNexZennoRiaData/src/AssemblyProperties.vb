@@ -41,7 +41,7 @@ Public Class AssemblyProperties
     End Sub
 
 
-    Private Sub IndexProperties_AfterSave(ByVal e As VelmeNex.ZennoRia.UI.Windows.Forms.AfterSaveUndoByFormEventArgs) Handles Me.AfterSave
+    Private Sub AssemblyProperties_AfterSave(ByVal e As VelmeNex.ZennoRia.UI.Windows.Forms.AfterSaveUndoByFormEventArgs) Handles Me.AfterSave
 
         ' Sets the table to dirty
         DBEMod.DBEIncrementVersion(_ProfilePK, DBEngine.SQL.DBEObjectType.Assembly)

@@ -39,7 +39,7 @@ Public Class IndexProperties
             Messaging.MessageForm.ShowMessageByKey("DMTIndexMissingFields")
         End If
     End Sub
-    Private Sub DBENewIndex_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub IndexProperties_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' An idx_type of None disables the unique option, and grpUnique is enabled only when
         ' chkUnique is both enabled and checked.
         chkUnique.Enabled = IIf(DBEIndexes.idx_type = DBEngine.SQL.SQLIndexType.None, False, True)

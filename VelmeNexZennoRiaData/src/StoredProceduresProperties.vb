@@ -34,7 +34,7 @@ Public Class StoredProceduresProperties
 
     End Sub
 
-    Private Sub IndexProperties_AfterSave(ByVal e As AfterSaveUndoByFormEventArgs) Handles MyBase.AfterSave
+    Private Sub StoredProceduresProperties_AfterSave(ByVal e As AfterSaveUndoByFormEventArgs) Handles MyBase.AfterSave
 
         ' Increment the version so that we know an update has been made in the
         ' database and we can determine to update or not.

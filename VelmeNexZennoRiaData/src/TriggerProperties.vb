@@ -64,7 +64,7 @@ Public Class TriggerProperties
         End If
     End Sub
 
-    Private Sub IndexProperties_AfterSave(ByVal e As AfterSaveUndoByFormEventArgs) Handles MyBase.AfterSave
+    Private Sub TriggerProperties_AfterSave(ByVal e As AfterSaveUndoByFormEventArgs) Handles MyBase.AfterSave
         Me.DialogResult = DialogResult.OK
     End Sub
 

@@ -34,7 +34,7 @@ Public Class UserDefinedFunctionProperties
 
     End Sub
 
-    Private Sub IndexProperties_AfterSave(ByVal e As VelmeNex.ZennoRia.UI.Windows.Forms.AfterSaveUndoByFormEventArgs) Handles Me.AfterSave
+    Private Sub UserDefinedFunctionProperties_AfterSave(ByVal e As VelmeNex.ZennoRia.UI.Windows.Forms.AfterSaveUndoByFormEventArgs) Handles Me.AfterSave
         ' Every successful save bumps the profile's version for user-defined functions.
         DBEMod.DBEIncrementVersion(_ProfilePK, VelmeNex.ZennoRia.DBEngine.SQL.DBEObjectType.UserDefinedFunctions)
         Me.DialogResult = Windows.Forms.DialogResult.OK

@@ -71,7 +71,7 @@ Public Class ViewIndexProperties
     ''' After a save, raise the stored version of the profile's views and return OK, which closes
     ''' the dialog.
     ''' </summary>
-    Private Sub IndexProperties_AfterSave(ByVal e As AfterSaveUndoByFormEventArgs) Handles Me.AfterSave
+    Private Sub ViewIndexProperties_AfterSave(ByVal e As AfterSaveUndoByFormEventArgs) Handles Me.AfterSave
         ' Increment version
         DBEIncrementVersion(_ProfilePK, DBEngine.SQL.DBEObjectType.Views)
 
@@ -84,7 +84,7 @@ Public Class ViewIndexProperties
     ''' An index needs at least one field. Deleted field rows are not counted, so deleting every
     ''' field also blocks the save.
     ''' </summary>
-    Private Sub IndexProperties_BeforeSave(ByVal e As BeforeSaveUndoByFormEventArgs) Handles Me.BeforeSave
+    Private Sub ViewIndexProperties_BeforeSave(ByVal e As BeforeSaveUndoByFormEventArgs) Handles Me.BeforeSave
         ' Check to see if a field exists for the index, if not, cancel save
         If DBEViewIndexFields.Count = 0 Then
             ' Cancel the save event
@@ -97,7 +97,7 @@ Public Class ViewIndexProperties
 
     End Sub
 
-    Private Sub DBENewIndex_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub ViewIndexProperties_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Enable the pad index checkbox depending on the fill factor
         chkPadIndex.Enabled = IIf(numFillFactor.Value > 0, True, False)
 

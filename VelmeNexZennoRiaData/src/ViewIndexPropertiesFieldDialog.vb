@@ -34,7 +34,7 @@ Public Class ViewIndexPropertiesFieldDialog
         DialogResult = DialogResult.Cancel
     End Sub
 
-    Private Sub IndexPropertiesFieldDialog_UnsavedChangesExist(ByVal e As VelmeNex.ZennoRia.Business.UnsavedChangesExistEventArgs) Handles Me.UnsavedChangesExist
+    Private Sub ViewIndexPropertiesFieldDialog_UnsavedChangesExist(ByVal e As VelmeNex.ZennoRia.Business.UnsavedChangesExistEventArgs) Handles Me.UnsavedChangesExist
         ' making it return false all the time
         e.ExitStatus = Business.ExitStatus.CancelSelected
     End Sub

@@ -32,7 +32,7 @@ Public Class ViewProperties
 
 	End Sub
 
-	Private Sub IndexProperties_AfterSave(ByVal e As VelmeNex.ZennoRia.UI.Windows.Forms.AfterSaveUndoByFormEventArgs) Handles MyBase.AfterSave
+	Private Sub ViewProperties_AfterSave(ByVal e As VelmeNex.ZennoRia.UI.Windows.Forms.AfterSaveUndoByFormEventArgs) Handles MyBase.AfterSave
 
         ' The version is bumped only after a successful save.
         DBEIncrementVersion(_ProfilePK, DBEObjectType.DBEView)
