@@ -162,10 +162,10 @@ Public Class DatabaseMain
 
     End Sub
 
-    Private Sub RemoveOpenProfileLinkItem(ByVal ProjectPK As Integer)
+    Private Sub RemoveOpenProfileLinkItem(ByVal ProfilePK As Integer)
 
         ' The lookup key must match the text AddFormToLinkMenu used for this profile.
-        tlmOpenProfiles.ItemCollection.Remove(tlmOpenProfiles.ItemCollection.Item(ProjectPK.ToString))
+        tlmOpenProfiles.ItemCollection.Remove(tlmOpenProfiles.ItemCollection.Item(ProfilePK.ToString))
         tlmOpenProfiles.Invalidate()
 
     End Sub
