@@ -77,10 +77,8 @@ Public Class StoredProceduresProperties
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Dim r As SaveUndoResult
-        r = Me.Undo
         ' If the undo fails, the dialog stays open and the flag keeps its value.
-        If r = SaveUndoResult.Success Then
+        If Me.Undo = SaveUndoResult.Success Then
             _IsCategoryChanged = False
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End If
@@ -88,8 +86,6 @@ Public Class StoredProceduresProperties
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
-        Dim r As SaveUndoResult
-
         'determine if the category is changed.
         If Me.DBEProcedures.CurrentRow.RowState = DataRowState.Added Then
             ' A new procedure always counts as a category change, so callers reading
@@ -101,10 +97,9 @@ Public Class StoredProceduresProperties
             _IsCategoryChanged = Not Me.DBEProcedures.CurrentRow("sp_Category", System.Data.DataRowVersion.Current).Equals(Me.DBEProcedures.CurrentRow("sp_Category", System.Data.DataRowVersion.Original))
         End If
 
-        r = Me.Save
         ' AfterSave also sets OK and raises the profile's version counter, and a failed save
         ' leaves the dialog open.
-        If r = SaveUndoResult.Success Then
+        If Me.Save = SaveUndoResult.Success Then
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
 
