@@ -359,12 +359,9 @@ Public Class DeploymentDataWizard
     ''' </summary>
     Private Sub CreateNewPackageRow()
 
-        Dim dpData As DBEDeploymentDataBO
-
         DbeDeploymentData.NewRow()
 
-        dpData = DbeDeploymentData
-        With dpData
+        With DbeDeploymentData
             .dd_dbe_pk = _ProfilePK
             .dd_database = DbeDatabases.db_pk
             .dd_desc = "Created through the Deployment Package Wizard and includes the following projects:" & Chr(13) & Chr(10) & Chr(13) & Chr(10)
