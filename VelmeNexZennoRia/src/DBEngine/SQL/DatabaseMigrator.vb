@@ -439,7 +439,7 @@ Namespace DBEngine.SQL
 
                 Me.SendEvent(MigratorEvent.ProgressUpdate, "Building index " & IndexName & " on " & Schema & "." & Name & "...", "")
                 If Exists IsNot Nothing AndAlso CInt(Exists) = 0 Then
-                    If GetValue(Index, "idx_type", 2) = 1 Then
+                    If GetValue(Index, "idx_type", CInt(SQLIndexType.NonUnique)) = SQLIndexType.Unique Then
                         Me.Execute(Connection, "ALTER TABLE " & Quote(Schema, Name) & " ADD CONSTRAINT " & Quote(IndexName) & " UNIQUE " & Clustered & _
                             " (" & Columns & ")" & GetIndexOptions(GetValue(Index, "idx_fillfactor", 0), GetValue(Index, "idx_padindex", False), False))
                     Else
