@@ -131,15 +131,15 @@ Namespace DBEngine.SQL
             Dim result As New List(Of DBEngine.SQL.SQLServerInfo)
             ' False asks SMO to browse the network, not just this machine. This needs no open
             ' connection.
-            Dim ActualServers As DataTable = SmoApplication.EnumAvailableSqlServers(False)
+            Dim AvailableServers As DataTable = SmoApplication.EnumAvailableSqlServers(False)
 
-            If ActualServers.Rows.Count > 0 Then
+            If AvailableServers.Rows.Count > 0 Then
                 Dim DR As DataRow
                 Dim Server As DBEngine.SQL.SQLServerInfo
                 Dim Exists As Boolean
 
-                For Row As Integer = 0 To ActualServers.Rows.Count - 1
-                    DR = ActualServers.Rows(Row)
+                For Row As Integer = 0 To AvailableServers.Rows.Count - 1
+                    DR = AvailableServers.Rows(Row)
                     Exists = False
 
                     ' A row repeating a name already listed, ignoring case, is skipped, so the
