@@ -58,7 +58,7 @@ Namespace Messaging
         ''' </summary>
         Public Sub ShowWaitWindow()
             Dim owner As Form = TryCast(Me.SynchronizingObject, Form)
-            Dim text As New FlowLayoutPanel()
+            Dim textPanel As New FlowLayoutPanel()
 
             Me.HideWaitWindow()
             Me._Window = New Form()
@@ -68,14 +68,14 @@ Namespace Messaging
             Me._Window.StartPosition = FormStartPosition.Manual
             Me._Window.BackColor = SystemColors.Info
             Me._Window.Padding = New Padding(12)
-            text.FlowDirection = FlowDirection.TopDown
-            text.Dock = DockStyle.Fill
-            text.AutoSize = True
+            textPanel.FlowDirection = FlowDirection.TopDown
+            textPanel.Dock = DockStyle.Fill
+            textPanel.AutoSize = True
             If Me.DisplayTitle Then
-                text.Controls.Add(CreateLabel(Me.Title, Me.TitleFont))
+                textPanel.Controls.Add(CreateLabel(Me.Title, Me.TitleFont))
             End If
-            text.Controls.Add(CreateLabel(Me.Message, Me.MessageFont))
-            Me._Window.Controls.Add(text)
+            textPanel.Controls.Add(CreateLabel(Me.Message, Me.MessageFont))
+            Me._Window.Controls.Add(textPanel)
             If Me.AutoSizeForm Then
                 Me._Window.AutoSize = True
                 Me._Window.AutoSizeMode = AutoSizeMode.GrowAndShrink
