@@ -338,7 +338,7 @@ Namespace UI.Windows.Forms
                 If bounds IsNot Nothing Then
                     Me.StartPosition = FormStartPosition.Manual
                     Me.Bounds = CType(New RectangleConverter().ConvertFromInvariantString(CStr(bounds)), Rectangle)
-                    Me.WindowState = CType(Registry.GetValue(Me.RegistryRepositoryKey, "SF_FormState", 0), FormWindowState)
+                    Me.WindowState = CType(Registry.GetValue(Me.RegistryRepositoryKey, "SF_FormState", CInt(FormWindowState.Normal)), FormWindowState)
                 End If
             End If
             MyBase.OnLoad(e)
