@@ -513,9 +513,8 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
         /// </summary>
         private void AdjustControlDimensionsToBodyState()
         {
-            // Despite its name, this value is a height: the collapsed control keeps its width and
-            // shrinks to the header plus the footer.
-            Int32 newWidth = 0;
+            // The collapsed control keeps its width and shrinks to the header plus the footer.
+            Int32 newHeight = 0;
 
             // don't mess up the control until we're fully loaded
             if (!this._IsLoaded) return;
@@ -524,16 +523,16 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
             if (!this.IsBodyShown)
             {
                 // reidentify the header size
-                newWidth = this.HeaderTextArea.Height + 4 + (this._ShowActionArea ? 0 : 1);
+                newHeight = this.HeaderTextArea.Height + 4 + (this._ShowActionArea ? 0 : 1);
 
                 // adjust for any notification area
-                newWidth += this._ShowNotificationArea ? this.NotificationArea.Height : 0;
+                newHeight += this._ShowNotificationArea ? this.NotificationArea.Height : 0;
 
                 // save the expanded size
                 this._PreCollapseSize = this.Size;
 
                 // determine if we need to adjust the container
-                this.Size = new Size(this.Width, newWidth);
+                this.Size = new Size(this.Width, newHeight);
             }
             // expand case and much easier.  Just pop it back to the original size
             else
@@ -1974,13 +1973,13 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
                 if (!this._IsBodyShown)
                 {
                     // reidentify the header size
-                    Int32 newWidth = this.HeaderTextArea.Height + 4 + (this._ShowActionArea ? 0 : 1);
+                    Int32 newHeight = this.HeaderTextArea.Height + 4 + (this._ShowActionArea ? 0 : 1);
 
                     // adjust for any notification area
-                    newWidth += this._ShowNotificationArea ? this.NotificationArea.Height : 0;
+                    newHeight += this._ShowNotificationArea ? this.NotificationArea.Height : 0;
 
                     // determine if we need to adjust the container
-                    this.Size = new Size(this.Width, newWidth);
+                    this.Size = new Size(this.Width, newHeight);
                 }
 
                 this.Invalidate();
