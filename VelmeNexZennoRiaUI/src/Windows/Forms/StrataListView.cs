@@ -2567,29 +2567,29 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 				/// </summary>
 				public StrataListViewItem[] GetCheckedItems(int columnIndex)
 					{
-						List<StrataListViewItem> _Items = new List<StrataListViewItem>();
+						List<StrataListViewItem> _CheckedItems = new List<StrataListViewItem>();
 						foreach (StrataListViewItem item in this._Items)
 							{
 								if (columnIndex == 0)
 									{
 										if (item.CheckedState != StrataCheckedState.Unchecked)
 											{
-												_Items.Add(item);
+												_CheckedItems.Add(item);
 											}
 									}
 								else
 									{
 										if (item.SubItems[columnIndex - 1].CheckedState != StrataCheckedState.Unchecked)
 											{
-												_Items.Add(item);
+												_CheckedItems.Add(item);
 											}
 									}
 							}
-						return _Items.ToArray();
+						return _CheckedItems.ToArray();
 					}
 				public StrataListViewItem GetActiveRadioItem(int columnIndex)
 					{
-						List<StrataListViewItem> _Items = new List<StrataListViewItem>();
+						List<StrataListViewItem> _CheckedItems = new List<StrataListViewItem>();
 						foreach (StrataListViewItem item in this._Items)
 							{
 								if (columnIndex == 0)
@@ -2606,18 +2606,18 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 									{
 										if (item.RadioState == StrataRadioState.Checked)
 											{
-												_Items.Add(item);
+												_CheckedItems.Add(item);
 											}
 									}
 								else
 									{
 										if (item.SubItems[columnIndex - 1].RadioState == StrataRadioState.Checked)
 											{
-												_Items.Add(item);
+												_CheckedItems.Add(item);
 											}
 									}
 							}
-						return _Items.Count > 0 ? _Items[0] : null;
+						return _CheckedItems.Count > 0 ? _CheckedItems[0] : null;
 					}
 				public void ScrollToBottom()
 					{
@@ -3477,15 +3477,15 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 					{
 						get
 							{
-								List<StrataListViewItem> _Items = new List<StrataListViewItem>();
+								List<StrataListViewItem> _SelectedItems = new List<StrataListViewItem>();
 								foreach (StrataListViewItem item in this._Items)
 									{
 										if (item.Selected)
 											{
-												_Items.Add(item);
+												_SelectedItems.Add(item);
 											}
 									}
-								return _Items.ToArray();
+								return _SelectedItems.ToArray();
 							}
 					}
 				[Category(LV_BEHAVIOR)]
