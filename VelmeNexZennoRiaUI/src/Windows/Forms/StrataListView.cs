@@ -274,10 +274,10 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 									{
 										if (item.EmbeddedControlType == StrataEmbeddedControlType.Link)
 											_Links.Add(item);
-										foreach (StrataListViewItemBase base1 in item.SubItems)
+										foreach (StrataListViewItemBase subItem in item.SubItems)
 											{
-												if (base1.EmbeddedControlType == StrataEmbeddedControlType.Link)
-													_Links.Add(base1);
+												if (subItem.EmbeddedControlType == StrataEmbeddedControlType.Link)
+													_Links.Add(subItem);
 											}
 									}
 								return _Links.ToArray();
@@ -353,7 +353,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 					{
 						bool _FoundColumn = false;
 						int _ColumnIndex;
-						Graphics _G;
+						Graphics _Graphics;
 						int _NewWidth;
 						int _BiggestWidthFromItems = 0;
 						if (!this._ColumnsClickable || !this._AllowColumnResize)
@@ -365,7 +365,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 								if (column.SelectionRight.Contains(e.Location))
 									{
 										_FoundColumn = true;
-										_G = this.CreateGraphics();
+										_Graphics = this.CreateGraphics();
 										_ColumnIndex = this._Columns.IndexOf(column);
 										foreach (StrataListViewItem item in this._Items)
 											{
@@ -373,7 +373,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 												// SubItems[n - 1].
 												if (_ColumnIndex == 0)
 													{
-														SizeF _ItemSize = _G.MeasureString(item.Text, this._TextFont);
+														SizeF _ItemSize = _Graphics.MeasureString(item.Text, this._TextFont);
 														_NewWidth = (int)Math.Ceiling(_ItemSize.Width) + item.LeftMargin;
 														if (this.SmallImageList != null)
 															if ((item.ImageIndex >= 0) || (!String.IsNullOrEmpty(item.ImageKey)))
@@ -381,7 +381,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 													}
 												else
 													{
-														SizeF _ItemSize = _G.MeasureString(item.SubItems[_ColumnIndex - 1].Text, this._TextFont);
+														SizeF _ItemSize = _Graphics.MeasureString(item.SubItems[_ColumnIndex - 1].Text, this._TextFont);
 														_NewWidth = (int)Math.Ceiling(_ItemSize.Width) + item.LeftMargin;
 														if (this.SmallImageList != null)
 															if ((item.SubItems[_ColumnIndex - 1].ImageIndex >= 0) || (!String.IsNullOrEmpty(item.SubItems[_ColumnIndex - 1].ImageKey)))
@@ -394,7 +394,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 											}
 										column.Width = _BiggestWidthFromItems + 20;
 										this._Columns.UpdateColumnBounds();
-										_G.Dispose();
+										_Graphics.Dispose();
 										this.Invalidate();
 										break;
 									}
@@ -1082,7 +1082,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 				private void RenderBackground(Graphics dc)
 					{
 						LinearGradientBrush _bgb = new LinearGradientBrush(this.ClientRectangle, this._DrawBackgroundColorBegin, this._DrawBackgroundColorEnd, this._DrawBackgroundGradientDirection);
-						GraphicsState _gS = dc.Save();
+						GraphicsState _SavedState = dc.Save();
 						Pen _Border = new Pen(this._DrawBorderColor, 1.0f);
 						dc.FillRectangle(_bgb, this.ClientRectangle);
 						if (this._ShowBorder)
@@ -1091,14 +1091,14 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 								dc.DrawRectangle(_Border, new Rectangle(0, 0, this.Width-1, this.Height-1));
 							}
 						_bgb.Dispose();
-						dc.Restore(_gS);
+						dc.Restore(_SavedState);
 					}
 				private void RenderColumnHeader(Graphics dc, StrataListViewColumn column)
 					{
 						LinearGradientBrush _bgb = new LinearGradientBrush(column.Bounds, this._ap.MenuStripGradientEnd, this._ap.MenuStripGradientEnd, this._ap.ThemedLinkMenuItemBackNormalDirection);
-						GraphicsState _gS = dc.Save();
+						GraphicsState _SavedState = dc.Save();
 						Pen _Border = new Pen(Color.FromArgb(128, this._ap.ThemedLinkMenuItemBorderColor), 1.0f);
-						Rectangle _BrdrRectangle = new Rectangle(column.Bounds.Left, column.Bounds.Top, column.Bounds.Width - 1, column.Bounds.Height - 1);
+						Rectangle _BorderRectangle = new Rectangle(column.Bounds.Left, column.Bounds.Top, column.Bounds.Width - 1, column.Bounds.Height - 1);
 						Rectangle _TxtRectangle = new Rectangle(column.Bounds.Left+2, column.Bounds.Top + 2, column.Bounds.Width - 1 - 4, column.Bounds.Height - 1 - 4);
 						SolidBrush _TxtBrush = new SolidBrush(this._ap.ThemedLinkMenuItemTextNormalColor);
 						StringFormat _TxtFormat = new StringFormat(StringFormatFlags.NoWrap);
@@ -1107,15 +1107,15 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 						_TxtFormat.Trimming = StringTrimming.EllipsisCharacter;
 						dc.FillRectangle(_bgb, column.Bounds);
 						dc.SmoothingMode = SmoothingMode.None;
-						dc.DrawLine(Pens.White, _BrdrRectangle.Left, _BrdrRectangle.Top, _BrdrRectangle.Right-1, _BrdrRectangle.Top);
-						dc.DrawLine(Pens.White, _BrdrRectangle.Left, _BrdrRectangle.Top, _BrdrRectangle.Left, _BrdrRectangle.Bottom-1);
-						dc.DrawLine(_Border, _BrdrRectangle.Right, _BrdrRectangle.Top, _BrdrRectangle.Right, _BrdrRectangle.Bottom);
-						using (Image _I = ApplicationTheme.RenderGlassOverlay(_BrdrRectangle))
+						dc.DrawLine(Pens.White, _BorderRectangle.Left, _BorderRectangle.Top, _BorderRectangle.Right-1, _BorderRectangle.Top);
+						dc.DrawLine(Pens.White, _BorderRectangle.Left, _BorderRectangle.Top, _BorderRectangle.Left, _BorderRectangle.Bottom-1);
+						dc.DrawLine(_Border, _BorderRectangle.Right, _BorderRectangle.Top, _BorderRectangle.Right, _BorderRectangle.Bottom);
+						using (Image _GlassOverlay = ApplicationTheme.RenderGlassOverlay(_BorderRectangle))
 							{
-								dc.DrawImage(_I, _BrdrRectangle.Left, _BrdrRectangle.Top, _BrdrRectangle.Width, _BrdrRectangle.Height);
+								dc.DrawImage(_GlassOverlay, _BorderRectangle.Left, _BorderRectangle.Top, _BorderRectangle.Width, _BorderRectangle.Height);
 							}
 						dc.DrawString(column.Text, this._ColumnFont, _TxtBrush, _TxtRectangle, _TxtFormat);
-						dc.Restore(_gS);
+						dc.Restore(_SavedState);
 						_TxtFormat.Dispose();
 						_Border.Dispose();
 						_TxtBrush.Dispose();
@@ -1124,9 +1124,9 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 				private void RenderColumnHeader_Hover(Graphics dc, StrataListViewColumn column)
 					{
 						LinearGradientBrush _bgb = new LinearGradientBrush(column.Bounds, this._ap.MenuStripGradientBegin, this._ap.MenuStripGradientEnd, this._ap.ThemedLinkMenuItemBackNormalDirection);
-						GraphicsState _gS = dc.Save();
+						GraphicsState _SavedState = dc.Save();
 						Pen _Border = new Pen(Color.FromArgb(128, this._ap.ThemedLinkMenuItemBorderColor), 1.0f);
-						Rectangle _BrdrRectangle = new Rectangle(column.Bounds.Left, column.Bounds.Top, column.Bounds.Width - 1, column.Bounds.Height - 1);
+						Rectangle _BorderRectangle = new Rectangle(column.Bounds.Left, column.Bounds.Top, column.Bounds.Width - 1, column.Bounds.Height - 1);
 						Rectangle _TxtRectangle = new Rectangle(column.Bounds.Left + 2, column.Bounds.Top + 2, column.Bounds.Width - 1 - 4, column.Bounds.Height - 1 - 4);
 						SolidBrush _TxtBrush = new SolidBrush(this._ap.ThemedLinkMenuItemTextNormalColor);
 						StringFormat _TxtFormat = new StringFormat(StringFormatFlags.NoWrap);
@@ -1135,15 +1135,15 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 						_TxtFormat.Trimming = StringTrimming.EllipsisCharacter;
 						dc.FillRectangle(_bgb, column.Bounds);
 						dc.SmoothingMode = SmoothingMode.None;
-						dc.DrawLine(Pens.White, _BrdrRectangle.Left, _BrdrRectangle.Top, _BrdrRectangle.Right - 1, _BrdrRectangle.Top);
-						dc.DrawLine(Pens.White, _BrdrRectangle.Left, _BrdrRectangle.Top, _BrdrRectangle.Left, _BrdrRectangle.Bottom - 1);
-						dc.DrawLine(_Border, _BrdrRectangle.Right, _BrdrRectangle.Top, _BrdrRectangle.Right, _BrdrRectangle.Bottom);
-						using (Image _I = ApplicationTheme.RenderGlassOverlay(_BrdrRectangle))
+						dc.DrawLine(Pens.White, _BorderRectangle.Left, _BorderRectangle.Top, _BorderRectangle.Right - 1, _BorderRectangle.Top);
+						dc.DrawLine(Pens.White, _BorderRectangle.Left, _BorderRectangle.Top, _BorderRectangle.Left, _BorderRectangle.Bottom - 1);
+						dc.DrawLine(_Border, _BorderRectangle.Right, _BorderRectangle.Top, _BorderRectangle.Right, _BorderRectangle.Bottom);
+						using (Image _GlassOverlay = ApplicationTheme.RenderGlassOverlay(_BorderRectangle))
 							{
-								dc.DrawImage(_I, _BrdrRectangle.Left, _BrdrRectangle.Top, _BrdrRectangle.Width, _BrdrRectangle.Height);
+								dc.DrawImage(_GlassOverlay, _BorderRectangle.Left, _BorderRectangle.Top, _BorderRectangle.Width, _BorderRectangle.Height);
 							}
 						dc.DrawString(column.Text, this._ColumnFont, _TxtBrush, _TxtRectangle, _TxtFormat);
-						dc.Restore(_gS);
+						dc.Restore(_SavedState);
 						_TxtFormat.Dispose();
 						_Border.Dispose();
 						_TxtBrush.Dispose();
@@ -1212,7 +1212,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 				private void RenderGroupItem_LineBelow(Graphics dc, Rectangle renderBounds, StrataListViewGroup group, Rectangle textBounds)
 					{
 						StringFormat _Format = new StringFormat(StringFormatFlags.NoWrap);
-						GraphicsState _G = dc.Save();
+						GraphicsState _SavedState = dc.Save();
 						LinearGradientBrush _Lgb = new LinearGradientBrush(
 							new Rectangle(renderBounds.Left, 0, renderBounds.Width + 2, 2),
 							StrataRenderingBasics.GetColorByBrightness(false, this._ap.HeaderAlternateGradientBegin, this._ap.HeaderAlternateGradientEnd),
@@ -1230,7 +1230,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 						_Lgb.Dispose();
 						_Format.Dispose();
 						_Txt.Dispose();
-						dc.Restore(_G);
+						dc.Restore(_SavedState);
 					}
 				/// <summary>
 				/// Draws the group text, then horizontal lines at mid-height beside it. The line
@@ -1239,7 +1239,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 				private void RenderGroupItem_LineBeside(Graphics dc, Rectangle renderBounds, StrataListViewGroup group, Rectangle textBounds)
 					{
 						StringFormat _Format = new StringFormat(StringFormatFlags.NoWrap);
-						GraphicsState _G = dc.Save();
+						GraphicsState _SavedState = dc.Save();
 						Brush _LineColor = new SolidBrush(StrataRenderingBasics.GetColorByBrightness(false, this._ap.HeaderAlternateGradientBegin, this._ap.HeaderAlternateGradientEnd));
 						Pen _Border = new Pen(_LineColor, 1.0f);
 						Brush _Txt = new SolidBrush(group.TextColor);
@@ -1250,7 +1250,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 						dc.SmoothingMode = SmoothingMode.HighQuality;
 						dc.DrawString(group.Text, this._GroupFont, _Txt, textBounds, _Format);
 						dc.SmoothingMode = SmoothingMode.None;
-						SizeF _MS = dc.MeasureString(group.Text, this._GroupFont, new SizeF(textBounds.Width, textBounds.Height), _Format);
+						SizeF _TxtSize = dc.MeasureString(group.Text, this._GroupFont, new SizeF(textBounds.Width, textBounds.Height), _Format);
 						_TxtY = textBounds.Top + (int)Math.Ceiling(textBounds.Height / 2.0);
 						_TxtCenter = textBounds.Left + ((int)textBounds.Width / 2);
 						if (this._GroupCollapseSupport == StrataListGroupCollapseType.None)
@@ -1258,14 +1258,14 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 								switch (group.Alignment)
 									{
 										case StringAlignment.Near:
-											dc.DrawLine(_Border, textBounds.Left + _MS.Width + 2, (float)_TxtY, (float)(renderBounds.Right - 4), (float)_TxtY);
+											dc.DrawLine(_Border, textBounds.Left + _TxtSize.Width + 2, (float)_TxtY, (float)(renderBounds.Right - 4), (float)_TxtY);
 											break;
 										case StringAlignment.Center:
-											dc.DrawLine(_Border, textBounds.Left + 2, (float)_TxtY, (float)(_TxtCenter - (_MS.Width / 2) - 4), (float)_TxtY);
-											dc.DrawLine(_Border, (float)(_TxtCenter + (_MS.Width / 2) + 4), (float)_TxtY, (float)(textBounds.Right - 4), (float)_TxtY);
+											dc.DrawLine(_Border, textBounds.Left + 2, (float)_TxtY, (float)(_TxtCenter - (_TxtSize.Width / 2) - 4), (float)_TxtY);
+											dc.DrawLine(_Border, (float)(_TxtCenter + (_TxtSize.Width / 2) + 4), (float)_TxtY, (float)(textBounds.Right - 4), (float)_TxtY);
 											break;
 										case StringAlignment.Far:
-											dc.DrawLine(_Border, (float)(textBounds.Left + 2), (float)_TxtY, ((float)textBounds.Right - _MS.Width - 4), (float)_TxtY);
+											dc.DrawLine(_Border, (float)(textBounds.Left + 2), (float)_TxtY, ((float)textBounds.Right - _TxtSize.Width - 4), (float)_TxtY);
 											break;
 									}
 							}
@@ -1276,33 +1276,33 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 										case StringAlignment.Near:
 											if (this._GroupCollapseButtonLocation == StrataListGroupCollapseButtonLocation.Left)
 												{
-													dc.DrawLine(_Border, textBounds.Left + _MS.Width + 2, _TxtY, (float)(group.ButtonBounds.Left - 4), _TxtY);
+													dc.DrawLine(_Border, textBounds.Left + _TxtSize.Width + 2, _TxtY, (float)(group.ButtonBounds.Left - 4), _TxtY);
 												}
 											else
 												{
-													dc.DrawLine(_Border, textBounds.Left + _MS.Width + 2, _TxtY, (float)(renderBounds.Right - 4), _TxtY);
+													dc.DrawLine(_Border, textBounds.Left + _TxtSize.Width + 2, _TxtY, (float)(renderBounds.Right - 4), _TxtY);
 												}
 											break;
 										case StringAlignment.Center:
 											if (this._GroupCollapseButtonLocation == StrataListGroupCollapseButtonLocation.Left)
 												{
-													dc.DrawLine(_Border, textBounds.Left + 2, _TxtY, (float)(_TxtCenter - (_MS.Width / 2) - 4), _TxtY);
-													dc.DrawLine(_Border, (float)(_TxtCenter + (_MS.Width / 2) + 4), _TxtY, group.ButtonBounds.Left - 4, _TxtY);
+													dc.DrawLine(_Border, textBounds.Left + 2, _TxtY, (float)(_TxtCenter - (_TxtSize.Width / 2) - 4), _TxtY);
+													dc.DrawLine(_Border, (float)(_TxtCenter + (_TxtSize.Width / 2) + 4), _TxtY, group.ButtonBounds.Left - 4, _TxtY);
 												}
 											else
 												{
-													dc.DrawLine(_Border, group.ButtonBounds.Right + 2, _TxtY, (float)(_TxtCenter - (_MS.Width / 2) - 4), _TxtY);
-													dc.DrawLine(_Border, (float)(_TxtCenter + (_MS.Width / 2) + 4), _TxtY, (float)(textBounds.Right - 4), _TxtY);
+													dc.DrawLine(_Border, group.ButtonBounds.Right + 2, _TxtY, (float)(_TxtCenter - (_TxtSize.Width / 2) - 4), _TxtY);
+													dc.DrawLine(_Border, (float)(_TxtCenter + (_TxtSize.Width / 2) + 4), _TxtY, (float)(textBounds.Right - 4), _TxtY);
 												}
 											break;
 										case StringAlignment.Far:
 											if (this._GroupCollapseButtonLocation == StrataListGroupCollapseButtonLocation.Left)
 												{
-													dc.DrawLine(_Border, (float)(textBounds.Left + 2), _TxtY, ((float)textBounds.Right - _MS.Width - 4), _TxtY);
+													dc.DrawLine(_Border, (float)(textBounds.Left + 2), _TxtY, ((float)textBounds.Right - _TxtSize.Width - 4), _TxtY);
 												}
 											else
 												{
-													dc.DrawLine(_Border, (float)(group.ButtonBounds.Right + 2), _TxtY, ((float)textBounds.Right - _MS.Width - 4), _TxtY);
+													dc.DrawLine(_Border, (float)(group.ButtonBounds.Right + 2), _TxtY, ((float)textBounds.Right - _TxtSize.Width - 4), _TxtY);
 												}
 											break;
 									}
@@ -1311,7 +1311,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 						_LineColor.Dispose();
 						_Format.Dispose();
 						_Txt.Dispose();
-						dc.Restore(_G);
+						dc.Restore(_SavedState);
 					}
 				/// <summary>
 				/// A hovered or pressed group gets an extra white gradient over its rounded
@@ -1320,8 +1320,8 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 				private void RenderGroupItem_RoundedRectangle(Graphics dc, Rectangle renderBounds, StrataListViewGroup group, Rectangle textBounds)
 					{
 						StringFormat _Format = new StringFormat(StringFormatFlags.NoWrap);
-						Rectangle _RndRctngle = new Rectangle(renderBounds.Left + 2, renderBounds.Top + 1, renderBounds.Width - 3, renderBounds.Height - 2);
-						GraphicsPath _Path = StrataRenderingBasics.CreateRoundedRectangle(_RndRctngle, 5);
+						Rectangle _RoundedRectangle = new Rectangle(renderBounds.Left + 2, renderBounds.Top + 1, renderBounds.Width - 3, renderBounds.Height - 2);
+						GraphicsPath _Path = StrataRenderingBasics.CreateRoundedRectangle(_RoundedRectangle, 5);
 						Pen _Border = new Pen(this._ap.BorderColor, 1.0f);
 						Pen _BorderGlare = new Pen(Color.FromArgb(128, Color.White));
 						Brush _Txt = new SolidBrush(group.TextColor);
@@ -1337,8 +1337,8 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 							dc.FillPath(_GradientWhite, _Path);
 						dc.DrawString(group.Text, this._GroupFont, _Txt, textBounds, _Format);
 						dc.DrawPath(_Border, _Path);
-						dc.DrawLine(_BorderGlare, _RndRctngle.Left+5, _RndRctngle.Top+1, _RndRctngle.Right-5, _RndRctngle.Top+1);
-						dc.DrawArc(_BorderGlare, new RectangleF(_RndRctngle.Right - 6, _RndRctngle.Top + 1, 5, 5), 270, 90);
+						dc.DrawLine(_BorderGlare, _RoundedRectangle.Left+5, _RoundedRectangle.Top+1, _RoundedRectangle.Right-5, _RoundedRectangle.Top+1);
+						dc.DrawArc(_BorderGlare, new RectangleF(_RoundedRectangle.Right - 6, _RoundedRectangle.Top + 1, 5, 5), 270, 90);
 						_GradientWhite.Dispose();
 						_Format.Dispose();
 						_Txt.Dispose();
@@ -1359,7 +1359,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 								return;
 							}
 						LinearGradientBrush _bgb = new LinearGradientBrush(this.ColumnArea, this._ap.MenuStripGradientEnd, this._ap.MenuStripGradientEnd, this._ap.MenuStripGradientDirection);
-						GraphicsState _gS = dc.Save();
+						GraphicsState _SavedState = dc.Save();
 						Pen _Border = new Pen(Color.FromArgb(128, this._ap.ThemedLinkMenuItemBorderColor), 1.0f);
 						if (this._ShowBorder)
 							{
@@ -1376,7 +1376,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 							}
 						dc.DrawLine(_Border, this.ColumnArea.Left, this.ColumnArea.Bottom-1, this.ColumnArea.Right, this.ColumnArea.Bottom-1);
 						this.RenderSortGlyph(dc);
-						dc.Restore(_gS);
+						dc.Restore(_SavedState);
 						_Border.Dispose();
 						_bgb.Dispose();
 					}
@@ -1528,9 +1528,9 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 								// division before Ceiling. For example, an area 20 high with a 16
 								// px image gives an offset of 2.
 								int _ImgY = _ImageArea.Top + (int)Math.Ceiling((double)((_ImageArea.Height - _ImgToRender.Height) / 2));
-								Image _DtdImage = StrataRenderingBasics.DitherOrGrayScaleImage(_ImgToRender, _ItemToRender.RenderImagesAsDithered, _ItemToRender.RenderImagesAsGrayScale);
-								dc.DrawImage(_DtdImage, new Rectangle(_ImageArea.Left, _ImgY, this._SmallImageList.ImageSize.Width, this._SmallImageList.ImageSize.Height), new Rectangle(0, 0, _ImgToRender.Width, _ImgToRender.Height), GraphicsUnit.Pixel);
-								_DtdImage.Dispose();
+								Image _DisplayImage = StrataRenderingBasics.DitherOrGrayScaleImage(_ImgToRender, _ItemToRender.RenderImagesAsDithered, _ItemToRender.RenderImagesAsGrayScale);
+								dc.DrawImage(_DisplayImage, new Rectangle(_ImageArea.Left, _ImgY, this._SmallImageList.ImageSize.Width, this._SmallImageList.ImageSize.Height), new Rectangle(0, 0, _ImgToRender.Width, _ImgToRender.Height), GraphicsUnit.Pixel);
+								_DisplayImage.Dispose();
 							}
 						if (item.EmbeddedControlType == StrataEmbeddedControlType.Checkbox && item.CheckSupport != StrataCheckBoxSupportType.None)
 							{
