@@ -2289,8 +2289,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 							{
 								return;
 							}
-						int _Delta = e.Delta;
-						int _NewValue = this._VScroll.Value - _Delta * 1;
+						int _NewValue = this._VScroll.Value - e.Delta * 1;
 						if (_NewValue < 0)
 							{
 								_NewValue = 0;
@@ -2841,9 +2840,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 					{
 						get
 							{
-								int _W = this.Width;
-								int _H = this._ColumnHeight;
-								return new Rectangle(0, 0, _W, _H);
+								return new Rectangle(0, 0, this.Width, this._ColumnHeight);
 							}
 					}
 				[Category(LV_BEHAVIOR)]
