@@ -133,8 +133,8 @@ namespace VelmeNex.ZennoRia.UI.Rendering
 
             // The 7x4 glyph is centred in the area, rounding down. For a 17x20 area, the glyph
             // starts 5 pixels in and 8 pixels down.
-            left = (int)(renderArea.Left + (Convert.ToInt32(Math.Floor((double)(renderArea.Width - width) / 2))));
-            top = (int)(renderArea.Top + (Convert.ToInt32(Math.Floor((double)(renderArea.Height - height) / 2))));
+            left = renderArea.Left + (Convert.ToInt32(Math.Floor((double)(renderArea.Width - width) / 2)));
+            top = renderArea.Top + (Convert.ToInt32(Math.Floor((double)(renderArea.Height - height) / 2)));
 
             // This outlines a downward triangle: the top edge, a slant to a point 3 pixels in
             // along the bottom, then back to the start. CloseAllFigures closes the remaining edge.
@@ -164,8 +164,8 @@ namespace VelmeNex.ZennoRia.UI.Rendering
             {
                 // The high nibble is written first, so the byte 0x3F becomes the characters "3F"
                 // in upper case.
-                Result.Append(HexAlphabet[(int)(B >> 4)]);
-                Result.Append(HexAlphabet[(int)(B & 0xF)]);
+                Result.Append(HexAlphabet[B >> 4]);
+                Result.Append(HexAlphabet[B & 0xF]);
             }
 
             return Result.ToString();
@@ -1150,7 +1150,7 @@ namespace VelmeNex.ZennoRia.UI.Rendering
             // track gives 0.25, which is 24.75 pixels.
             floatPercent = (double)value / (double)maximum;
             barWidth = (float)(bRect.Width * floatPercent);
-            RectangleF progressRect = new RectangleF(bRect.Left, bRect.Top, (float)barWidth, bRect.Height);
+            RectangleF progressRect = new RectangleF(bRect.Left, bRect.Top, barWidth, bRect.Height);
 
             // A full bar reuses the track's shape so both ends are rounded. A partial bar rounds
             // only its left end.

@@ -1252,7 +1252,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 						dc.SmoothingMode = SmoothingMode.None;
 						SizeF _TxtSize = dc.MeasureString(group.Text, this._GroupFont, new SizeF(textBounds.Width, textBounds.Height), _Format);
 						_TxtY = textBounds.Top + (int)Math.Ceiling(textBounds.Height / 2.0);
-						_TxtCenter = textBounds.Left + ((int)textBounds.Width / 2);
+						_TxtCenter = textBounds.Left + (textBounds.Width / 2);
 						if (this._GroupCollapseSupport == StrataListGroupCollapseType.None)
 							{
 								switch (group.Alignment)
@@ -1789,7 +1789,7 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 							}
 						if (_ImgToRender != null)
 							{
-								dc.DrawImage(StrataRenderingBasics.DitherOrGrayScaleImage(_ImgToRender, item.RenderImagesAsDithered, item.RenderImagesAsGrayScale), 2 + _RenderBounds.Left, _RenderBounds.Top + (int)((_RenderBounds.Height - _ImgToRender.Height) / 2), _ImgToRender.Width, _ImgToRender.Height);
+								dc.DrawImage(StrataRenderingBasics.DitherOrGrayScaleImage(_ImgToRender, item.RenderImagesAsDithered, item.RenderImagesAsGrayScale), 2 + _RenderBounds.Left, _RenderBounds.Top + (_RenderBounds.Height - _ImgToRender.Height) / 2, _ImgToRender.Width, _ImgToRender.Height);
 							}
 						dc.DrawString(item.HeaderText, this._HeaderFont, _TxtBrush, _TxtDisplayArea, _SFormat);
 						_BgColor.Dispose();
