@@ -311,8 +311,8 @@ namespace VelmeNex.ZennoRia.UI.Rendering
             int sideIndexer = (int)sideToStartOn;
             // This builds the four sides in clockwise order, starting at sideToStartOn and
             // wrapping past Bottom back to Left. For example, starting at Right gives Right,
-            // Top... no: Right, Bottom, Left, Top. This relies on the enumeration values being 0
-            // to 3 in Left, Top, Right, Bottom order.
+            // Bottom, Left, Top. This relies on the enumeration values being 0 to 3 in Left, Top,
+            // Right, Bottom order.
             for (int looper = 0; looper <= 3; looper++)
             {
                 processOrderOfSides.Add((StrataRoundedCornerSideToStartOn)sideIndexer);
