@@ -115,14 +115,14 @@ namespace ClrAssemblyEnumerator
 
         private string GetTableDefinitionForFunction(MethodInfo method)
         {
-            object[] attributes2 = null;
+            object[] attributes = null;
 
-            attributes2 = method.GetCustomAttributes(typeof(SqlFunctionAttribute), false);
+            attributes = method.GetCustomAttributes(typeof(SqlFunctionAttribute), false);
 
             // We already know it exists
-            if (attributes2.Length > 0)
+            if (attributes.Length > 0)
             {
-                return (attributes2[0] as SqlFunctionAttribute).TableDefinition;
+                return (attributes[0] as SqlFunctionAttribute).TableDefinition;
             }
             else
             {
@@ -278,9 +278,9 @@ namespace ClrAssemblyEnumerator
             string name = null;
 
             types = _assembly.GetTypes();
-            foreach (Type type2 in types)
+            foreach (Type type in types)
             {
-                methodInfos = type2.GetMethods(BindingFlags.Static | BindingFlags.Public);
+                methodInfos = type.GetMethods(BindingFlags.Static | BindingFlags.Public);
                 foreach (MethodInfo method in methodInfos)
                 {
                     if (method.GetCustomAttributes(typeof(SqlProcedureAttribute), false).Length > 0)
@@ -316,15 +316,15 @@ namespace ClrAssemblyEnumerator
             BinaryReader br = new BinaryReader(stream);
 
             int infoCount = br.ReadInt32();
-            Dictionary<string, AssemblyInfo> dICT = new Dictionary<string, AssemblyInfo>(infoCount);
+            Dictionary<string, AssemblyInfo> infos = new Dictionary<string, AssemblyInfo>(infoCount);
 
             AssemblyInfo ai = null;
             for (int i = 0; i < infoCount; i++)
             {
                 ai = new AssemblyInfo(br);
-                dICT.Add(ai.AssemblyName, ai);
+                infos.Add(ai.AssemblyName, ai);
             }
-            return dICT;
+            return infos;
         }
 
         public void WriteToStream(BinaryWriter bw)
