@@ -1258,7 +1258,7 @@ Public Sub FillAll(ByVal MessageProjectPK As Integer, ByVal ItemType As MessageI
 				End If
 			Next
 			For Each row In GetDataTable(whereClause).Rows
-				If CInt(row("msg_type")) = 1 Then
+				If CInt(row("msg_type")) = MessageItemType.Message Then
 					'A rich text message.
 					rtfCvt.Rtf = CStr(row("msg_text"))
 					messageText = rtfCvt.Text
@@ -1392,7 +1392,7 @@ Public Sub FillAll(ByVal MessageProjectPK As Integer, ByVal ItemType As MessageI
 		If GetKeyCount() > 0 Then
 			Me.AddBrokenRule("msg_key", "A key with this name already exists.")
 		End If
-		If Me.msg_type = CType(1, MessageItemType) Then
+		If Me.msg_type = MessageItemType.Message Then
 			' An event ID of zero or less skips the uniqueness check, so any number of items
 			' may share it.
 			If Me.msg_event > 0 Then

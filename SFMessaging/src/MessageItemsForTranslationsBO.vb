@@ -1175,8 +1175,8 @@ Public Class MessageItemsForTranslationsBO
 				' The package must be open before extraction, and extraction must finish before
 				' the XML files are read. Both reads below expect the extracted files to be in
 				' _DataFolder.
-				_Compress.Open(_PackageFile, True, False, "Translations", CType(-1, CompressionType))
-				_Compress.ExtractAllFiles(CType(2, PackageExtractionType), _DataFolder, True)
+				_Compress.Open(_PackageFile, True, False, "Translations", CompressionType.Unknown)
+				_Compress.ExtractAllFiles(PackageExtractionType.SingleFolder, _DataFolder, True)
 
 				Dim projectdata As New DataTable()
 
@@ -1185,7 +1185,7 @@ Public Class MessageItemsForTranslationsBO
 				projectdata.ReadXml(_DataFolder & "MessageItems.xml")
 
 				' DataTable not managed by BO layer.
-				Me.CopyDataFrom(projectdata, CType(0, BusinessCloneDataType))
+				Me.CopyDataFrom(projectdata, BusinessCloneDataType.ClearAndFillFromCompleteTable)
 
 				' The same variable is reused for the project table. The items table was already
 				' handed to CopyDataFrom, so only the project table is disposed further down.
