@@ -1231,9 +1231,8 @@ Public Sub FillAll(ByVal MessageProjectPK As Integer, ByVal ItemType As MessageI
 	End Function
 
 	Function GetAllMessagesAndTitles(ByVal MessagePrimaryKeys() As Integer) As Dictionary(Of Integer, MessageTitleAndText)
-		' This is the whole command, not just a WHERE clause. Its text is built one key at a
-		' time below.
-		Dim whereClause As SqlCommand = New SqlCommand
+		' Its text is built one key at a time below.
+		Dim command As SqlCommand = New SqlCommand
 		Dim itemCollection As New Dictionary(Of Integer, MessageTitleAndText)
 		Dim itm As Integer
 		' This control is used only to turn RTF into plain text. It is disposed after the
@@ -1243,21 +1242,21 @@ Public Sub FillAll(ByVal MessageProjectPK As Integer, ByVal ItemType As MessageI
 		Dim row As DataRow
 		' An empty array returns an empty dictionary without querying the database.
 		If MessagePrimaryKeys.Length > 0 Then
-			whereClause.CommandText = "SELECT msg_pk, msg_key, msg_type, msg_title, msg_text FROM messageitems WHERE "
+			command.CommandText = "SELECT msg_pk, msg_key, msg_type, msg_title, msg_text FROM messageitems WHERE "
 			MessagePrimaryKeys = MessagePrimaryKeys.Distinct().ToArray()
 			For Each itm In MessagePrimaryKeys
 				' Each key gets its own parameter, named after its value. Keys {3, 7} produce
 				' "(msg_pk = @msg_pk3) OR (msg_pk = @msg_pk7)".
-				whereClause.CommandText += "(msg_pk = @msg_pk" & itm.ToString & ")"
-				whereClause.Parameters.Add("@msg_pk" & itm.ToString, SqlDbType.Int)
-				whereClause.Parameters("@msg_pk" & itm.ToString).Value = itm
+				command.CommandText += "(msg_pk = @msg_pk" & itm.ToString & ")"
+				command.Parameters.Add("@msg_pk" & itm.ToString, SqlDbType.Int)
+				command.Parameters("@msg_pk" & itm.ToString).Value = itm
 				' The separator is omitted by comparing the key's value with the last array
 				' element; the keys were made distinct above, so only the last key matches.
 				If itm <> MessagePrimaryKeys(MessagePrimaryKeys.Length - 1) Then
-					whereClause.CommandText += " OR "
+					command.CommandText += " OR "
 				End If
 			Next
-			For Each row In GetDataTable(whereClause).Rows
+			For Each row In GetDataTable(command).Rows
 				If CInt(row("msg_type")) = MessageItemType.Message Then
 					'A rich text message.
 					rtfCvt.Rtf = CStr(row("msg_text"))
@@ -1290,8 +1289,7 @@ Public Sub FillAll(ByVal MessageProjectPK As Integer, ByVal ItemType As MessageI
 	''' </summary>
 	Function GetKeyCount(ByVal KeyName As String, ByVal Language As Integer) As Integer
 
-		' This is the whole query, not just a WHERE clause.
-		Dim whereClause As SqlCommand = New SqlCommand
+		Dim command As SqlCommand = New SqlCommand
 		Dim prjBO As New MessageProjectsBO
 		Dim commonPk As Integer
 		Dim ReturnValue As Integer
@@ -1303,32 +1301,32 @@ Public Sub FillAll(ByVal MessageProjectPK As Integer, ByVal ItemType As MessageI
 
 		'Check for matching key only within the current project
 		'and the Common repository.
-		whereClause.Parameters.Add(New SqlClient.SqlParameter("@msg_pk", SqlDbType.Int))
-		whereClause.Parameters.Add(New SqlClient.SqlParameter("@commonpk", SqlDbType.Int))
-		whereClause.Parameters.Add(New SqlClient.SqlParameter("@msg_prj_pk", SqlDbType.Int))
-		whereClause.Parameters.Add(New SqlClient.SqlParameter("@msg_key", SqlDbType.VarChar))
-		whereClause.Parameters.Add(New SqlClient.SqlParameter("@msg_language", SqlDbType.Int))
+		command.Parameters.Add(New SqlClient.SqlParameter("@msg_pk", SqlDbType.Int))
+		command.Parameters.Add(New SqlClient.SqlParameter("@commonpk", SqlDbType.Int))
+		command.Parameters.Add(New SqlClient.SqlParameter("@msg_prj_pk", SqlDbType.Int))
+		command.Parameters.Add(New SqlClient.SqlParameter("@msg_key", SqlDbType.VarChar))
+		command.Parameters.Add(New SqlClient.SqlParameter("@msg_language", SqlDbType.Int))
 
 		' An item that belongs to the Common repository is checked against every project. Any
 		' other item is checked only against its own project and Common. For example, with
 		' Common at 1 and the item in project 5, only rows in projects 1 and 5 count.
 		If commonPk <> Me.msg_prj_pk Then
-			whereClause.CommandText = "SELECT Count(*) FROM MessageItems WHERE msg_pk != @msg_pk"
-			whereClause.CommandText += " AND (msg_prj_pk = @commonpk OR msg_prj_pk = @msg_prj_pk) AND "
-			whereClause.CommandText += "msg_key= @msg_key AND msg_language=@msg_language"
+			command.CommandText = "SELECT Count(*) FROM MessageItems WHERE msg_pk != @msg_pk"
+			command.CommandText += " AND (msg_prj_pk = @commonpk OR msg_prj_pk = @msg_prj_pk) AND "
+			command.CommandText += "msg_key= @msg_key AND msg_language=@msg_language"
 		Else
-			whereClause.CommandText = "SELECT Count(*) FROM MessageItems WHERE msg_pk != @msg_pk"
-			whereClause.CommandText += " AND msg_key=@msg_key AND msg_language=@msg_language"
+			command.CommandText = "SELECT Count(*) FROM MessageItems WHERE msg_pk != @msg_pk"
+			command.CommandText += " AND msg_key=@msg_key AND msg_language=@msg_language"
 		End If
 
-		whereClause.Parameters("@msg_pk").Value = Me.msg_pk
-		whereClause.Parameters("@commonpk").Value = commonPk
-		whereClause.Parameters("@msg_prj_pk").Value = Me.msg_prj_pk
-		whereClause.Parameters("@msg_key").Value = KeyName
-		whereClause.Parameters("@msg_language").Value = Language
+		command.Parameters("@msg_pk").Value = Me.msg_pk
+		command.Parameters("@commonpk").Value = commonPk
+		command.Parameters("@msg_prj_pk").Value = Me.msg_prj_pk
+		command.Parameters("@msg_key").Value = KeyName
+		command.Parameters("@msg_language").Value = Language
 		' The row itself is excluded by msg_pk, so saving an unchanged row does not count as a
 		' clash with itself.
-		ReturnValue = CInt(Me.ExecuteScalar(whereClause))
+		ReturnValue = CInt(Me.ExecuteScalar(command))
 
 		Return ReturnValue
 
@@ -1348,16 +1346,16 @@ Public Sub FillAll(ByVal MessageProjectPK As Integer, ByVal ItemType As MessageI
 		Dim Prjbo As New MessageProjectsBO()
 		Dim ComPK As Integer = Prjbo.GetCommonRepositoryPrimaryKey()
 		Prjbo.Dispose()
-		Dim WhereClause As String
-		WhereClause = "SELECT Count(*) FROM MessageItems WHERE msg_pk != " & Me.msg_pk.ToString()
+		Dim query As String
+		query = "SELECT Count(*) FROM MessageItems WHERE msg_pk != " & Me.msg_pk.ToString()
 		' Only type 1 rows count as clashes, so other item types may reuse the same event
 		' number.
-		WhereClause += " AND msg_type=1 AND (msg_prj_pk = " & ComPK & " OR "
-		WhereClause += "msg_prj_pk =" & Me.msg_prj_pk.ToString & ") AND "
-		WhereClause += "msg_event=" & EventID.ToString() & " AND "
-		WhereClause += "msg_language=" & Language.ToString()
+		query += " AND msg_type=1 AND (msg_prj_pk = " & ComPK & " OR "
+		query += "msg_prj_pk =" & Me.msg_prj_pk.ToString & ") AND "
+		query += "msg_event=" & EventID.ToString() & " AND "
+		query += "msg_language=" & Language.ToString()
 
-		Return CInt(ExecuteScalar(WhereClause))
+		Return CInt(ExecuteScalar(query))
 	End Function
 
 	Function GetNextEventID() As Integer
@@ -1365,17 +1363,17 @@ Public Sub FillAll(ByVal MessageProjectPK As Integer, ByVal ItemType As MessageI
 		Dim ReturnVal As Integer = 0
 		Dim ComPK As Integer = Prjbo.GetCommonRepositoryPrimaryKey()
 		Prjbo.Dispose()
-		Dim WhereClause As String
+		Dim query As String
 		' The maximum spans all item types and languages in Common and the current project.
 		' The uniqueness check in GetEventIDCount counts only type 1 rows of one language.
-		WhereClause = "SELECT MAX(msg_event) FROM MessageItems WHERE "
-		WhereClause += "(msg_prj_pk = " & ComPK & " OR "
-		WhereClause += "msg_prj_pk =" & Me.msg_prj_pk.ToString & ")"
+		query = "SELECT MAX(msg_event) FROM MessageItems WHERE "
+		query += "(msg_prj_pk = " & ComPK & " OR "
+		query += "msg_prj_pk =" & Me.msg_prj_pk.ToString & ")"
 		' Any exception from the query or the conversion falls back to 1. This includes a NULL
 		' maximum when no rows match. Otherwise the result is one more than the largest event
 		' ID; a maximum of 41 gives 42.
 		Try
-			ReturnVal = CInt(ExecuteScalar(WhereClause))
+			ReturnVal = CInt(ExecuteScalar(query))
 			ReturnVal += 1
 		Catch ex As Exception
 			ReturnVal = 1
