@@ -2,7 +2,7 @@ Imports System.IO
 Imports VelmeNex.ZennoRia.IO.Compression
 
 ''' <summary>
-''' The rules of the package file that the jobs rest on: password, CRC, stable indexes, extraction
+''' The rules of the package file that PackageIt's tasks rest on: password, CRC, stable indexes, extraction
 ''' modes and the overwrite rule.
 ''' </summary>
 Public Class PackageFileTests

@@ -3,7 +3,7 @@ Imports VelmeNex.ZennoRia.Business
 Imports Xunit
 
 ''' <summary>
-''' What the jobs rest on in the business layer: saving rows, reading back identities, the view's
+''' What the messaging tasks rest on in the business layer: saving rows, reading back identities, the view's
 ''' sort, filter and count, and copying rows between business objects.
 ''' </summary>
 Public Class BusinessLayerTests

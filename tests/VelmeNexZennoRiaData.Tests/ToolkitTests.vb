@@ -8,7 +8,7 @@ Imports VelmeNex.ZennoRia.IO.Compression
 Imports Xunit
 
 ''' <summary>
-''' The Database Deployment Toolkit's own jobs as its start joins them: the main window and the
+''' The Database Deployment Toolkit's own tasks as its start joins them: the main window and the
 ''' profile list it opens, a profile made and opened in its editor, a table's structure, and the
 ''' unattended build of a profile's package.
 ''' </summary>
