@@ -3,10 +3,10 @@ Imports VelmeNex.ZennoRia.Messaging
 Imports Xunit
 
 ''' <summary>
-''' The library jobs of the messaging business objects, run against the stand-in as a caller
+''' The library tasks of the messaging business objects, run against the stand-in as a caller
 ''' runs them. Each test works in projects of its own.
 ''' </summary>
-Public Class MessagingJobTests
+Public Class MessagingLibraryTests
 
     Public Sub New()
         StandIn.Connect()
