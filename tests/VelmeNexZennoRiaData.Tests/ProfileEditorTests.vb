@@ -7,11 +7,11 @@ Imports VelmeNex.ZennoRia.DBEngine.SQL
 Imports Xunit
 
 ''' <summary>
-''' The jobs of the profile editor as a user reaches them: a profile opened from the main window,
+''' The tasks of the profile editor as a user reaches them: a profile opened from the main window,
 ''' a tree node chosen, a toolbar button, menu entry, double-click or Delete key, and the dialogs
 ''' they open answered with the user's input, each with a mistake the code checks for.
 ''' </summary>
-Public Class ProfileEditorJobTests
+Public Class ProfileEditorTests
     Implements IDisposable
 
     Private ReadOnly _Folder As String = Path.Combine(Path.GetTempPath(), "editor_" & Guid.NewGuid().ToString("N"))
@@ -584,7 +584,7 @@ Public Class ProfileEditorJobTests
     <Fact>
     Public Sub AssembliesDetailsRankAndMissingFile()
         Dim dll As String = Path.Combine(_Folder, "Sales.Clr.dll")
-        File.Copy(GetType(ProfileEditorJobTests).Assembly.Location, dll)
+        File.Copy(GetType(ProfileEditorTests).Assembly.Location, dll)
         Dim saved As Func(Of String()) = Function()
                                              Using assemblies As New DBEAssembliesBO()
                                                  assemblies.GetAll(_DatabasePK)
@@ -609,7 +609,7 @@ Public Class ProfileEditorJobTests
         _Driver.Click("cmdNewAssembly")
         Assert.Equal({"Gone", "Sales.Clr"}, Me.Rows())
         Assert.Equal({"Gone.dll 1", "Sales.Clr.dll 2"}, saved())
-        Assert.Equal(GetType(ProfileEditorJobTests).Assembly.FullName, details.GetType().GetProperty("Name").GetValue(details))
+        Assert.Equal(GetType(ProfileEditorTests).Assembly.FullName, details.GetType().GetProperty("Name").GetValue(details))
         Assert.Equal("gear.png", _Driver.List.Items(1).ImageKey)
 
         _Driver.SelectRows("Sales.Clr")
