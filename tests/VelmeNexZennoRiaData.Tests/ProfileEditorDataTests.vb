@@ -7,11 +7,11 @@ Imports VelmeNex.ZennoRia.DBEngine.SQL
 Imports Xunit
 
 ''' <summary>
-''' The profile editor's jobs over the profile's own data: deployment data sets, profile scripts
+''' The profile editor's tasks over the profile's own data: deployment data sets, profile scripts
 ''' and the procedures and functions synchronized from .sql files, each reached from the editor
 ''' as a user reaches it, with a mistake the code checks for.
 ''' </summary>
-Public Class ProfileEditorDataJobTests
+Public Class ProfileEditorDataTests
     Implements IDisposable
 
     Private ReadOnly _Folder As String = Path.Combine(Path.GetTempPath(), "editordata_" & Guid.NewGuid().ToString("N"))
