@@ -63,7 +63,7 @@ Public Class BusinessLayerTests
         table.AcceptChanges()
 
         Using items As New MessageItemsForTranslationsBO()
-            items.CopyDataFrom(table, CType(0, BusinessCloneDataType))
+            items.CopyDataFrom(table, BusinessCloneDataType.ClearAndFillFromCompleteTable)
             Assert.False(items.IsDirty)
             items.Sort = "msg_type, msg_pk"
             Assert.Equal("A", items.msg_key)
