@@ -630,8 +630,8 @@ Public Class ProfileEditorTests
     ''' </summary>
     <Fact>
     Public Sub ProfilesListDeleteAndProperties()
-        Dim otherPk As Integer
-        Dim other As Integer = ToolkitDriver.CreateProfile(_Folder, otherPk)
+        Dim otherDatabasePk As Integer
+        Dim other As Integer = ToolkitDriver.CreateProfile(_Folder, otherDatabasePk)
         Dim category As String = "Retail " & Guid.NewGuid().ToString("N")
         For Each pk As Integer In {_ProfilePK, other}
             Using profile As New DBEProfileBO()
