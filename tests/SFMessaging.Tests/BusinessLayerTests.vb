@@ -3,7 +3,7 @@ Imports VelmeNex.ZennoRia.Business
 Imports Xunit
 
 ''' <summary>
-''' What the jobs rest on in the business layer: saving rows, reading back identities, the view's
+''' What the messaging tasks rest on in the business layer: saving rows, reading back identities, the view's
 ''' sort, filter and count, and copying rows between business objects.
 ''' </summary>
 Public Class BusinessLayerTests
@@ -63,7 +63,7 @@ Public Class BusinessLayerTests
         table.AcceptChanges()
 
         Using items As New MessageItemsForTranslationsBO()
-            items.CopyDataFrom(table, CType(0, BusinessCloneDataType))
+            items.CopyDataFrom(table, BusinessCloneDataType.ClearAndFillFromCompleteTable)
             Assert.False(items.IsDirty)
             items.Sort = "msg_type, msg_pk"
             Assert.Equal("A", items.msg_key)
