@@ -6,7 +6,7 @@ Imports VelmeNex.ZennoRia.Messaging
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' One test a task of PackageIt, run through PackageMain and its dialogs as a user runs them.
+''' One test for each task of PackageIt, run through PackageMain and its dialogs as a user runs them.
 ''' </summary>
 Public Class PackageMainTests
     Implements IDisposable

@@ -10,7 +10,7 @@ Imports Framework = VelmeNex.ZennoRia.UI.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' One test a task of the Translation Client, run through ClientTranslationEditor as its Main
+''' One test for each task of the Translation Client, run through ClientTranslationEditor as its Main
 ''' starts it, then the save-state rule and the package's round trip through the window.
 ''' </summary>
 Public Class TranslationClientTests
