@@ -314,9 +314,9 @@ Public Class ClientTranslationEditor
         End If
         client.EnableSsl = Me.MessageItemsForTranslations.SMTPSSL
         Dim msg As New System.Net.Mail.MailMessage
-        msg.From = New System.Net.Mail.MailAddress(Me.MessageItemsForTranslations.SMTPFromAddress, "Translation Client")
-        msg.To.Add(Me.MessageItemsForTranslations.SMTPToAddress)
         Try
+            msg.From = New System.Net.Mail.MailAddress(Me.MessageItemsForTranslations.SMTPFromAddress, "Translation Client")
+            msg.To.Add(Me.MessageItemsForTranslations.SMTPToAddress)
             msg.Attachments.Add(New System.Net.Mail.Attachment(strFile))
             msg.Subject = Me.MessageItemsForTranslations.ProjectTitle & " - " & Me.MessageItemsForTranslations.LanguageTo
             msg.Body = FormatEmailBody()
@@ -325,6 +325,9 @@ Public Class ClientTranslationEditor
             InfoBox.AlertBox("Send Successful", "The package file was successfully sent back to the originator of the package.", Me, Nothing, InfoBox.AlertBoxSettings.CardinalPosition, MessagingIcon.Mail)
         Catch ex As Exception
             InfoBox.ErrorBox("Send Failed", ex.Message, Me, Nothing, InfoBox.AlertBoxSettings.CardinalPosition, MessagingIcon.Recycle)
+        Finally
+            msg.Dispose()
+            client.Dispose()
         End Try
 
         ' This runs after both the success and the failure alert inside the Try.
