@@ -10,7 +10,6 @@ Public Class AssemblyProperties
     Private _AssemblyPK As Integer
 
     Private _AssemblyInfo As AssemblyDetails
-    Private _Assembly As Reflection.Assembly
 
     Public Sub New(ByVal ProfilePK As Integer, ByVal DatabasePK As Integer, Optional ByVal AssemblyPK As Integer = -1)
         Call MyBase.New()
@@ -64,12 +63,19 @@ Public Class AssemblyProperties
             Try
 
                 'Pull Assembly Info
-                _Assembly = Reflection.Assembly.LoadFile(txtPath.Text)
+                Dim Domain As AppDomain = AppDomain.CreateDomain("AssemblyInspection")
+                Dim Details() As String
+                Try
+                    Dim Reader As AssemblyReader = CType(Domain.CreateInstanceFromAndUnwrap(GetType(AssemblyReader).Assembly.Location, GetType(AssemblyReader).FullName), AssemblyReader)
+                    Details = Reader.Read(txtPath.Text)
+                Finally
+                    AppDomain.Unload(Domain)
+                End Try
 
                 _AssemblyInfo = New AssemblyDetails
-                _AssemblyInfo.Version = _Assembly.GetName.Version.ToString
-                _AssemblyInfo.Name = _Assembly.FullName
-                _AssemblyInfo.CLRVersion = _Assembly.ImageRuntimeVersion
+                _AssemblyInfo.Version = Details(0)
+                _AssemblyInfo.Name = Details(1)
+                _AssemblyInfo.CLRVersion = Details(2)
 
                 Me.grdProperty.SelectedObject = _AssemblyInfo
 
@@ -111,4 +117,13 @@ Public Class AssemblyProperties
         End If
 
     End Sub
+
+    Private Class AssemblyReader
+        Inherits MarshalByRefObject
+
+        Public Function Read(ByVal Path As String) As String()
+            Dim Loaded As Reflection.Assembly = Reflection.Assembly.LoadFile(Path)
+            Return New String() {Loaded.GetName.Version.ToString, Loaded.FullName, Loaded.ImageRuntimeVersion}
+        End Function
+    End Class
 End Class
