@@ -23,7 +23,7 @@ Public Class BrowseSQLServers
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        If Me.cboSQLServers.Text.Trim.Length = 0 Then
+        If Me.cboSQLServers.Text.Trim.Length = 0 OrElse (bwLoadServers.IsBusy AndAlso Me.cboSQLServers.Text = "Loading servers...") Then
             Messaging.InfoBox.ErrorBox("Invalid SQL Server", "Please select or enter an SQL server.")
             Exit Sub
         Else
