@@ -194,6 +194,7 @@ Public Module DBEMod
     Public Function DBEIncrementVersion(ByVal ProfilePK As Integer, Optional ByVal VersionType As ZennoRia.DBEngine.SQL.DBEObjectType = DBEngine.SQL.DBEObjectType.Profile) As Boolean
         Dim oProfile As New DBEProfileBO
         Dim Result As Boolean
+        Try
         oProfile.FillByPrimaryKey(ProfilePK)
         With oProfile
             Select Case VersionType
@@ -212,7 +213,9 @@ Public Module DBEMod
             Result = .Save() = SaveUndoResult.Success
         End With
 
-        oProfile.Dispose()
+        Finally
+            oProfile.Dispose()
+        End Try
 
         Return Result
 
