@@ -246,9 +246,10 @@ Public Class DatabaseMain
 
         ' This is the same path as RegistryRepositoryKey; the form is maximized only when no
         ' SF_FormState value is stored there.
-        If Not My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\VelmeNex\MetaData", False) Is Nothing Then
+        Using metaDataKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\VelmeNex\MetaData", False)
+        If Not metaDataKey Is Nothing Then
 
-            For Each S As String In My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\VelmeNex\MetaData", False).GetValueNames
+            For Each S As String In metaDataKey.GetValueNames
 
                 If S.Equals("SF_FormState", StringComparison.OrdinalIgnoreCase) Then
 
@@ -259,6 +260,7 @@ Public Class DatabaseMain
             Next
 
         End If
+        End Using
 
         If bUseDefaults Then
 
