@@ -88,7 +88,7 @@ Public Class DeploymentDataWizard
     Private Sub chkWindowsAuth_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkWindowsAuth.CheckedChanged
         ' SQL login fields are editable only when Windows authentication is off.
         pnlSQLLogin.Enabled = Not (chkWindowsAuth.Checked)
-        If chkWindowsAuth.Enabled Then
+        If chkWindowsAuth.Checked Then
             txtUsername.Text = ""
             txtPassword.Text = ""
         End If
@@ -165,7 +165,7 @@ Public Class DeploymentDataWizard
     Private Sub LoadProjects()
 
         Dim cnConnection As New SqlClient.SqlConnection(BuildSourceConnectionString())
-        Dim daProjects As SqlClient.SqlDataAdapter
+        Dim daProjects As SqlClient.SqlDataAdapter = Nothing
         Dim drRow As DataRow
         Dim dtProjects As New DataTable
         Dim cmdProjects As New SqlCommand
@@ -179,6 +179,7 @@ Public Class DeploymentDataWizard
             Return
         End If
 
+        Try
         cnConnection.Open()
         cmdProjects.Connection = cnConnection
 
@@ -221,11 +222,13 @@ Public Class DeploymentDataWizard
             lstProjects.Items.Add(lvItem)
         Next
 
+        Finally
         cnConnection.Close()
 
-        daProjects.Dispose()
+        If daProjects IsNot Nothing Then daProjects.Dispose()
         dtProjects.Dispose()
         cmdProjects.Dispose()
+        End Try
 
     End Sub
 
