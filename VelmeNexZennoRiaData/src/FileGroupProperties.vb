@@ -98,6 +98,7 @@ Public Class FileGroupProperties
         DynamicMessageList.Add(Me.lstDataFiles.SelectedItems(0).Text.Trim)
 
         If Messaging.MessageForm.ShowMessageByKey("DMTDeleteDataFile", DynamicMessageList.ToArray) <> Messaging.MessageFunctionType.Cancel Then
+            Me.DBEDataFiles.SeekToPrimaryKey(CType(Me.lstDataFiles.SelectedItems(0).Tag, Integer))
             If Me.DBEDataFiles.DeleteCurrentRow > 0 Then
                 'Lets requery
                 Me.lstDataFiles.Requery()

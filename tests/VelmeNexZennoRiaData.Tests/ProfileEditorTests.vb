@@ -805,14 +805,20 @@ Public Class ProfileEditorTests
 #Region " File groups "
 
     ''' <summary>
-    ''' A file group made from the toolbar is refused with no data file, then takes one through
-    ''' its New button (name, size and growth) and is saved with it; Edit makes it read-only.
+    ''' A file group made from the toolbar is refused with no data file, then takes two through
+    ''' its New button (name, size and growth), loses the one chosen in the list to Delete and is
+    ''' saved with the other; Edit makes it read-only.
     ''' </summary>
     <Fact>
     Public Sub FileGroupsAddWithDataFileAndEdit()
         Me.Open()
         _Driver.SelectNode("Sales", "File Groups")
         Dialog(Of FileGroupProperties)(Sub(dialog)
+                                           _Driver.ExpectForm(Of FileGroupPropertiesDataDialog)(Sub(fileDialog)
+                                                                                           ToolkitDriver.Find(Of Control)(fileDialog, "txtFileName").Text = "$DbName$_Spare.ndf"
+                                                                                           ToolkitDriver.Find(Of Button)(fileDialog, "M4ButtonSave1").PerformClick()
+                                                                                       End Sub)
+                                           CType(GetType(FileGroupProperties).GetProperty("tsiNew", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ToolStripItem).PerformClick()
                                            _Driver.ExpectForm(Of FileGroupPropertiesDataDialog)(Sub(fileDialog)
                                                                                            ToolkitDriver.Find(Of Control)(fileDialog, "txtFileName").Text = "$DbName$_Archive.ndf"
                                                                                            ToolkitDriver.Find(Of NumericUpDown)(fileDialog, "txtInitialSize").Value = 5
@@ -821,6 +827,9 @@ Public Class ProfileEditorTests
                                                                                            ToolkitDriver.Find(Of Button)(fileDialog, "M4ButtonSave1").PerformClick()
                                                                                        End Sub)
                                            CType(GetType(FileGroupProperties).GetProperty("tsiNew", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ToolStripItem).PerformClick()
+                                           ToolkitDriver.Find(Of ListView)(dialog, "lstDataFiles").Items.Cast(Of ListViewItem)().Single(Function(item) item.Text = "$DbName$_Spare.ndf").Selected = True
+                                           _Driver.Answer("Delete Data File", "OK")
+                                           CType(GetType(FileGroupProperties).GetProperty("tsiDelete", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog), ToolStripItem).PerformClick()
                                        End Sub,
                                        Sub(dialog)
                                            ToolkitDriver.Find(Of Control)(dialog, "txtName").Text = "Archive"
