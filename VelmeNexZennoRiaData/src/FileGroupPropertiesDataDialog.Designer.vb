@@ -139,7 +139,7 @@ Partial Class FileGroupPropertiesDataDialog
         Me.txtGrowthAmount.BusinessObjectEvaluated = True
         Me.txtGrowthAmount.Location = New System.Drawing.Point(96, 61)
         Me.txtGrowthAmount.Maximum = New Decimal(New Integer() {999999999, 0, 0, 0})
-        Me.txtGrowthAmount.Minimum = New Decimal(New Integer() {1000, 0, 0, -2147483648})
+        Me.txtGrowthAmount.Minimum = New Decimal(New Integer() {0, 0, 0, 0})
         Me.txtGrowthAmount.Name = "txtGrowthAmount"
         Me.txtGrowthAmount.Size = New System.Drawing.Size(121, 20)
         Me.txtGrowthAmount.TabIndex = 8
