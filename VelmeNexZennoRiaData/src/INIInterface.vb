@@ -16,7 +16,7 @@ Public Class INIInterface
     Private _Items As List(Of INIItem) = New List(Of INIItem)
 
     Public Function LoadINIFile(PathAndFileName As String) As Boolean
-        LoadINIFile(PathAndFileName, False)
+        Return LoadINIFile(PathAndFileName, False)
     End Function
 
     Public Function LoadINIFile(ByVal PathAndFileName As String, ByVal Decrypt As Boolean) As Boolean
@@ -47,6 +47,7 @@ Public Class INIInterface
                     _Items.Add(Item)
                 End If
             Next
+            Return True
         Catch ex As Exception
         End Try
     End Function
