@@ -154,7 +154,7 @@ Partial Public Class ImportDatabaseWizard
                     Me.LoadPackageTables()
             End Select
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
