@@ -501,6 +501,13 @@ Partial Public Class ImportDatabaseWizard
     End Sub
 
     Private Sub bwConvert_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwConvert.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            System.Windows.Forms.MessageBox.Show(e.Error.Message, Me.Text, _
+                System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+            Me.DialogResult = System.Windows.Forms.DialogResult.Abort
+            Return
+        End If
+
         SetProgressMessage("Finalizing...", False)
         lblProgress.Refresh()
 
@@ -592,6 +599,7 @@ Partial Public Class ImportDatabaseWizard
         If Not Directory.Exists(TargetPath) Then Directory.CreateDirectory(TargetPath)
         _PackageFolder = TargetPath
 
+        Try
         ' Only the XML entries are extracted, and the database and table lists are read from them.
         Results = Package.ExtractFiles( _
             Package.GetIndexesByFileExtension("XML"), PackageExtractionType.EntirePackage, _
@@ -613,8 +621,12 @@ Partial Public Class ImportDatabaseWizard
                 Next
             Else
                 ' When extraction succeeds but Databases.xml has no rows, Results.Results is still
-                ' Success, so none of the cases below match and no message is shown.
+                ' Success, so none of the cases below match and the message is shown here.
                 Result = False
+                MessageForm.ShowMessageByKey( _
+                    "DMTInvalidPackageFile", txtPackageFile.Text, _
+                    "No databases were found in the package." _
+                )
             End If
         Else
             Result = False
@@ -647,9 +659,10 @@ Partial Public Class ImportDatabaseWizard
         Else
             LoadPackageTables()
         End If
-
-        Package.Dispose()
-        Databases.Dispose()
+        Finally
+            Package.Dispose()
+            Databases.Dispose()
+        End Try
 
         Return Result
     End Function
@@ -670,7 +683,7 @@ Partial Public Class ImportDatabaseWizard
         ' Index 0 lists every database; any other selection filters to the one database name
         ' chosen.
         If cboDatabases.SelectedIndex <> 0 Then
-            Databases.DefaultView.RowFilter = "db_name='" & cboDatabases.Text.Trim & "'"
+            Databases.DefaultView.RowFilter = "db_name='" & cboDatabases.Text.Trim.Replace("'", "''") & "'"
         End If
         Databases.DefaultView.Sort = "db_name"
         Tables.DefaultView.Sort = "tbl_name"
