@@ -66,9 +66,9 @@ Partial Public Class ImportDatabaseWizard : Inherits StandardForm
 	''' </summary>
 	Private Sub ShowBrokenRulesIfNeeded()
 
-		' GetTempFileName creates an empty file on disk. The report is written under the same
-		' name with .html so Process.Start opens it with the default HTML handler.
-		Dim strReportFilename As String = Path.GetTempFileName()
+		' GetRandomFileName only builds a name and creates no file on disk. The report is written
+		' under that name with .html so Process.Start opens it with the default HTML handler.
+		Dim strReportFilename As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
 
 		If _BrokenRulesHTML.Length <> 0 Then
 
@@ -444,10 +444,12 @@ Partial Public Class ImportDatabaseWizard : Inherits StandardForm
 
 			For Each bo In objList.GetEnumerable()
 
+				' Scripts for a database not imported in this run are skipped.
+				If bo.sc_db_ToExecuteOn <> 0 AndAlso _DatabasePksNewByOld.ContainsKey(bo.sc_db_ToExecuteOn) = False Then Continue For
+
 				DBEScripts.NewRow()
 				DBEScripts.sc_CreatedAt = Date.Now
-				' 0 means no specific target database and stays 0. Any other value must be in
-				' the map, or Item throws.
+				' 0 means no specific target database and stays 0.
 				DBEScripts.sc_db_ToExecuteOn = If(bo.sc_db_ToExecuteOn = 0, 0, _DatabasePksNewByOld.Item(bo.sc_db_ToExecuteOn))
 				DBEScripts.sc_dbe_pk = _ProfilePK
 				DBEScripts.sc_Description = bo.sc_Description
@@ -472,6 +474,9 @@ Partial Public Class ImportDatabaseWizard : Inherits StandardForm
 			objList.CopyDataFrom(_DeploymentData, BusinessCloneDataType.ClearAndFillFromCompleteTable)
 
 			For Each bo In objList.GetEnumerable()
+
+				' Items that belong to a database not imported in this run are skipped.
+				If _DatabasePksNewByOld.ContainsKey(bo.dd_database) = False Then Continue For
 
 				DBEDeploymentData.NewRow()
 				DBEDeploymentData.dd_childlevels = bo.dd_childlevels

@@ -177,7 +177,7 @@ Public Class ImportWizardTests
     ''' <summary>
     ''' A profile of two databases: Sales with Customers (key CustomerID, its key index),
     ''' Orders (CustomerID related to the customer) and a procedure, and Archive with one table;
-    ''' Customers was once named Clients.
+    ''' Customers was once named Clients; a data set of customers and a script are for Sales.
     ''' </summary>
     Private Function CreateSourceProfile() As Integer
         Dim salesPk As Integer
@@ -189,7 +189,7 @@ Public Class ImportWizardTests
         ToolkitDriver.CreateField(ordersPk, "OrderID", True)
         Dim orderCustomer As Integer = ToolkitDriver.CreateField(ordersPk, "CustomerID", False)
 
-        Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO(), databases As New DBEDatabasesBO(), procedures As New DBEProceduresBO()
+        Using indexes As New DBEIndexesBO(), indexFields As New DBEIndexFieldsBO(), relationships As New DBERelationshipsBO(), history As New DBEHistoryBO(), databases As New DBEDatabasesBO(), procedures As New DBEProceduresBO(), data As New DBEDeploymentDataBO(), scripts As New DBEScriptsBO()
             indexes.NewRow()
             indexes.idx_tbl_pk = customersPk
             indexes.idx_name = "PK_Customers"
@@ -214,6 +214,18 @@ Public Class ImportWizardTests
             procedures.sp_name = "GetCustomers"
             procedures.sp_procedure = "AS" & vbCrLf & "SELECT Name FROM dbo.Customers"
             Assert.Equal(SaveUndoResult.Success, procedures.Save())
+            data.NewRow()
+            data.dd_dbe_pk = profilePk
+            data.dd_database = salesPk
+            data.dd_table = customersPk
+            data.dd_name = "Customers"
+            Assert.Equal(SaveUndoResult.Success, data.Save())
+            scripts.NewRow()
+            scripts.sc_dbe_pk = profilePk
+            scripts.sc_db_ToExecuteOn = salesPk
+            scripts.sc_Description = "Count the customers"
+            scripts.sc_Sql = "SELECT COUNT(*) FROM dbo.Customers"
+            Assert.Equal(SaveUndoResult.Success, scripts.Save())
             databases.NewRow()
             databases.db_dbe_pk = profilePk
             databases.db_name = "Archive"
