@@ -279,8 +279,8 @@ Partial Public Class ImportDatabaseWizard
 
         Dim i, j As Integer
 
-        ' The same ProgressInfo object is passed to every ReportProgress call. A handler that runs
-        ' after later changes may see the newer Type, Message or MaxValue.
+        ' Each ReportProgress call gets its own ProgressInfo object, so a handler that runs later
+        ' still sees the Type, Message or MaxValue it was sent with.
         Dim ProgressInfo As New ProgressInfo()
         Dim oldTablePk As Integer = 0
         Dim fieldsToCleanUp As New List(Of Integer)
@@ -336,6 +336,7 @@ Partial Public Class ImportDatabaseWizard
                 _Fields.DefaultView.RowFilter = "fld_tbl_pk='" & CType(DR("tbl_pk"), Integer).ToString & "'"
                 ' Sent with the field count before the column loop, and paired with the FieldSetup
                 ' of -1 sent after the table is done.
+                ProgressInfo = New ProgressInfo()
                 ProgressInfo.Type = ProgressType.FieldSetup
                 ProgressInfo.MaxValue = _Fields.DefaultView.Count
                 bwConvert.ReportProgress(0, ProgressInfo)
@@ -343,6 +344,7 @@ Partial Public Class ImportDatabaseWizard
                 For j = 0 To _Fields.DefaultView.Count - 1
                     FldDR = _Fields.DefaultView(j).Row
 
+                    ProgressInfo = New ProgressInfo()
                     ProgressInfo.Type = ProgressType.FieldUpdate
                     ProgressInfo.Message = "Creating column " & FldDR("fld_name") & "..."
                     bwConvert.ReportProgress(0, ProgressInfo)
@@ -409,6 +411,7 @@ Partial Public Class ImportDatabaseWizard
                 _TablePksAfterSaveByOld.Add(oldTablePk, DBETables.Tbl_Pk)
 
                 ' Closes the FieldSetup opened with the field count for this table.
+                ProgressInfo = New ProgressInfo()
                 ProgressInfo.Type = ProgressType.FieldSetup
                 ProgressInfo.MaxValue = -1
                 bwConvert.ReportProgress(0, ProgressInfo)
@@ -493,6 +496,7 @@ Partial Public Class ImportDatabaseWizard
 
             DR = _Indexes.DefaultView(i).Row
 
+            ProgressInfo = New ProgressInfo()
             ProgressInfo.Type = ProgressType.FieldUpdate
             ProgressInfo.Message = "Creating index " & DR("idx_name") & "..."
             bwConvert.ReportProgress(0, ProgressInfo)
@@ -538,6 +542,7 @@ Partial Public Class ImportDatabaseWizard
             Next j
         Next
 
+        ProgressInfo = New ProgressInfo()
         ProgressInfo.Type = ProgressType.FieldSetup
         ProgressInfo.MaxValue = -1
         bwConvert.ReportProgress(0, ProgressInfo)
@@ -565,6 +570,7 @@ Partial Public Class ImportDatabaseWizard
 
             DR = _Triggers.DefaultView(i).Row
 
+            ProgressInfo = New ProgressInfo()
             ProgressInfo.Type = ProgressType.FieldUpdate
             ProgressInfo.Message = "Creating trigger " & DR("tr_Name") & "..."
             bwConvert.ReportProgress(0, ProgressInfo)
@@ -581,6 +587,7 @@ Partial Public Class ImportDatabaseWizard
 
         Next
 
+        ProgressInfo = New ProgressInfo()
         ProgressInfo.Type = ProgressType.FieldSetup
         ProgressInfo.MaxValue = -1
         bwConvert.ReportProgress(0, ProgressInfo)
@@ -599,19 +606,22 @@ Partial Public Class ImportDatabaseWizard
         DisconnectSQL()
         ConnectSQL()
 
-        DatabasePK = CommonAddDatabase("Database imported from SQL Server (" & _ServerName & ")", False)
+        Try
+            DatabasePK = CommonAddDatabase("Database imported from SQL Server (" & _ServerName & ")", False)
 
-        SQLAddFileGroups(DatabasePK)
-        SQLAddTables(DatabasePK)
-        If chkStoredProcedures.Checked Then
-            SQLAddStoredProcs(DatabasePK)
-        End If
-        If chkFunctions.Checked Then
-            SQLAddUserDefinedFunctions(DatabasePK)
-        End If
-        If chkViews.Checked Then
-            SQLAddViews(DatabasePK)
-        End If
-        DisconnectSQL()
+            SQLAddFileGroups(DatabasePK)
+            SQLAddTables(DatabasePK)
+            If chkStoredProcedures.Checked Then
+                SQLAddStoredProcs(DatabasePK)
+            End If
+            If chkFunctions.Checked Then
+                SQLAddUserDefinedFunctions(DatabasePK)
+            End If
+            If chkViews.Checked Then
+                SQLAddViews(DatabasePK)
+            End If
+        Finally
+            DisconnectSQL()
+        End Try
     End Sub
 End Class
