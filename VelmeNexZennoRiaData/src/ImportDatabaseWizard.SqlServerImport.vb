@@ -146,6 +146,9 @@ Partial Public Class ImportDatabaseWizard
                 If Regex.Match(StoredProcedure.TextHeader, "CREATE PROCEDURE(.*?)@", RegexOptions.IgnoreCase).Length > 0 Then
                     'We have parameters
                     ProcedureText = Regex.Replace(StoredProcedure.TextHeader, "CREATE PROCEDURE(.*?)@", "@", RegexOptions.IgnoreCase)
+                    If Regex.Match(StoredProcedure.TextHeader, "CREATE PROCEDURE(.*?)@", RegexOptions.IgnoreCase).Groups(1).Value.Contains("(") Then
+                        ProcedureText = "(" & ProcedureText
+                    End If
                 Else
                     'No parameters
                     ProcedureText = Regex.Replace(StoredProcedure.TextHeader, "CREATE PROCEDURE.*", "", RegexOptions.IgnoreCase)
@@ -242,6 +245,9 @@ Partial Public Class ImportDatabaseWizard
                 If Regex.Match(Func.TextHeader, "CREATE FUNCTION(.*?)@", RegexOptions.IgnoreCase).Length > 0 Then
                     'We have parameters
                     ProcedureText = Regex.Replace(Func.TextHeader, "CREATE FUNCTION(.*?)@", "@", RegexOptions.IgnoreCase)
+                    If Regex.Match(Func.TextHeader, "CREATE FUNCTION(.*?)@", RegexOptions.IgnoreCase).Groups(1).Value.Contains("(") Then
+                        ProcedureText = "(" & ProcedureText
+                    End If
                 Else
                     'No parameters
                     ProcedureText = Regex.Replace(Func.TextHeader, "CREATE FUNCTION.*", "", RegexOptions.IgnoreCase)
@@ -359,6 +365,7 @@ Partial Public Class ImportDatabaseWizard
         Dim colNumber As Integer = 0
         Dim tableName As String
         Dim cnt As Integer = 0
+        Dim importedNames As New Dictionary(Of String, String)
 
         'Loop through tables
         For Each CurrentTable In Tables
@@ -380,6 +387,8 @@ Partial Public Class ImportDatabaseWizard
                     cnt += 1
                     tableName = CurrentTable.Name & "_" & cnt.ToString
                 Loop
+
+                importedNames(CurrentTable.Schema & "." & CurrentTable.Name) = tableName
 
                 With DBETables
                     .tbl_name = tableName
@@ -495,13 +504,13 @@ Partial Public Class ImportDatabaseWizard
                     pgIndex.Message = "Creating indexes and relationships for " & CurrentTable.Name & "..."
                     bwConvert.ReportProgress(0, pgIndex)
 
-                    ' The table is found again by its SMO name and schema to get the saved tbl_pk
+                    ' The table is found again by its imported name and schema to get the saved tbl_pk
                     ' for its indexes.
-                    If DBETables.Seek("tbl_name='" & CurrentTable.Name.Trim & "' AND tbl_schema='" & CurrentTable.Schema & "'") Then
+                    If DBETables.Seek("tbl_name='" & importedNames(CurrentTable.Schema & "." & CurrentTable.Name) & "' AND tbl_schema='" & CurrentTable.Schema & "'") Then
                         SQLImportIndexes(CurrentTable, DBETables.tbl_pk)
 
                         'Add relationships
-                        SQLImportRelationships(CurrentTable)
+                        SQLImportRelationships(CurrentTable, importedNames(CurrentTable.Schema & "." & CurrentTable.Name))
 
                     End If
                 End If
@@ -527,7 +536,7 @@ Partial Public Class ImportDatabaseWizard
     ''' Adds one relationship row per foreign key of CurrentTable. If either table or either field
     ''' lookup fails, that row is undone.
     ''' </summary>
-    Private Sub SQLImportRelationships(ByVal CurrentTable As Microsoft.SqlServer.Management.Smo.Table)
+    Private Sub SQLImportRelationships(ByVal CurrentTable As Microsoft.SqlServer.Management.Smo.Table, ByVal ImportedName As String)
 
         Dim ForeignKey As Microsoft.SqlServer.Management.Smo.ForeignKey
         Dim Fkeytable As Integer
@@ -571,7 +580,7 @@ Partial Public Class ImportDatabaseWizard
                     DBETables.RestoreCurrentRowIndex(False)
                     DBETables.SaveCurrentRowIndex()
 
-                    If Not DBETables.Seek("tbl_name='" & CurrentTable.Name & "'") Then
+                    If Not DBETables.Seek("tbl_name='" & ImportedName & "'") Then
 
                         'Remove these from the table and skip this relationship
                         DBERelationships.Undo(BusinessUndoType.Current)
@@ -590,7 +599,7 @@ Partial Public Class ImportDatabaseWizard
                         ' table. The FK column must exist in the FK table below.
                         If Not DBEFields.Seek("fld_tbl_pk = " & Pktable.ToString & " AND fld_name='" & ForeignKey.Columns(0).ReferencedColumn & "'") Then
                             DBERelationships.Undo(BusinessUndoType.Current)
-                            DBETables.RestoreCurrentRowIndex(False)
+                            DBEFields.RestoreCurrentRowIndex(False)
 
                         Else
 
@@ -602,7 +611,7 @@ Partial Public Class ImportDatabaseWizard
 
                             If Not DBEFields.Seek("fld_tbl_pk = " & Fkeytable.ToString & " AND fld_name='" & ForeignKey.Columns(0).Name & "'") Then
                                 DBERelationships.Undo(BusinessUndoType.Current)
-                                DBETables.RestoreCurrentRowIndex(False)
+                                DBEFields.RestoreCurrentRowIndex(False)
 
                             Else
 

@@ -269,7 +269,7 @@ Public Class ImportWizardTests
     ''' A database on the stand-in through the SMO stand-in: the server list names the stand-in,
     ''' Windows security is refused with the login message and a SQL login taken; the chosen
     ''' tables come with their fields, key, index and relationship, and the views, procedures
-    ''' and functions as the options say.
+    ''' (a parameter list in parentheses kept whole) and functions as the options say.
     ''' </summary>
     <Fact>
     Public Sub SqlServerDatabaseImportedThroughTheEditor()
@@ -283,7 +283,7 @@ Public Class ImportWizardTests
             "CREATE INDEX IX_Orders_CustomerID ON dbo.Orders (CustomerID)", _
             "CREATE TABLE dbo.Notes (NoteID int NOT NULL PRIMARY KEY, Body nvarchar(max) NULL)", _
             "CREATE VIEW dbo.CustomerOrders AS SELECT c.Name, o.Amount FROM dbo.Customers c INNER JOIN dbo.Orders o ON o.CustomerID = c.CustomerID", _
-            "CREATE PROCEDURE dbo.GetCustomers AS SELECT * FROM dbo.Customers")
+            "CREATE PROCEDURE dbo.GetCustomers (@Name nvarchar(50)) AS SELECT * FROM dbo.Customers WHERE Name = @Name")
         Dim databasePk As Integer
         Dim profilePk As Integer = ToolkitDriver.CreateProfile(_Folder, databasePk)
 
@@ -325,7 +325,7 @@ Public Class ImportWizardTests
             views.GetAll(importedPk)
             Assert.Equal("CustomerOrders", views.vw_name)
             procedures.GetAll(importedPk, False, False, "")
-            Assert.Equal("GetCustomers", procedures.sp_name)
+            Assert.Equal({"GetCustomers", "(@Name nvarchar(50)) AS SELECT * FROM dbo.Customers WHERE Name = @Name"}, {procedures.sp_name, procedures.sp_procedure})
         End Using
     End Sub
 
