@@ -508,15 +508,18 @@ Partial Public Class ImportDatabaseWizard
         ' adds no database record.
         Connection.Open()
 
+        Try
         ' Add the database
         DatabasePK = CommonAddDatabase("Database imported from Microsoft Access (" & _ServerName & ")", False)
 
         ' Add the tables
         OLEDBAddTables(DatabasePK, Connection)
 
+        Finally
         ' Close connection
         Connection.Close()
         Connection.Dispose()
+        End Try
     End Sub
     Private Sub VFPImportDatabase()
         Dim DatabasePK As Integer = 0
@@ -527,15 +530,18 @@ Partial Public Class ImportDatabaseWizard
         ' adds no database record.
         Connection.Open()
 
+        Try
         ' Add the database
         DatabasePK = CommonAddDatabase("Database imported from Visual FoxPro (" & _ServerName & ")", False)
 
         ' Add the tables
         OLEDBAddTables(DatabasePK, Connection)
 
+        Finally
         ' Close the connection
         Connection.Close()
         Connection.Dispose()
+        End Try
     End Sub
 
 #End Region
