@@ -65,6 +65,7 @@ Public NotInheritable Class MetaDataMRU
     Public Shared Function WriteMRUData(ByVal MRUData As System.Data.DataSet) As Boolean
         'if this ever fails, I really don't care :)
         WriteXmlFile(MRUData, GetMRUDataLocation(), True)
+        Return True
     End Function
 
 #End Region
