@@ -56,6 +56,7 @@ Partial Public Class ProfileEditorDialog
             Case DBEObjectType.DBEStoredProcedure
                 DeleteStoredProcedure()
             Case DBEObjectType.DBEUserDefinedFunction
+                DeleteUserDefinedFunction()
             Case DBEObjectType.DBEFileGroup
                 DeleteFileGroup()
             Case DBEObjectType.DBEDeploymentItems
@@ -301,6 +302,8 @@ Partial Public Class ProfileEditorDialog
             If DBETables.HasTable(dbPicker.DatabasePK, "MessageItems") Then
                 response = ShowMessageByKey("DMTMessageTablesAlreadyExist", dbPicker.DatabaseName)
                 If response <> MessageFunctionType.Yes Then
+                    dbPicker.Close()
+                    dbPicker.Dispose()
                     Exit Sub
                 End If
                 DeleteMessagingTables(dbPicker.DatabasePK)
@@ -330,6 +333,8 @@ Partial Public Class ProfileEditorDialog
             If DBETables.HasTable(dbPicker.DatabasePK, "SFSPermissions") Then
                 response = ShowMessageByKey("DMTSecurityTablesAlreadyExist", dbPicker.DatabaseName)
                 If response <> MessageFunctionType.Yes Then
+                    dbPicker.Close()
+                    dbPicker.Dispose()
                     Exit Sub
                 End If
                 DeleteSecurityTables(dbPicker.DatabasePK)
@@ -378,8 +383,8 @@ Partial Public Class ProfileEditorDialog
         Dim tvItem As DBETVItem
 
         reSelectItem = False
-        ' This flag stays True for the whole rebuild and is cleared only at the end.
-        ' SelectTreeItem checks it before doing anything.
+        ' This flag stays True for the rebuild, apart from the reselection below, and is
+        ' cleared at the end. SelectTreeItem checks it before doing anything.
         _IsLoadingTreeView = True
         Try
             ' This throws when no node is selected, for example on the first load. The Catch
@@ -403,7 +408,9 @@ Partial Public Class ProfileEditorDialog
         Me.tvProfile.SelectedNode = Me.tvProfile.Nodes(0)
 
         If reSelectItem Then
+            _IsLoadingTreeView = False
             SelectTreeItem(Me.tvProfile.Nodes, tvItem)
+            _IsLoadingTreeView = True
         End If
         Me.tvProfile.EndUpdate()
 
