@@ -178,18 +178,18 @@ Public Class SprocGenerator
 						sb.Append("_ORG IS NULL) AND ([")
 						sb.Append(Fields.fld_name)
 
-						' Set truncation count to record stop point before the last paren.
+						' Set truncation count to record stop point after the last paren.
 						' This keeps the paren balance working.
-						TruncationCount = sb.Length
+						TruncationCount = sb.Length + 12
 
-						' This piece is 12 characters long, which is what the "+ 12" below
+						' This piece is 12 characters long, which is what the "+ 12" above
 						' keeps.
 						sb.Append("] IS NULL)))")
 					End If
 				Loop While Fields.MoveNext
-				' Update the truncation count to allow for the paren pair after
+				' Cut back to the stop point recorded after the paren pair of
 				' the null check.
-				sb.Length = TruncationCount + 12
+				sb.Length = TruncationCount
 			End If
 		End If
 
@@ -356,13 +356,14 @@ Public Class SprocGenerator
 
 			If Fields.MoveFirst Then
 				Do
-					' The identity key is matched by SCOPE_IDENTITY(), which has no trailing "
-					' AND ". Other keys are matched by their parameters.
+					' The identity key is matched by SCOPE_IDENTITY(), other keys by their
+					' parameters. Each condition is followed by " AND ".
 					If Fields.fld_primarykey AndAlso Fields.fld_identity Then
 						sb.Append("[")
 						sb.Append(Fields.fld_name)
 						sb.Append("] = SCOPE_IDENTITY()")
 						TruncationCount = sb.Length
+						sb.Append(" AND ")
 					ElseIf Fields.fld_primarykey Then
 						sb.Append("[")
 						sb.Append(Fields.fld_name)
@@ -374,7 +375,7 @@ Public Class SprocGenerator
 				Loop While (Fields.MoveNext)
 			End If
 
-			' Drops the trailing " AND " after the last non-identity key.
+			' Drops the trailing " AND " after the last key.
 			sb.Length = TruncationCount
 			sb.AppendLine(";")
 		End If
@@ -452,8 +453,8 @@ Public Class SprocGenerator
 		If (Fields.MoveFirst) Then
 			Do
 
-				'make sure we don't try and update a key column
-				If Fields.fld_primarykey = False Then
+				'make sure we only update a key column when it is updatable
+				If Fields.fld_primarykey = False OrElse (Fields.fld_identity = False AndAlso Fields.fld_PrimaryKeyUpdatable) Then
 					'make sure we don't try and update the version column
 					If Table.tbl_updateconcurrency = ConcurrencyTypeOptions.UseVersionColumns AndAlso _
 					   Table.tbl_versioncolumn.Equals(Fields.fld_name, StringComparison.OrdinalIgnoreCase) Then
@@ -501,6 +502,9 @@ Public Class SprocGenerator
 					sb.Append(Fields.fld_name)
 					sb.Append("] = @")
 					sb.Append(Fields.fld_name)
+					If Fields.fld_identity = False AndAlso Fields.fld_PrimaryKeyUpdatable Then
+						sb.Append("_ORGPK")
+					End If
 
 					TruncationCount = sb.Length
 					sb.AppendLine(" AND ")

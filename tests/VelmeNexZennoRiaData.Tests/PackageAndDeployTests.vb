@@ -266,7 +266,8 @@ Public Class PackageAndDeployTests
 
     ''' <summary>
     ''' The package's generated procedures follow the flags: a table gets only the procedures it
-    ''' asks for, under their names; an assembly with "create stored procedures" gets one for each
+    ''' asks for, under their names (all its columns keys, a delete checking every column ends
+    ''' after the keys); an assembly with "create stored procedures" gets one for each
     ''' SQLCLR procedure method (not its functions), named by the method alone with name type 0, in
     ''' its procedures' schema; one without gets none.
     ''' </summary>
@@ -281,6 +282,7 @@ Public Class PackageAndDeployTests
             Tables.FillByPrimaryKey(TablePK)
             Tables.tbl_deletesproc = True
             Tables.tbl_deletesprocname = "Orders_Remove"
+            Tables.tbl_deleteconcurrency = ConcurrencyTypeOptions.ConcurrentWhereAllColumns
             Tables.tbl_updatesprocname = "Orders_Update"
             Assert.Equal(SaveUndoResult.Success, Tables.Save())
         End Using
@@ -292,7 +294,7 @@ Public Class PackageAndDeployTests
 
         Dim Procedures As DataTable = PackageTable("StoredProcedures.xml", "build.pkg")
         Assert.Equal({"dbo.Orders_Remove", "clr.Ping"}, Procedures.Select("", "sp_name").Select(Function(r) CStr(r("sp_schema")) & "." & CStr(r("sp_name"))).ToArray())
-        Assert.Matches("(?s)CREATE PROCEDURE \[dbo\]\.\[Orders_Remove\]\r\n.*DELETE FROM \[dbo\]\.\[Orders\]", CStr(Procedures.Select("sp_name = 'Orders_Remove'")(0)("sp_procedure")))
+        Assert.Matches("(?s)CREATE PROCEDURE \[dbo\]\.\[Orders_Remove\]\r\n.*DELETE FROM \[dbo\]\.\[Orders\] WHERE \[OrderID\] = @OrderID;\r?\nEND", CStr(Procedures.Select("sp_name = 'Orders_Remove'")(0)("sp_procedure")))
         Assert.Matches("(?s)CREATE PROCEDURE \[clr\]\.\[Ping\]\r\n.*EXTERNAL NAME \[ShopClr\]\.\[Shop\.Clr\]\.\[Ping\]", CStr(Procedures.Select("sp_name = 'Ping'")(0)("sp_procedure")))
     End Sub
 
