@@ -87,6 +87,7 @@ Public Class ValidateProfileDialog
     Private Sub bwWork_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwWork.DoWork
 
         Me.ProcessValidation()
+        e.Cancel = Me.bwWork.CancellationPending
 
     End Sub
 
@@ -135,6 +136,12 @@ Public Class ValidateProfileDialog
 
     Private Sub bwWork_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwWork.RunWorkerCompleted
 
+        If e.Cancelled Then Exit Sub
+
+        If e.Error IsNot Nothing Then
+            Me.AddMessage(BuildTypes.Error, "Verification failed: " & e.Error.Message)
+        End If
+
         Me.AddMessage(BuildTypes.Information, "Verification completed -> " & Date.Now.ToShortDateString & " " & Date.Now.ToShortTimeString)
 
         Me.AddMessage(BuildTypes.CompletionLine, "")
@@ -177,6 +184,14 @@ Public Class ValidateProfileDialog
     ''' Validation reads DBEHistory, so it may start only after GetAll has finished here.
     ''' </summary>
     Private Sub bwLoadHistory_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwLoadHistory.RunWorkerCompleted
+
+        If Me.bwWork.CancellationPending Then Exit Sub
+
+        If e.Error IsNot Nothing Then
+            Me.AddMessage(BuildTypes.Error, "Loading history failed: " & e.Error.Message)
+            Me.GradientFormHeader1.Title = "Loading history failed, review log for more details..."
+            Exit Sub
+        End If
 
         'Now that the history is loaded, start the verification
         Me.bwWork.RunWorkerAsync()
@@ -312,6 +327,8 @@ Public Class ValidateProfileDialog
         bwWork.ReportProgress(0, Me.DBEHistory.Count)
 
         For Each currentObjectHistory As DBEHistoryBO In Me.DBEHistory.GetEnumerable
+
+            If bwWork.CancellationPending Then Exit For
 
             bwWork.ReportProgress(1, "")
 
