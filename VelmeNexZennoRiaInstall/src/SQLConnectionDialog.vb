@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports VelmeNex.ZennoRia.DBEngine
 Imports VelmeNex.ZennoRia.DBEngine.SQL
 Imports VelmeNex.ZennoRia.Messaging
@@ -13,7 +14,7 @@ Public Class SQLConnectionDialog
     Private _LoadedSQL As Boolean = False
 
     Private Sub cboSQLServer_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboSQLServer.DropDown
-        If _LoadedSQL = False Then
+        If _LoadedSQL = False AndAlso Not sqlServerLoader.IsBusy Then
             sqlServerLoader.RunWorkerAsync()
         End If
     End Sub
@@ -127,10 +128,20 @@ Public Class SQLConnectionDialog
         ' makes it show the wait window, and it must match the check there.
         sqlServerLoader.ReportProgress(1)
 
-        cboSQLServer.Items.Clear()
+        Dim names As New List(Of String)
 
         For Each server As SQL.SQLServerInfo In schema.LoadSQLServerList()
-            cboSQLServer.Items.Add(server.Name)
+            names.Add(server.Name)
+        Next
+
+        Me.Invoke(New Action(Of List(Of String))(AddressOf FillSQLServerList), names)
+    End Sub
+
+    Private Sub FillSQLServerList(ByVal names As List(Of String))
+        cboSQLServer.Items.Clear()
+
+        For Each name As String In names
+            cboSQLServer.Items.Add(name)
         Next
 
         If cboSQLServer.Items.Count > 0 Then
