@@ -1271,10 +1271,13 @@ Public Class MessageItemsForTranslationsBO
 
 		' The schema is written with the data so that ReadXml into a plain DataTable, as done when
 		' opening, gets the column types back and not only strings.
-		itemsTable.WriteXml(Writer, XmlWriteMode.WriteSchema, True)
-		' The stream is closed before AddFile so that the whole XML is flushed to disk when the
-		' package reads the file.
-		Writer.Close()
+		Try
+			itemsTable.WriteXml(Writer, XmlWriteMode.WriteSchema, True)
+		Finally
+			' The stream is closed before AddFile so that the whole XML is flushed to disk when the
+			' package reads the file.
+			Writer.Close()
+		End Try
 
 		' The package must already contain MessageItems.xml. Index (0) takes the first match and
 		' throws when there is none. The old entry is removed before the new file is added, so the
