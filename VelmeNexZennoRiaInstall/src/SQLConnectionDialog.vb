@@ -21,7 +21,7 @@ Public Class SQLConnectionDialog
 
     Private Sub sqlServerLoader_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles sqlServerLoader.DoWork
         Try
-            LoadSQLServers()
+            e.Result = LoadSQLServers()
 
             ' Set only when the search finishes without an exception, so a failed search is tried
             ' again on the next drop-down.
@@ -121,7 +121,7 @@ Public Class SQLConnectionDialog
         Return (success)
     End Function
 
-    Private Sub LoadSQLServers()
+    Private Function LoadSQLServers() As List(Of String)
         Dim schema As New SQL.SQLServerSchema
 
         ' ProgressChanged runs on the thread that owns the form. The value 1 is the signal that
@@ -134,8 +134,8 @@ Public Class SQLConnectionDialog
             names.Add(server.Name)
         Next
 
-        Me.Invoke(New Action(Of List(Of String))(AddressOf FillSQLServerList), names)
-    End Sub
+        Return names
+    End Function
 
     Private Sub FillSQLServerList(ByVal names As List(Of String))
         cboSQLServer.Items.Clear()
@@ -158,6 +158,8 @@ Public Class SQLConnectionDialog
 
     Private Sub sqlServerLoader_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles sqlServerLoader.RunWorkerCompleted
         MyWaitWindow.HideWaitWindow()
+        ' The list is filled here, on the thread that owns the form; a failed search left no result.
+        If e.Result IsNot Nothing Then FillSQLServerList(CType(e.Result, List(Of String)))
     End Sub
 #End Region
 
