@@ -383,8 +383,8 @@ Partial Public Class ProfileEditorDialog
         Dim tvItem As DBETVItem
 
         reSelectItem = False
-        ' This flag stays True for the rebuild, apart from the reselection below, and is
-        ' cleared at the end. SelectTreeItem checks it before doing anything.
+        ' This flag stays True while the nodes are rebuilt and is cleared before the reselection
+        ' below. SelectTreeItem checks it before doing anything.
         _IsLoadingTreeView = True
         Try
             ' This throws when no node is selected, for example on the first load. The Catch
@@ -407,10 +407,9 @@ Partial Public Class ProfileEditorDialog
         ' of a rebuild with no selection.
         Me.tvProfile.SelectedNode = Me.tvProfile.Nodes(0)
 
+        _IsLoadingTreeView = False
         If reSelectItem Then
-            _IsLoadingTreeView = False
             SelectTreeItem(Me.tvProfile.Nodes, tvItem)
-            _IsLoadingTreeView = True
         End If
         Me.tvProfile.EndUpdate()
 
@@ -419,8 +418,6 @@ Partial Public Class ProfileEditorDialog
             Me.tvProfile.SelectedNode.EnsureVisible()
         Catch ex As Exception
         End Try
-
-        _IsLoadingTreeView = False
     End Sub
 
     Private Sub MoveSelectedAssembly(ByVal offset As Integer)
