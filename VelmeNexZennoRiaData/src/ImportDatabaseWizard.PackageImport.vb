@@ -338,9 +338,10 @@ Partial Public Class ImportDatabaseWizard : Inherits StandardForm
 				_Databasename = CType(dr.Item("db_name"), String).Trim
 			End If
 
-			' Dictionary.Add throws on a repeated key, so each package database must produce a
-			' distinct new pk and appear only once in the package.
-			_ConvertDatabasePks.Add(intNewDatabasePK, CType(dr.Item("db_pk"), Integer))
+			' Dictionary.Add throws on a repeated key, so each package database must appear only
+			' once in the package. When merging, every one is listed under the same new pk.
+			If _ConvertDatabasePks.ContainsKey(intNewDatabasePK) = False Then _ConvertDatabasePks.Add(intNewDatabasePK, New List(Of Integer))
+			_ConvertDatabasePks.Item(intNewDatabasePK).Add(CType(dr.Item("db_pk"), Integer))
 			_DatabasePksNewByOld.Add(CInt(dr.Item("db_pk")), intNewDatabasePK)
 			UpdateProgress(_Databasename & " successfully created...")
 
@@ -390,38 +391,39 @@ Partial Public Class ImportDatabaseWizard : Inherits StandardForm
 		' saved, so the saved table rows can be found by name and schema.
 		If DBEDatabases.MoveFirst Then
 			Do
-				'Try and get what the new database pk is
-				intNewDatabasePK = _ConvertDatabasePks.Item(DBEDatabases.db_pk)
-				BuildTableConversionList(intNewDatabasePK, DBEDatabases.db_pk)
+				'Each package database that was imported into this one, several when merging
+				For Each intNewDatabasePK In _ConvertDatabasePks.Item(DBEDatabases.db_pk)
+					BuildTableConversionList(intNewDatabasePK, DBEDatabases.db_pk)
 
-				' The list names each table's database as the package does, before a _N was added.
-				slTableNames = BuildListOfSelectedTables(CStr(_Databases.Select("db_pk = " & intNewDatabasePK.ToString())(0)("db_name")))
+					' The list names each table's database as the package does, before a _N was added.
+					slTableNames = BuildListOfSelectedTables(CStr(_Databases.Select("db_pk = " & intNewDatabasePK.ToString())(0)("db_name")))
 
-				' Despite its name, intNewDatabasePK now holds the package's original db_pk,
-				' because _ConvertDatabasePks maps new to old. That is the value tbl_db_pk
-				' holds in _Tables.
-				_Tables.DefaultView.RowFilter = "tbl_db_pk='" & intNewDatabasePK.ToString() & "'"
+					' Despite its name, intNewDatabasePK now holds the package's original db_pk,
+					' because _ConvertDatabasePks maps new to old. That is the value tbl_db_pk
+					' holds in _Tables.
+					_Tables.DefaultView.RowFilter = "tbl_db_pk='" & intNewDatabasePK.ToString() & "'"
 
-				For intLoopCounter = 0 To _Tables.DefaultView.Count - 1
+					For intLoopCounter = 0 To _Tables.DefaultView.Count - 1
 
-					dr = _Tables.DefaultView.Item(intLoopCounter).Row
+						dr = _Tables.DefaultView.Item(intLoopCounter).Row
 
-					' When merging into an existing database every table is processed.
-					' Otherwise only tables selected in the list are processed, matched as
-					' "schema.name".
-					If _DatabasePKToImportInto <> 0 OrElse slTableNames.Contains(CStr(dr.Item("tbl_schema") & "." & dr.Item("tbl_name"))) Then
+						' When merging into an existing database every table is processed.
+						' Otherwise only tables selected in the list are processed, matched as
+						' "schema.name".
+						If _DatabasePKToImportInto <> 0 OrElse slTableNames.Contains(CStr(dr.Item("tbl_schema") & "." & dr.Item("tbl_name"))) Then
 
-						UpdateProgress(CStr("Creating indexes, relationships, and triggers for " & dr.Item("tbl_schema") & "." & dr.Item("tbl_name") & " ..."))
+							UpdateProgress(CStr("Creating indexes, relationships, and triggers for " & dr.Item("tbl_schema") & "." & dr.Item("tbl_name") & " ..."))
 
-						If DBETables.MoveByTableNameAndSchema(DBEDatabases.db_pk, CType(dr.Item("tbl_name"), String), CType(dr.Item("tbl_Schema"), String)) = True Then
-							PackageImportIndexes(CInt(dr.Item("tbl_pk")))
-							PackageImportRelationships(CInt(dr.Item("tbl_pk")))
-							If blnTriggersExists = True Then
-								PackageImportTriggers(CInt(dr.Item("tbl_pk")))
+							If DBETables.MoveByTableNameAndSchema(DBEDatabases.db_pk, CType(dr.Item("tbl_name"), String), CType(dr.Item("tbl_Schema"), String)) = True Then
+								PackageImportIndexes(CInt(dr.Item("tbl_pk")))
+								PackageImportRelationships(CInt(dr.Item("tbl_pk")))
+								If blnTriggersExists = True Then
+									PackageImportTriggers(CInt(dr.Item("tbl_pk")))
+								End If
 							End If
-						End If
 
-					End If
+						End If
+					Next
 				Next
 
 			Loop While DBEDatabases.MoveNext

@@ -144,11 +144,12 @@ Partial Public Class ImportDatabaseWizard
 
     ''' <summary>
     ''' Each of these maps one integer primary key to another. A duplicate key on Add throws, so
-    ''' each source key can be recorded only once.
+    ''' each source key can be recorded only once. _ConvertDatabasePks maps a new database key to
+    ''' the package's keys of the databases imported into it, several when merging into one.
     ''' </summary>
     Private _ConvertTablePks As New Dictionary(Of Integer, Integer)
     Private _ConvertFieldPks As New Dictionary(Of Integer, Integer)
-    Private _ConvertDatabasePks As New Dictionary(Of Integer, Integer)
+    Private _ConvertDatabasePks As New Dictionary(Of Integer, List(Of Integer))
 
 
     Private _DatabasePksNewByOld As New Dictionary(Of Integer, Integer)

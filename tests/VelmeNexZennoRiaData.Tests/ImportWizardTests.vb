@@ -29,7 +29,8 @@ Public Class ImportWizardTests
     ''' A package made by the toolkit comes back whole into another profile: every database (a
     ''' name taken gets _1), tables, fields, the key index and the relationship on the new keys,
     ''' the procedure, and the object name history when asked for; then one database alone,
-    ''' without history, through the main window's Import into the profile window in front of another.
+    ''' without history, through the main window's Import into the profile window in front of another;
+    ''' then both merged into a database that is there.
     ''' A wrong password is refused with the package's message and the wizard stays on step 1.
     ''' </summary>
     <Fact>
@@ -106,6 +107,21 @@ Public Class ImportWizardTests
             Assert.Equal("OldOrders", tables.tbl_name)
             history.GetAll(targetPk)
             Assert.Equal(1, history.Count)
+        End Using
+
+        ' Both databases merged into one that is there, as the editor merges its framework
+        ' packages: every table, with the key index and the relationship.
+        Using wizard As New ImportDatabaseWizard(targetPk, package, "secret", databasePk)
+            _Driver.Expect(Sub(form) Return)
+            wizard.ShowDialog()
+        End Using
+        Using tables As New DBETablesBO(), indexes As New DBEIndexesBO(), relationships As New DBERelationshipsBO()
+            tables.GetAll(databasePk)
+            Assert.Equal({"Customers", "OldOrders", "Orders"}, tables.CurrentDataTable.Select("", "tbl_name").Select(Function(r) CStr(r("tbl_name"))).ToArray())
+            indexes.GetAll(tables.GetTablePK(databasePk, "Customers"))
+            Assert.Equal("PK_Customers", indexes.idx_name)
+            relationships.FillByParentPrimaryKey(tables.GetTablePK(databasePk, "Orders"))
+            Assert.Equal(1, relationships.Count)
         End Using
     End Sub
 
