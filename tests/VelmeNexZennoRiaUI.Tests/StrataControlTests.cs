@@ -166,6 +166,28 @@ namespace VelmeNexZennoRiaUI.Tests
 			Assert.Equal(new[] { list.Items[1], list.Items[2] }, list.SelectedItems);
 		}
 
+		/// <summary>
+		/// With SelectionDelay, each of many quick selections raises its event once, after the
+		/// delay, each from its own timer.
+		/// </summary>
+		[Fact]
+		public void SelectionDelayRaisesEachSelectionsEventLater()
+		{
+			TestListView list = CreateList("a", "b");
+			int raised = 0;
+			list.SelectedItemChanged += delegate { System.Threading.Interlocked.Increment(ref raised); };
+			list.SelectionDelay = true;
+			list.SelectionDelayTimeout = 100;
+
+			for (int i = 0; i < 20; i++)
+				list.Items[i % 2].Selected = true;
+			Assert.Equal(0, raised);
+			for (int wait = 0; wait < 60 && raised < 20; wait++)
+				System.Threading.Thread.Sleep(50);
+			System.Threading.Thread.Sleep(200);
+			Assert.Equal(20, raised);
+		}
+
 		[Fact]
 		public void ShiftClickSelectsTheRowsAsTheyAreDrawnInGroups()
 		{

@@ -332,14 +332,15 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 						this._HScroll.Scroll += new ScrollEventHandler(this._HScroll_Scroll);
 					}
 				/// <summary>
-				/// Creates a one-shot timer. The due time is SelectionDelayTimeout (100 to 3000 ms,
-				/// 500 by default) and the period is Infinite, so the callback runs once. The
-				/// control is repainted at once so the new selection shows before the event is
-				/// raised.
+				/// Creates a one-shot timer that hands itself to its callback. The due time is
+				/// SelectionDelayTimeout (100 to 3000 ms, 500 by default) and the period is
+				/// Infinite, so the callback runs once. The control is repainted at once so the new
+				/// selection shows before the event is raised.
 				/// </summary>
 				private void CreateSelectionDelayThread()
 					{
-						this._SelectionDelayThread = new System.Threading.Timer(this.OnSelectedItemChangedThreaded, null, this._SelectionDelayTimeout, System.Threading.Timeout.Infinite);
+						this._SelectionDelayThread = new System.Threading.Timer(this.OnSelectedItemChangedThreaded);
+						this._SelectionDelayThread.Change(this._SelectionDelayTimeout, System.Threading.Timeout.Infinite);
 						this.Invalidate();
 					}
 				/// <summary>
@@ -2334,18 +2335,19 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 				/// Runs on a thread-pool thread when the selection delay timer fires. The timer is
 				/// first set to never fire again, so a single delay raises SelectedItemChanged only
 				/// once. The call then moves to the UI thread when needed, and the timer is
-				/// disposed and cleared.
+				/// disposed, and cleared from the field unless a newer one stands there.
 				/// </summary>
 				private void OnSelectedItemChangedThreaded(object state)
 					{
-						// Locks on the timer instance that fired this callback. The field is set
-						// to null at the end of this block, so each timer is disposed and dropped
-						// exactly once.
-						lock (this._SelectionDelayThread)
+						// Locks on the timer instance that fired this callback, which is its
+						// state, so each timer is disposed exactly once even when a later
+						// selection has already put a new timer in the field.
+						System.Threading.Timer _Timer = (System.Threading.Timer)state;
+						lock (_Timer)
 							{
 								// Both due time and period are set to Infinite so the timer cannot
 								// fire again while the handler is still running.
-								this._SelectionDelayThread.Change(System.Threading.Timeout.Infinite, System.Threading.Timeout.Infinite);
+								_Timer.Change(System.Threading.Timeout.Infinite, System.Threading.Timeout.Infinite);
 								if (this.InvokeRequired)
 									{
 										// Invoke blocks until the UI thread has run the handler,
@@ -2360,8 +2362,8 @@ namespace VelmeNex.ZennoRia.UI.Windows.Forms
 												this.SelectedItemChanged(this, System.EventArgs.Empty);
 											}
 									}
-								this._SelectionDelayThread.Dispose();
-								this._SelectionDelayThread = null;
+								_Timer.Dispose();
+								System.Threading.Interlocked.CompareExchange(ref this._SelectionDelayThread, null, _Timer);
 							}
 					}
 				/// <summary>
