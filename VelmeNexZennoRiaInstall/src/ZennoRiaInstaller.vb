@@ -598,7 +598,9 @@ Imports VelmeNex.ZennoRia.Extensibility
         Catch ex As Exception
         End Try
         'Allow the threads to establish themselves
-        Thread.Sleep(2000)
+        While _DialogThread.IsAlive AndAlso (_ProgressWindow Is Nothing OrElse Not _ProgressWindow.IsHandleCreated)
+            Thread.Sleep(10)
+        End While
 
         Try
             _ProcessingThread = New Thread(AddressOf Me.ProcessAfterUninstallThread)
@@ -736,13 +738,15 @@ Imports VelmeNex.ZennoRia.Extensibility
             End If
         End If
 
-        ' ShowDialog blocks, so the window runs on its own thread. The sleep gives that thread
-        ' time to assign _ProgressWindow before the processing thread starts calling it.
+        ' ShowDialog blocks, so the window runs on its own thread. The wait lets that thread
+        ' assign _ProgressWindow and show it before the processing thread starts calling it.
         _DialogThread = New Thread(AddressOf Me.DialogThread)
         _DialogThread.Start(Stages)
 
         'Allow the threads to establish themselves
-        Thread.Sleep(1500)
+        While _DialogThread.IsAlive AndAlso (_ProgressWindow Is Nothing OrElse Not _ProgressWindow.IsHandleCreated)
+            Thread.Sleep(10)
+        End While
 
         _ProcessingThread = New Thread(AddressOf Me.ProcessAfterCommitThread)
         _ProcessingThread.Start()
